@@ -1,0 +1,55 @@
+Partial Class frmGraphEdit
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents cmdSel1 As System.Windows.Forms.Button
+    Friend WithEvents M_F_Save As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents M_F_New As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_F_Open As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_F_ASave As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents M_F_eXit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmdSel5 As System.Windows.Forms.Button
+    Friend WithEvents txtInput As System.Windows.Forms.TextBox
+    Friend WithEvents cmdSel0 As System.Windows.Forms.Button
+    Friend WithEvents cmdSel6 As System.Windows.Forms.Button
+    Friend WithEvents SaveFileDialog1 As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents PrintDocument1 As System.Drawing.Printing.PrintDocument
+    Friend WithEvents PrintDialog1 As System.Windows.Forms.PrintDialog
+    Friend WithEvents PageSetupDialog1 As System.Windows.Forms.PageSetupDialog
+    Friend WithEvents M_Edit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_E_Copy As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents M_E_Data As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_Rep As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_R_NParam As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_Analysis As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_A_SEM As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_A_ISM As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents cmdSel8 As System.Windows.Forms.Button
+    Friend WithEvents cmdSel7 As System.Windows.Forms.Button
+    Friend WithEvents M_A_Default As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_R_VVar As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_E_toGrid As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_E_fromGrid As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_R_RParam As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_R_NVar As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_R_VParam As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_R_RVar As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents M_A_AHP As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_A_DTree As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_A_PERT As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_A_FBone As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_E_Back As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_E_Forward As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents M_E_AddGrid As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_A_KJ As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_A_Risk As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_A_SDynamics As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmdSel10 As System.Windows.Forms.Button
+    Friend WithEvents cmdSel9 As System.Windows.Forms.Button
+    Friend WithEvents VScrollBar1 As System.Windows.Forms.VScrollBar
+End Class

@@ -1,0 +1,4 @@
+Partial Class frmMDIAnalysis
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,4 @@
+Partial Class frmStm_TSeries
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,53 @@
+Partial Class frmView3D
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents cmbColorz As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents M_A_Neon As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_A_XYWave As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents F_C_Reverse As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_V_H_002 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_V_H_0002 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_V_Mratio As Global.System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_V_M_1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_V_M_01 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_V_M_001 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_V_H_00002 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_V_M_0001 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_V_Track As Global.System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_V_T_40 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_V_T_200 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_V_T_1000 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_V_Transp As Global.System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_V_T_10 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_V_T_5 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_V_T_2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_V_DMode As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_V_Dash As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_V_LR As Global.System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_V_LR_Left As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_V_LR_CLeft As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_V_LR_Right As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_V_LR_CRight As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_V_LR_Both As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_V_Relativity As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_C_Xaxis As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem2 As Global.System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmbColorx As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents MF_COpen As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents MF_CSave As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MF_SOpen As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator11 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MV_SorH As Global.System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MVS_Soft As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MVS_Medium As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MVS_Hard As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MF_STSave As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MV_D23 As Global.System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MVD_2D As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MVD_3D As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MVD_Color3D As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MV_SFrame As Global.System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MVS_SFrame As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MVS_Frame As System.Windows.Forms.ToolStripMenuItem
+End Class

@@ -1,0 +1,4 @@
+Partial Public Class frmView3D
+    Inherits System.Windows.Forms.Form
+
+End Class
