@@ -300,6 +300,21 @@ Module Main
     ''' </summary>
     Public g_message As String
     Public g_rowcoldisp As Integer
+    ''' <summary>
+    ''' Constants shared by the forms: PI for angles, CR for line breaks in result text,
+    ''' RET_ERROR for the 1 that the stat_ functions return on failure, SIDE_1 for the one-sided
+    ''' setting of gs_signif.
+    ''' </summary>
+    Public Const PI As Double = Math.PI
+    Public Const CR As String = vbCrLf
+    Public Const RET_ERROR As Integer = 1
+    Public Const SIDE_1 As Integer = 1
+    ''' <summary>
+    ''' g_undefined is what valexp returns for a value that cannot be computed, and g_nullvalue
+    ''' marks a missing result. Both are G_DATAERROR.
+    ''' </summary>
+    Public Const g_undefined As Double = G_DATAERROR
+    Public Const g_nullvalue As Double = G_DATAERROR
 
 	Public g_newfile As Integer
 	Public g_editchange As Integer
@@ -368,6 +383,16 @@ Module Main
 
     '色関連
     Public g_color() As System.Drawing.Color
+    ''' <summary>
+    ''' Indexes into g_color for drawing charts: lines, the shadow behind labels, the label text
+    ''' and the auxiliary grid lines.
+    ''' </summary>
+    Public Enum SLATECOLOR
+        cLine = 0
+        cShadow = 7
+        cLetter = 0
+        cGsub = 7
+    End Enum
     ''' <summary>
     ''' Sized and filled by set_gcolor.
     ''' </summary>

@@ -335,6 +335,7 @@ Module animutil
         Dim c As String
         Dim div As Integer
         Dim r As String
+        Dim starttime, stoptime As Double
     End Structure
     Public Structure a3_eline
         Dim sx() As String 'functions*3

@@ -151,7 +151,7 @@ Public Class frmBayesEst1
         ' gives a different chain each run.
         Rnd(-1)
         If gb_auto Then
-            Randomize(Timer)
+            Randomize(DateAndTime.Timer)
         Else
             Randomize(Val(gb_seed))
         End If
@@ -227,7 +227,7 @@ ErrorHandler:
 
         Rnd(-1)
         If gb_auto Then
-            Randomize(Timer)
+            Randomize(DateAndTime.Timer)
         Else
             Randomize(CDbl(gb_seed))
         End If
@@ -295,7 +295,7 @@ ErrorHandler:
 
         Rnd(-1)
         If gb_auto Then
-            Randomize(Timer)
+            Randomize(DateAndTime.Timer)
         Else
             Randomize(CDbl(gb_seed))
         End If
@@ -384,7 +384,7 @@ ErrorHandler:
 
         Rnd(-1)
         If gb_auto Then
-            Randomize(Timer)
+            Randomize(DateAndTime.Timer)
         Else
             Randomize(CDbl(gb_seed))
         End If
@@ -638,7 +638,7 @@ ErrorHandler:
 
         Rnd(-1)
         If gb_auto Then
-            Randomize(Timer)
+            Randomize(DateAndTime.Timer)
         Else
             Randomize(CDbl(gb_seed))
         End If
@@ -947,7 +947,7 @@ ErrorHandler:
 
         Rnd(-1)
         If gb_auto Then
-            Randomize(Timer)
+            Randomize(DateAndTime.Timer)
         Else
             Randomize(CDbl(gb_seed))
         End If
@@ -1185,7 +1185,7 @@ ErrorHandler:
 
         Rnd(-1)
         If gb_auto Then
-            Randomize(Timer)
+            Randomize(DateAndTime.Timer)
         Else
             Randomize(CDbl(gb_seed))
         End If

@@ -492,7 +492,7 @@ L0:
         ' same gb_seed. When gb_auto is set, the timer seeds it instead.
         Rnd(-1)
         If gb_auto = True Then
-            Randomize(Timer)
+            Randomize(DateAndTime.Timer)
         Else
             Randomize(gb_seed)
         End If
@@ -568,7 +568,7 @@ L1:
 
         Rnd(-1)
         If gb_auto = True Then
-            Randomize(Timer)
+            Randomize(DateAndTime.Timer)
         Else
             Randomize(gb_seed)
         End If
@@ -666,7 +666,7 @@ L1:
 
         Rnd(-1)
         If gb_auto = True Then
-            Randomize(Timer)
+            Randomize(DateAndTime.Timer)
         Else
             Randomize(gb_seed)
         End If
@@ -827,7 +827,7 @@ L1:
 
         Rnd(-1)
         If gb_auto = True Then
-            Randomize(Timer)
+            Randomize(DateAndTime.Timer)
         Else
             Randomize(gb_seed)
         End If

@@ -105,7 +105,7 @@ Friend Class frmCalc
         ' random sequence on every run. Without it, repeating a seed would not repeat the values.
         Rnd(-1)
         If chkSeed.Checked Then
-            Randomize(Timer)
+            Randomize(DateAndTime.Timer)
         Else
             Randomize(Val(txtSeed.Text))
         End If

@@ -1,6 +1,5 @@
 Option Compare Text
 Imports System.Math
-Imports System.Windows.Forms.DialogResult
 
 ''' <summary>
 ''' Runs the causal-influence analysis on the selected factors and shows each result in a shared
@@ -341,7 +340,7 @@ L1:
         g_frmResultGrid.set_format(1, 1, gs_varnumber, gs_varnumber, "0.000")
         Exit Sub
 L1:
-        MsgBox("処理できません。", MsgBoxStyle.Exclamation + MsgBoxStyle.OK)
+        MsgBox("処理できません。", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly)
     End Sub
 
     Private Sub cmdEffect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdEffect.Click
@@ -389,7 +388,7 @@ L1:
         g_frmResultGrid.set_format(1, 1, gs_varnumber, 2, "0.000")
         Exit Sub
 L1:
-        MsgBox("処理できません。", MsgBoxStyle.Exclamation + MsgBoxStyle.OK)
+        MsgBox("処理できません。", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly)
     End Sub
 
     Private Sub cmdGraph_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdGraph.Click
@@ -441,7 +440,7 @@ L1:
         g_frmResultGraph = New frmResultGraph()
         Exit Sub
 L1:
-        MsgBox(g_message, MsgBoxStyle.Exclamation + MsgBoxStyle.OK)
+        MsgBox(g_message, MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly)
     End Sub
 
     Private Sub cmdHierarchy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdHierarchy.Click
@@ -490,7 +489,7 @@ L1:
         g_frmResultGrid.set_format(1, 1, gs_varnumber, gs_varnumber, "0.000")
         Exit Sub
 L1:
-        MsgBox("処理できません。", MsgBoxStyle.Exclamation + MsgBoxStyle.OK)
+        MsgBox("処理できません。", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly)
     End Sub
 
     Private Sub cmdThreshold_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdThreshold.Click
@@ -538,7 +537,7 @@ L1:
         g_frmResultGrid.set_format(1, 1, gs_varnumber, gs_varnumber, "0.000")
         Exit Sub
 L1:
-        MsgBox("処理できません。", MsgBoxStyle.Exclamation + MsgBoxStyle.OK)
+        MsgBox("処理できません。", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly)
     End Sub
 
     Private Sub frmDematel_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

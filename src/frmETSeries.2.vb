@@ -30,14 +30,14 @@ Partial Public Class frmETSeries
 		
 	End Sub
 	
-	Private Sub cmdSet_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub cmdSet_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdSet.Click
 		
 		
 		g_frmSt_Set = New frmSt_Set
 		
 	End Sub
 	
-	Private Sub cmdLog_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub cmdLog_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdLog.Click
 		
 		On Error GoTo ErrorHandler
 		
@@ -111,7 +111,7 @@ ErrorHandler:
 		
 	End Sub
 	
-	Private Sub cmdDiff_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub cmdDiff_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdDiff.Click
 		
 		On Error GoTo ErrorHandler
 		
@@ -184,7 +184,7 @@ ErrorHandler:
 		
 	End Sub
 	
-	Private Sub cmdDataRev_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub cmdDataRev_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdDataRev.Click
 		
 		On Error GoTo ErrorHandler
 		
@@ -239,7 +239,7 @@ ErrorHandler:
 		
 	End Sub
 	
-	Private Sub Button4_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Button4_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Button4.Click
 		
 		On Error GoTo ErrorHandler
 		
@@ -339,7 +339,7 @@ ErrorHandler:
 		rep_line = 1
 	End Function
 	
-	Private Sub cmdReset_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub cmdReset_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdReset.Click
 		
 		On Error GoTo ErrorHandler
 		
@@ -437,7 +437,7 @@ ErrorHandler:
 		
 	End Function
 	
-	Private Sub cmdPanel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub cmdPanel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdPanel.Click
 		
 		On Error GoTo ErrorHandler
 		

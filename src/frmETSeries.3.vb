@@ -5,7 +5,7 @@ Imports System.Math
 Partial Public Class frmETSeries
     Inherits System.Windows.Forms.Form
 
-    Private Sub cmdACorr_Click(sender As Object, e As EventArgs)
+    Private Sub cmdACorr_Click(sender As Object, e As EventArgs) Handles cmdACorr.Click
 
         On Error GoTo ErrorHandler
 

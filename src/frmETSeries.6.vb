@@ -7,7 +7,7 @@ Imports VB = Microsoft.VisualBasic
 Partial Public Class frmETSeries
     Inherits System.Windows.Forms.Form
 
-    Private Sub cmdAReg_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub cmdAReg_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdAReg.Click
         Dim i, ic As Integer
         On Error GoTo ERR_EXIT
         g_message = "時系列回帰分析の計算に問題があります。"

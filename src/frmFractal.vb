@@ -643,7 +643,7 @@ errproc:
         ' the same sequence for the same seed. Randomize alone does not restart it. An empty seed
         ' uses Timer, so each drawing differs.
         Rnd(-1.0#)
-        If txtSeed.Text = "" Then Randomize(Timer) Else Randomize(Val(txtSeed.Text))
+        If txtSeed.Text = "" Then Randomize(DateAndTime.Timer) Else Randomize(Val(txtSeed.Text))
         If rdbGrid.Checked = True Then
             gtablerow = g_rownumber(g_currentpage)
             gtablecol = 2

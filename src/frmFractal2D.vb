@@ -1388,7 +1388,7 @@ ErrorHandler:
         ' given seed. An empty seed box uses the timer, so each run differs.
         Rnd(-1)
         If txtSeed.Text = "" Then
-            Randomize(Timer)
+            Randomize(DateAndTime.Timer)
         Else
             Randomize(Val(txtSeed.Text))
         End If

@@ -71,9 +71,9 @@ Friend Class frmGridWidth
 		
 		' The resized flag is set even when the box is empty.
 		If g_integer(0) = 1 Then
-			g_frmGridEdit.edsize = 1
+			g_frmGridEdit.set_edsize(1)
 		ElseIf g_integer(0) = 2 Then 
-			g_frmResultGrid.grsize = 1
+			g_frmResultGrid.set_grsize(1)
 		End If
 		
 		Exit Sub

@@ -157,7 +157,7 @@ Partial Friend Class frmIOAnalysis
 			g_frmResultGrid.Dispose()
 		End If
 		g_frmResultGrid = New frmResultGrid
-		g_frmResultGrid.format(1, 1, g_resgridrow, g_resgridcol) = "0."
+		g_frmResultGrid.set_format(1, 1, g_resgridrow, g_resgridcol, "0.")
 	End Sub
 	
 	Public Sub cmdFMGraph_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdFMGraph.Click

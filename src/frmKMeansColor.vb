@@ -128,7 +128,7 @@ ErrorHandler:
         ' sequence. Without it, the same Seed value would pick a different sample each time.
         Rnd(-1)
         If Me.chkSeed.Checked = True Then
-            seedval = Timer
+            seedval = DateAndTime.Timer
             Randomize(seedval)
         Else
             seedval = Val(Me.txtSeed.Text)
@@ -410,7 +410,7 @@ ErrorHandler:
         ' the same pixels there.
         Rnd(-1)
         If Me.chkSeed.Checked = True Then
-            seedval = Timer
+            seedval = DateAndTime.Timer
             Randomize(seedval)
         Else
             seedval = Val(Me.txtSeed.Text)
@@ -568,7 +568,7 @@ ErrorHandler:
         ' the same clusters.
         Rnd(-1)
         If Me.chkSeed.Checked = True Then
-            seedval = Timer
+            seedval = DateAndTime.Timer
             Randomize(seedval)
         Else
             seedval = Val(Me.txtSeed.Text)

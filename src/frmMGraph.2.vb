@@ -14,14 +14,11 @@ Partial Public Class frmMGraph
     Public mysbrush As New SolidBrush(g_color(0))
     Public myrect As New RectangleF
     Public myalignment As New StringFormat
-    Public font_name As String
     Public mystring As String
     Public myradius As Single
     Public dispcode As Integer, pindex2 As Integer, pindex3 As Integer
     Public code As Integer
     Public graph_integer(10) As Integer, graph_string(10) As String, graph_double(10) As Double
-    Public yratio As Single
-    Public xyratio As Single
     Public wxratio As Single
     Public xselect As Integer, yselect As Integer, increase As Integer
     Public first_mX As Integer

@@ -3,7 +3,6 @@ Option Compare Text
 Partial Public Class frmMGraph
     Inherits System.Windows.Forms.Form
 
-    Public graph_point As Integer
 
     Private Function makedata() As Integer
         On Error GoTo ERR0

@@ -10,17 +10,10 @@ Partial Public Class frmMGraph
     '   mode: graph mode select（disp_line, disp_histgram, disp_bar, disp_pie, disp_scattering, disp_slope）
     '------------------------------------------------------------------------------------
 
-    Public Const InitGWidth As Single = 500 'testよりコピー,2001/12/19
-    Public Const InitGHeight As Single = 350
     '------------------------------------------------------------------------------------
     '   Graphics work Var （Line_and_Point Graphicのグラフィックスツール設定）
     '   Graphics parameter （Line_and_Point Graphic設定パラメータ）
     '------------------------------------------------------------------------------------
-    Dim mygy1 As Single
-    Dim mygx2 As Single
-    Dim mygy2 As Single '図形変数
-    Dim mygy As Single '図形変数
-    Public graph_subaxis As Integer
 
     '**************************************
     '   multi variables line backgraph

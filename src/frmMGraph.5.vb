@@ -6,63 +6,6 @@ Imports System.Drawing.Imaging
 
 Partial Public Class frmMGraph
     Inherits System.Windows.Forms.Form
-    Private gimage As System.Drawing.Graphics
-    Private copymode As Integer
-    Private mygx1 As Single
-    Private mygy1 As Single
-    Private mygx2 As Single
-    Private mygy2 As Single
-    Private mygx As Single
-    Private mygy As Single
-    Private mypen As Pen
-    Private mybrush As SolidBrush
-    Private missing As Integer
-    Private tdata() As Double
-    Private ydata(,) As Double
-    Private zymax() As Double
-    Private zymin() As Double
-    Private mean() As Double
-    Private gxmin As Double
-    Private gxmax As Double
-    Private gymin As Double
-    Private gymax As Double
-    Private gyminp() As Double
-    Private gymaxp() As Double
-    Private gywidth() As Double
-    Private gxminp() As Double
-    Private gxmaxp() As Double
-    Public pointsize As Single
-    Private startno As Integer
-    Private stopno As Integer
-    Private gselect As Integer
-    Private vpointA As Integer
-    Private vpointB As Integer
-    Private ghcurA As Double
-    Private ghcurB As Double
-    Private dispgraph As Integer
-    Private vlist() As Integer
-    Private phase() As Integer
-    Private position() As Integer
-    Private changeonly As Integer
-    Private scrollonly As Integer 'スクロールバー操作時に表示き+調整する場合の処理フラグ。
-    Private vcdata() As vcurdata '縦カーソルの間のデータ
-    Private vcnvar As Integer
-    Private nhdata As Integer
-    Private hname() As String
-    Private hdata(,) As Double
-    Public WithEvents pctGraph As System.Windows.Forms.PictureBox
-    Friend WithEvents hsbRegion As System.Windows.Forms.HScrollBar
-    Friend WithEvents txtDispNo As System.Windows.Forms.TextBox
-
-    Friend WithEvents txtDispStart As System.Windows.Forms.TextBox
-    Friend WithEvents txtDN1 As System.Windows.Forms.TextBox
-    Friend WithEvents txtDNo As System.Windows.Forms.TextBox
-    Friend WithEvents txtAMin As System.Windows.Forms.TextBox
-    Friend WithEvents txtAMax As System.Windows.Forms.TextBox
-    Friend WithEvents txtPStep As System.Windows.Forms.TextBox
-    Friend WithEvents cmdMissing As System.Windows.Forms.Button
-    Friend WithEvents SaveFileDialog1 As System.Windows.Forms.SaveFileDialog
-    Friend WithEvents rdbData1 As System.Windows.Forms.RadioButton
 
     '----------------------------------------------
     ' Graphic操作のための低レベルルーチン   '

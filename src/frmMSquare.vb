@@ -247,7 +247,7 @@ recover:
         ' same sequence of starting values on every click.
         Rnd(-1)
         If chkSeed.Checked = True Then
-            Randomize(Timer)
+            Randomize(DateAndTime.Timer)
         Else
             Randomize(Val(txtSeed.Text))
         End If

@@ -5,7 +5,6 @@ Imports System.Drawing.Imaging
 Partial Friend Class frmResultGraph
     Inherits System.Windows.Forms.Form
 
-    Public Const InitGHeight As Single = 350.0!
 
     '---------for weight bar----------------
 

@@ -2,8 +2,6 @@ Partial Friend Class frmResultGraph
     Inherits System.Windows.Forms.Form
 
     'グラフ描画の基本サイズ
-    Public Const InitGWidth As Single = CDbl(500)
-    Public Const InitGHeight As Single = CDbl(350)
 
     'グラフ描画領域
 

@@ -29,12 +29,8 @@ Partial Friend Class frmResultGraph
     Private yratio As Single
     Private xyratio As Single
 
-    Private mygy1 As Single
 
-    Private mygx2 As Single
-    Private mygy2 As Single
 
-    Private mygy As Single
     Private mygw As Single
     Private mygh As Single
 
@@ -110,8 +106,6 @@ Partial Friend Class frmResultGraph
     Private repmax As Integer
     Private repno() As Integer
 
-    Private ylast As Double
-    Private ydiv As Double
     Private ynd As Integer
 
     Private graph_xvertical As Integer

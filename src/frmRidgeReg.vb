@@ -1734,7 +1734,7 @@ L1:
         If chkSeed.Checked = True Then
             ' With the auto box ticked the seed comes from the clock, so each click gives a
             ' different split and cross-validated figures vary between runs.
-            Randomize(Timer)
+            Randomize(DateAndTime.Timer)
         Else
             Randomize(Val(txtSeed.Text))
         End If

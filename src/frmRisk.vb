@@ -1234,7 +1234,7 @@ ErrorExit:
         Rnd(-1)
         If chkSeed.Checked = True Then
             ': タイマーを使用した場合はRandomize Timerというように"Timer"を追加します
-            Randomize(Timer)
+            Randomize(DateAndTime.Timer)
         Else
             Randomize(Val(txtSeed.Text))
         End If

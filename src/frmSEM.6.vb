@@ -362,7 +362,7 @@ err_:
         detexpx = mat_det(aix, stvarno) '行列式
         Dim ret As Integer
         ret = mat_inv(aix, stvarno, ainvx) 'a逆行列
-        If ret = 1 Then GoTo err_
+        If ret = 0 Then GoTo err_
         Return 0
 err_:
         Return 1 '計算できない
@@ -455,7 +455,7 @@ err_:
         ' chkSeed ticked the seed comes from Timer, so every run differs.
         Rnd(-1)
         If chkSeed.Checked = True Then
-            seed = CInt(Timer)
+            seed = CInt(DateAndTime.Timer)
             Randomize(seed)
         Else
             seed = Val(txtSeed.Text)

@@ -56,7 +56,7 @@ Public Class frmSolver
         ' The checked box seeds from Timer instead.
         Rnd(-1)
         If chkSeed.Checked = True Then
-            Randomize(Timer)
+            Randomize(DateAndTime.Timer)
         Else
             Randomize(Val(txtSeed.Text))
         End If

@@ -349,7 +349,7 @@ ErrorHandler: 'エラーが発生したときの処理
                 g_frmResultGrid.Dispose()
             End If
             g_frmResultGrid = New frmResultGrid
-            g_frmResultGrid.format(1, 2, g_resgridrow, g_resgridcol) = "0.0000"
+            g_frmResultGrid.set_format(1, 2, g_resgridrow, g_resgridcol, "0.0000")
 
         ElseIf itype = 2 Then
 
@@ -455,7 +455,7 @@ ErrorHandler: 'エラーが発生したときの処理
                 g_frmResultGrid.Dispose()
             End If
             g_frmResultGrid = New frmResultGrid
-            g_frmResultGrid.format(1, 2, g_resgridrow, g_resgridcol) = "0.0000"
+            g_frmResultGrid.set_format(1, 2, g_resgridrow, g_resgridcol, "0.0000")
 
         End If
 
@@ -909,7 +909,7 @@ ErrorHandler: 'エラーが発生したときの処理
             g_frmResultGrid.Dispose()
         End If
         g_frmResultGrid = New frmResultGrid
-        g_frmResultGrid.format(1, 1, g_resgridrow, g_resgridcol) = "0.0000"
+        g_frmResultGrid.set_format(1, 1, g_resgridrow, g_resgridcol, "0.0000")
 
         Exit Sub
 

@@ -361,7 +361,7 @@ Friend Class frmSt_Quant
             End If
 
             g_frmResultGrid = New frmResultGrid
-            g_frmResultGrid.format(1, 4, g_resgridrow, g_resgridcol) = "0.0000"
+            g_frmResultGrid.set_format(1, 4, g_resgridrow, g_resgridcol, "0.0000")
 
         End If
 
@@ -623,7 +623,7 @@ Err_BarMATSub2_Click:
         End If
 
         g_frmResultGrid = New frmResultGrid
-        g_frmResultGrid.format(1, 3, g_resgridrow, g_resgridcol) = "0.0000"
+        g_frmResultGrid.set_format(1, 3, g_resgridrow, g_resgridcol, "0.0000")
 
         Exit Sub
 Err_cmdAuto2_Click:

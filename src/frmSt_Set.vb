@@ -291,7 +291,7 @@ ReadError:
 		End If
 	End Sub
 	
-	Private Sub lstVar_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+	Private Sub lstVar_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles lstVar.KeyDown
 		Dim KeyCode As Integer = eventArgs.KeyCode
 		Dim Shift As Integer = eventArgs.KeyData \ &H10000
 		

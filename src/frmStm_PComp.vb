@@ -882,7 +882,7 @@ ErrorHandler:
         cmdScat.Enabled = True
     End Sub
 
-    Private Sub optData2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub optData2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optData2.CheckedChanged
         cmdCovar.Enabled = False
         cmdCorrel.Enabled = True
         cmdPValue.Enabled = False

@@ -1984,7 +1984,7 @@ L1:
         Me.Focus()
     End Sub
 
-    Private Sub Frame1_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Frame1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Frame1.Click
         Me.Focus()
     End Sub
 

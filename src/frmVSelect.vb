@@ -349,7 +349,7 @@ Public Class frmVSelect
 
             If chkSeed.Checked = True Then
                 ' Timer gives seconds since midnight, so each run draws a different split.
-                Randomize(Timer)
+                Randomize(DateAndTime.Timer)
             Else
                 ' Val reads non-numeric text as 0, which still acts as a fixed seed.
                 Randomize(Val(txtSeed.Text))

@@ -393,7 +393,7 @@ L0:
 
         Randomize(-1)
         ' The second call seeds from Timer, so each click gives different offsets.
-        Randomize(Timer)
+        Randomize(DateAndTime.Timer)
         Dim i As Integer
         ' There is one offset per entry of mp, so dispno must be current. Each component lies in
         ' [0, 0.15 × gscale). With gscale 600, that is below 90.

@@ -1,0 +1,127 @@
+Imports System.Threading
+
+''' <summary>
+''' Starts CAnalysis as My.Application does (the program's own entry point, on a UI thread of its
+''' own) and runs each test step on that thread. Message boxes that a step raises are answered and
+''' their texts collected, as a user would read and close them.
+''' </summary>
+Public Module App
+    Private ui As Thread
+    Private started As New ManualResetEvent(False)
+    ''' <summary>The texts of the message boxes that the last step raised.</summary>
+    Public Messages As New List(Of String)
+    ''' <summary>Answers for the next message boxes (OK when empty).</summary>
+    Public Answers As New Queue(Of DialogResult)
+    ''' <summary>What to do with the next modal forms, in order (closed with OK when empty).</summary>
+    Public Dialogs As New Queue(Of Action(Of Form))
+
+    Public Sub Start()
+        If ui IsNot Nothing Then Return
+        ui = New Thread(Sub() GetType(frmMDIAnalysis).Assembly.EntryPoint.Invoke(Nothing, New Object() {New String() {}}))
+        ui.SetApartmentState(ApartmentState.STA)
+        ui.IsBackground = True
+        ui.Start()
+        Dim limit = DateTime.Now.AddSeconds(90)
+        Do Until g_frmMDIAnalysis IsNot Nothing AndAlso g_frmMDIAnalysis.IsHandleCreated AndAlso g_frmGridEdit IsNot Nothing AndAlso g_frmGridEdit.Visible
+            If DateTime.Now > limit Then Throw New TimeoutException("the main window did not open")
+            Thread.Sleep(100)
+        Loop
+        Run(Sub() Application.DoEvents())
+    End Sub
+
+    ''' <summary>Runs a step on the program's UI thread and rethrows what it throws.</summary>
+    Public Sub Run(stepToRun As Action, Optional seconds As Integer = 120)
+        Start()
+        Messages.Clear()
+        Dim failure As Exception = Nothing
+        Dim done As New ManualResetEvent(False)
+        g_frmMDIAnalysis.BeginInvoke(New MethodInvoker(Sub()
+                                                          Try
+                                                              stepToRun()
+                                                              Application.DoEvents()
+                                                          Catch ex As Exception
+                                                              failure = ex
+                                                          Finally
+                                                              done.Set()
+                                                          End Try
+                                                      End Sub))
+        Dim limit = DateTime.Now.AddSeconds(seconds)
+        Do Until done.WaitOne(100)
+            If DateTime.Now > limit Then Throw New TimeoutException("the step did not end; messages: " & String.Join(" | ", Messages))
+            g_frmMDIAnalysis.BeginInvoke(New MethodInvoker(AddressOf AnswerDialogs))
+        Loop
+        If failure IsNot Nothing Then Throw New Exception("the step threw: " & failure.ToString(), failure)
+    End Sub
+
+    ''' <summary>Closes the open message boxes and modal dialogs, recording message texts.</summary>
+    Private Sub AnswerDialogs()
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            If Not f.Modal OrElse Not f.Visible Then Continue For
+            If f.GetType().Name <> "MessageBoxForm" AndAlso Dialogs.Count > 0 Then
+                Dialogs.Dequeue()(f)
+                Continue For
+            End If
+            If f.GetType().Name = "MessageBoxForm" Then
+                Dim field = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                Messages.Add(If(field Is Nothing, f.Text, CStr(field.GetValue(f))))
+            Else
+                Messages.Add(f.Text)
+            End If
+            f.DialogResult = If(Answers.Count > 0, Answers.Dequeue(), DialogResult.OK)
+        Next
+    End Sub
+
+    ''' <summary>Clicks a menu item or button as the user would.</summary>
+    Public Sub Click(item As Object)
+        If TypeOf item Is ToolStripItem Then
+            DirectCast(item, ToolStripItem).PerformClick()
+        Else
+            DirectCast(item, Button).PerformClick()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Makes a new one-sheet grid of the size of cells (ファイル > 新規作成) and types the cells in:
+    ''' row 0 holds the column names, column 0 the row names.
+    ''' </summary>
+    Public Sub TypeSheet(cells As String(,))
+        Dialogs.Enqueue(Sub(f)
+                            Dim d = DirectCast(f, frmNewData)
+                            d.grdData.Item(0, 0).Value = CStr(cells.GetLength(0) - 1)
+                            d.grdData.Item(1, 0).Value = CStr(cells.GetLength(1) - 1)
+                            d.cmdOK.PerformClick()
+                        End Sub)
+        g_frmGridEdit.M_F_New.PerformClick()
+        Dim g = g_frmGridEdit.grdData
+        For c = 1 To cells.GetLength(1) - 1
+            g.Columns(c - 1).HeaderCell.Value = cells(0, c)
+        Next
+        For r = 1 To cells.GetLength(0) - 1
+            g.Rows(r - 1).HeaderCell.Value = cells(r, 0)
+            For c = 1 To cells.GetLength(1) - 1
+                g.Item(c - 1, r - 1).Value = cells(r, c)
+            Next
+        Next
+    End Sub
+
+    ''' <summary>Answers the next variable selection (frmSt_Set) with these grid columns, from 1.</summary>
+    Public Sub ChooseVariables(ParamArray columns As Integer())
+        Dialogs.Enqueue(Sub(f)
+                            Dim s = DirectCast(f, frmSt_Set)
+                            For Each c In columns
+                                s.cmbVar.SelectedIndex = c - 1
+                            Next
+                            s.cmdOK.PerformClick()
+                        End Sub)
+    End Sub
+
+    ''' <summary>The text that the last analysis wrote to the result text window.</summary>
+    Public Function ResultText() As String
+        Return g_frmResultText.txtData.Text
+    End Function
+
+    ''' <summary>A cell of the result grid window (row and column from 0, headers excluded).</summary>
+    Public Function ResultCell(row As Integer, col As Integer) As String
+        Return CStr(g_frmResultGrid.grdData.Item(col, row).Value)
+    End Function
+End Module

@@ -1,0 +1,17 @@
+#!/usr/bin/env bash
+# Builds the program and the tests, and runs the tests under Mono inside Xvfb.
+set -euo pipefail
+cd "$(dirname "$0")/.."
+dotnet build tests/CAnalysis.Tests.vbproj -nologo -v q
+runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
+export MONO_IOMAP=all
+set +e
+xvfb-run -a -s "-screen 0 1600x1200x24" mono "$runner" tests/bin/Debug/net48/CAnalysis.Tests.dll -parallel none -noshadow | tee /tmp/canalysis-tests.log
+rc=${PIPESTATUS[0]}
+set -e
+total=$(grep -oE 'Total: [0-9]+' /tmp/canalysis-tests.log | tail -1 | grep -oE '[0-9]+' || echo 0)
+failed=$(grep -oE 'Failed: [0-9]+' /tmp/canalysis-tests.log | tail -1 | grep -oE '[0-9]+' || echo 0)
+errors=$(grep -oE 'Errors: [0-9]+' /tmp/canalysis-tests.log | tail -1 | grep -oE '[0-9]+' || echo 0)
+skipped=$(grep -oE 'Skipped: [0-9]+' /tmp/canalysis-tests.log | tail -1 | grep -oE '[0-9]+' || echo 0)
+echo "$((total - failed - skipped)) passed, $((failed + errors)) failed"
+[ "$rc" -eq 0 ] && [ "$total" -gt 0 ]
