@@ -577,7 +577,7 @@ Err_:
         ' layout waits until the window is restored.
         If Me.WindowState = FormWindowState.Minimized Then Exit Sub
 
-        StatusBarPanel3.Width = Me.ClientRectangle.Width - StatusBarPanel1.Width - StatusBarPanel2.Width
+        StatusBarPanel3.Width = Math.Max(StatusBarPanel3.MinWidth, Me.ClientRectangle.Width - StatusBarPanel1.Width - StatusBarPanel2.Width)
         txtNote.Width = StatusBarPanel3.Width - 50
         grdData.Top = ToolBar1.Height
         grdData.Left = 0

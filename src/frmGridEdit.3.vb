@@ -520,7 +520,7 @@ ErrorHandler:
 		
 		' g_fieldorrecord and g_string(0) tell frmField whether column or row names are entered.
 		' g_field is read from index 1.
-		g_fieldorrecord = True
+		g_fieldorrecord = 1
 		g_string(0) = "列名入力"
 		g_frmField = New frmField
 		If g_answer = 0 Then

@@ -391,7 +391,7 @@ L0:
     End Sub
 
     Private Sub grdData_CurrentCellChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles grdData.CurrentCellChanged
-        If g_rowcoldisp = 1 Then
+        If g_rowcoldisp = 1 AndAlso grdData.CurrentCell IsNot Nothing Then
             StatusBarPanel1.Text = Format(g_currentpage + 1, "") & "/" & Format(g_pagenumber, "") & "  (" & Format(grdData.CurrentCell.RowIndex + 1, "") & "," & Format(grdData.CurrentCell.ColumnIndex + 1, "") & ")"
             txtCellData.Text = CStr(grdData.CurrentCell.Value)
         End If

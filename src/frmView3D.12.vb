@@ -274,10 +274,10 @@ ErrorHandler:
         On Error GoTo ErrorHandler
         Dim i, j, k As Integer
 
-        ' Type 1 first runs set_func3D, and only a result of 1 lets drawing go on.
+        ' Type 1 first runs set_func3D, and only a result of 0 lets drawing go on.
         If g_3Dgraphtype = 1 Then
             k = set_func3D()
-            If k <> 1 Then Return 0
+            If k <> 0 Then Return 1
         End If
 
         ' Mode 0 reads every table row; any other mode reads only the first procmax rows.
@@ -461,15 +461,15 @@ ErrorHandler:
 
         '3D用にデータ変換
         k = change_3Ddata()
-        If k <> 1 Then Return 0
+        If k <> 0 Then Return 1
 
-        ' Set only after change_3Ddata returns 1, and it counts the appended sphere.
+        ' Set only after change_3Ddata returns 0, and it counts the appended sphere.
         maxdispno = dispno
 
         '実行版では更新を行わない
         If g_3Dgraphtype <> -2 Then
             k = rep_model()
-            If k <> 1 Then Return 0
+            If k <> 0 Then Return 1
         End If
 
         Return 0

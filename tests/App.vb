@@ -93,15 +93,19 @@ Public Module App
                         End Sub)
         g_frmGridEdit.M_F_New.PerformClick()
         Dim g = g_frmGridEdit.grdData
+        For r = 1 To cells.GetLength(0) - 1
+            For c = 1 To cells.GetLength(1) - 1
+                g.CurrentCell = g.Item(c - 1, r - 1)
+                g.CurrentCell.Value = cells(r, c)
+            Next
+        Next
         For c = 1 To cells.GetLength(1) - 1
             g.Columns(c - 1).HeaderCell.Value = cells(0, c)
         Next
         For r = 1 To cells.GetLength(0) - 1
             g.Rows(r - 1).HeaderCell.Value = cells(r, 0)
-            For c = 1 To cells.GetLength(1) - 1
-                g.Item(c - 1, r - 1).Value = cells(r, c)
-            Next
         Next
+        g_frmGridEdit.from_gridcontrol()
     End Sub
 
     ''' <summary>Answers the next variable selection (frmSt_Set) with these grid columns, from 1.</summary>
