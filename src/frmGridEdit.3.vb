@@ -576,7 +576,7 @@ ErrorHandler:
 		End Try
 	End Sub
 
-	Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As Drawing.Printing.PrintPageEventArgs)
+	Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
 		Dim _Font As New System.Drawing.Font("ＭＳ ゴシック", 10.5)
 		Dim FormattedText As String
 		Dim LinesFilled As Integer

@@ -108,10 +108,11 @@ Public Module App
         g_frmGridEdit.from_gridcontrol()
     End Sub
 
-    ''' <summary>Answers the next variable selection (frmSt_Set) with these grid columns, from 1.</summary>
+    ''' <summary>Answers the next variable selection (frmSt_Set): リセット, then these grid columns (from 1), then OK.</summary>
     Public Sub ChooseVariables(ParamArray columns As Integer())
         Dialogs.Enqueue(Sub(f)
                             Dim s = DirectCast(f, frmSt_Set)
+                            s.cmdReset.PerformClick()
                             For Each c In columns
                                 s.cmbVar.SelectedIndex = c - 1
                             Next

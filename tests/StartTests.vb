@@ -5,7 +5,7 @@ Public Class StartTests
         App.Run(Sub()
                     Assert.Same(g_frmMDIAnalysis, Global.CAnalysis.My.MyProject.Application.OpenForms(0))
                     Assert.True(g_frmMDIAnalysis.IsMdiContainer)
-                    Assert.True(g_frmMDIAnalysis.MenuStrip1.Items.Count = 3)
+                    Assert.Subset(New HashSet(Of ToolStripItem)(g_frmMDIAnalysis.MenuStrip1.Items.Cast(Of ToolStripItem)), New HashSet(Of ToolStripItem) From {g_frmMDIAnalysis.M_OpenEdit, g_frmMDIAnalysis.M_Analysis, g_frmMDIAnalysis.M_Help})
                     Assert.Same(g_frmMDIAnalysis, g_frmGridEdit.MdiParent)
                     Assert.NotNull(g_frmTitle)
                 End Sub)
