@@ -23,6 +23,7 @@
 		'
 		'Label1
 		'
+		Me.Label1.AutoSize = True
 		Me.Label1.Font = New System.Drawing.Font("MS UI Gothic", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
 		Me.Label1.Location = New System.Drawing.Point(16, 16)
 		Me.Label1.Name = "Label1"

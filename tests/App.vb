@@ -12,6 +12,8 @@ Public Module App
     Public Messages As New List(Of String)
     ''' <summary>Answers for the next message boxes (OK when empty).</summary>
     Public Answers As New Queue(Of DialogResult)
+    ''' <summary>Whether the title window was open when the main window had opened (it closes itself soon).</summary>
+    Public TitleShown As Boolean
     ''' <summary>What to do with the next modal forms, in order (closed with OK when empty).</summary>
     Public Dialogs As New Queue(Of Action(Of Form))
 
@@ -26,7 +28,7 @@ Public Module App
             If DateTime.Now > limit Then Throw New TimeoutException("the main window did not open")
             Thread.Sleep(100)
         Loop
-        Run(Sub() Application.DoEvents())
+        Run(Sub() TitleShown = g_frmTitle IsNot Nothing AndAlso g_frmTitle.Visible)
     End Sub
 
     ''' <summary>Runs a step on the program's UI thread and rethrows what it throws.</summary>

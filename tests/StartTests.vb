@@ -7,7 +7,7 @@ Public Class StartTests
                     Assert.True(g_frmMDIAnalysis.IsMdiContainer)
                     Assert.Subset(New HashSet(Of ToolStripItem)(g_frmMDIAnalysis.MenuStrip1.Items.Cast(Of ToolStripItem)), New HashSet(Of ToolStripItem) From {g_frmMDIAnalysis.M_OpenEdit, g_frmMDIAnalysis.M_Analysis, g_frmMDIAnalysis.M_Help})
                     Assert.Same(g_frmMDIAnalysis, g_frmGridEdit.MdiParent)
-                    Assert.NotNull(g_frmTitle)
+                    Assert.True(App.TitleShown)
                 End Sub)
     End Sub
 End Class
