@@ -1689,7 +1689,7 @@ terr:
         err = Val(txtError.Text)
 
         '被積分関数を一次配列に取り出す
-        il = txtIntegrand.GetLineFromCharIndex(Len(txtIntegrand.Text)) + 1
+        il = txtIntegrand.Lines.Length
         ReDim sline(il - 1)
 
 
@@ -1921,7 +1921,7 @@ terr:
 
         '一次変数を取り出す
         '積分関数数
-        il = txtIntegrand.GetLineFromCharIndex(Len(txtIntegrand.Text)) + 1
+        il = txtIntegrand.Lines.Length
         ReDim sline(il - 1)
 
         ' Unlike cmdCalc, lines starting with # are not dropped here. Every non-blank line counts

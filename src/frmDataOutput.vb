@@ -670,11 +670,12 @@ L0:
 L1: 
 		g_rowcoldisp = 1
 		g_togmode = 1
-		' icol is clamped to the last column before the current cell is moved there.
+		' icol is clamped to the last column before the current cell is moved there; without an
+		' output range (icol -1 or not yet set) there is no cell to move to.
 		If icol > g_colnumber(g_currentpage) Then
 			icol = g_colnumber(g_currentpage)
 		End If
-		g_frmGridEdit.grdData.CurrentCell = g_frmGridEdit.grdData(icol - 1, skip1 - 1)
+		If icol >= 1 And skip1 >= 1 Then g_frmGridEdit.grdData.CurrentCell = g_frmGridEdit.grdData(icol - 1, skip1 - 1)
 		MsgBox(g_message, MsgBoxStyle.Exclamation)
 		Exit Sub
 		

@@ -1187,9 +1187,8 @@ L1:
         MsgBoxStyle.OkCancel) = MsgBoxResult.Cancel Then
             Exit Sub
         End If
-        ' The line count comes from the index of the last character. Each line goes to column 1,
-        ' rows 1..no.
-        no = txtEquation.GetLineFromCharIndex(Len(txtEquation.Text)) + 1
+        ' Each line goes to column 1, rows 1..no.
+        no = txtEquation.Lines.Length
         ReDim st(no - 1)
         For i = 0 To no - 1
             st(i) = txtEquation.Lines(i)

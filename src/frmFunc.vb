@@ -141,9 +141,8 @@ Friend Class frmFunc
             g_double(5) = Val(txtMesy.Text)
         End If
 
-        ' Counts lines from the index of the last character. Blank lines are dropped below, so the
-        ' final count is the non-empty lines.
-        irow = txtFunc.GetLineFromCharIndex(Len(txtFunc.Text)) + 1
+        ' Blank lines are dropped below, so the final count is the non-empty lines.
+        irow = txtFunc.Lines.Length
         ReDim sfunc(irow - 1)
         n = 0
         i = 0

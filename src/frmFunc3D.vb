@@ -148,9 +148,7 @@ Public Class frmFunc3D
                 g_axisdata.ydiv = (ymax - ymin) / g_axisdata.ynd
                 colorno = 0
                 Dim ss As String = ""
-                ' GetLineFromCharIndex is 0-based, so +1 gives the line count including the last
-                ' line.
-                n = txtFunc.GetLineFromCharIndex(Len(txtFunc.Text)) + 1
+                n = txtFunc.Lines.Length
                 ReDim param(n - 1)
                 fno = 0
                 ' A COLOR line supplies the colour list, and the last such line wins. Lines
@@ -411,7 +409,7 @@ set_yaxisError:
         chf1 = "0.00000001"
         chf2 = "0.00000001"
 
-        fno = txtFunc.GetLineFromCharIndex(Len(txtFunc.Text)) + 1
+        fno = txtFunc.Lines.Length
         Dim param(fno - 1) As String
         n = 0
         For i = 0 To fno - 1
@@ -787,7 +785,7 @@ extvalueError:
         chf1 = "0.00000001"
         chf2 = "0.00000001"
 
-        fno = txtFunc.GetLineFromCharIndex(Len(txtFunc.Text)) + 1
+        fno = txtFunc.Lines.Length
         Dim param(fno - 1) As String
         n = 0
         For i = 0 To fno - 1

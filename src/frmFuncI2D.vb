@@ -275,7 +275,7 @@ ErrorHandler:
         Dim rowdata() As Integer
         If chkContour.Checked Then mode = 1 Else mode = 0
         'コメントをとる
-        nc = txtFunc.GetLineFromCharIndex(Len(txtFunc.Text)) + 1
+        nc = txtFunc.Lines.Length
         ReDim sresf(nc - 1)
         j = 0
         For i = 0 To nc - 1

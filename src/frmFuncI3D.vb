@@ -692,7 +692,7 @@ L0:
         Dim count As Integer
 
         '行数の取得
-        lines = txtFunc.GetLineFromCharIndex(Len(txtFunc.Text)) + 1
+        lines = txtFunc.Lines.Length
         ' Blank lines and lines starting with "#" are dropped. The rest are upper-cased, which the
         ' X/Y/Z substitution relies on.
         Dim s As String

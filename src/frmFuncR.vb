@@ -178,7 +178,7 @@ Public Class frmFuncR
             du = (maxu - minu) / udiv
 
             '関数の入っている行数の把握
-            mline = txtFunc.GetLineFromCharIndex(Len(txtFunc.Text)) + 1
+            mline = txtFunc.Lines.Length
             ReDim astr(mline - 1)
             kk = 0
             'データの存在する行のみをastr()に読み込む
@@ -760,7 +760,7 @@ L0:
             du = (maxu - minu) / udiv
 
             '関数の入っている行数の把握
-            mline = txtFunc.GetLineFromCharIndex(Len(txtFunc.Text)) + 1
+            mline = txtFunc.Lines.Length
             ReDim astr(mline - 1)
             k = 0
             'データの存在する行のみをastr()に読み込む
@@ -990,7 +990,7 @@ L0:
         Dim tangent As Double
         Dim intercept As Double
 
-        mline = txtFunc.GetLineFromCharIndex(Len(txtFunc.Text)) + 1
+        mline = txtFunc.Lines.Length
         ReDim orgfunc(mline - 1)
         indx = 0
         'データの存在する行のみをorgfunc()に読み込む
@@ -1122,7 +1122,7 @@ L1:
         Dim a As Double
         Dim c As Double
 
-        mline = txtFunc.GetLineFromCharIndex(Len(txtFunc.Text)) + 1
+        mline = txtFunc.Lines.Length
         ReDim orgfunc(mline - 1)
         indx = 0
         'データの存在する行のみをorgfunc()に読み込む

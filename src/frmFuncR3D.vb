@@ -633,7 +633,7 @@ L0:
 
         ' The line count includes the empty line after a final CRLF, and blank lines are filtered
         ' below.
-        mline = Me.txtFunc.GetLineFromCharIndex(Len(txtFunc.Text)) + 1
+        mline = Me.txtFunc.Lines.Length
         ReDim mexp(mline - 1)
 
         '文字列をコピー（不要行は除く）
@@ -942,7 +942,7 @@ L1:
         End If
 
         '行数計算
-        mline = Me.txtFunc.GetLineFromCharIndex(Len(txtFunc.Text)) + 1
+        mline = Me.txtFunc.Lines.Length
         ' This overwrites the shared field mline, which the graph buttons recompute before use.
         ReDim tstr(mline - 1)
 
@@ -1730,7 +1730,7 @@ L0:
         dx2 = (max2 - min2) / div2
         maxr = valexp(0, set_expr(txtMaxr.Text))
 
-        mline = Me.txtFunc.GetLineFromCharIndex(Len(txtFunc.Text)) + 1
+        mline = Me.txtFunc.Lines.Length
         ReDim mexp(mline - 1)
 
         '文字列をコピー（不要行は除く）

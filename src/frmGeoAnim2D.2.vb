@@ -45,9 +45,8 @@ Partial Public Class frmGeoAnim2D
         g_message = "グリッドへの書き出しに問題があります。"
         ianswer = MsgBox("グリッドへ上書きします。よろしいですか。", MsgBoxStyle.OkCancel)
         If ianswer = vbCancel Then Exit Sub
-        ' The line count is the index of the line holding the end of the text plus one, so a text
-        ' of "a", CRLF, "b" gives 2 rows.
-        Dim vntLineNum As Integer = txtProg.GetLineFromCharIndex(Len(txtProg.Text)) + 1
+        ' A text of "a", CRLF, "b" gives 2 rows.
+        Dim vntLineNum As Integer = txtProg.Lines.Length
         ReDim work(vntLineNum - 1)
         For i = 0 To vntLineNum - 1
             work(i) = txtProg.Lines(i)

@@ -37,9 +37,8 @@ Partial Public Class frmGeoAnim3D
         If str = 2 Then
             Exit Sub
         End If
-        ' The line count is the line index of the last character plus one, so "a" CrLf "b" gives 2
-        ' and empty text gives 1 row.
-        str = txtProg.GetLineFromCharIndex(Len(txtProg.Text)) + 1
+        ' "a" CrLf "b" gives 2 rows.
+        str = txtProg.Lines.Length
         ReDim st(str - 1)
         For ik = 0 To str - 1
             st(ik) = txtProg.Lines(ik)

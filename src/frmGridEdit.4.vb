@@ -646,9 +646,9 @@ L0:
 
         For i = stcol To stcol + no - 1
             ' Every pass inserts at stcol, so columns added earlier move right and the whole block
-            ' of new columns starts at stcol. Each new column takes its cell template from the
-            ' cell at (stcol, 0).
-            grdData.Columns.Insert(stcol, New DataGridViewColumn(grdData(stcol, 0)))
+            ' of new columns starts at stcol. Each new column takes the cell template of the
+            ' column at stcol (a cell of the grid would carry its value into the new column).
+            grdData.Columns.Insert(stcol, New DataGridViewColumn(grdData.Columns(stcol).CellTemplate))
             grdData.Columns(stcol).Width = gridwidth
         Next
         If g_maxcolnumber < stco Then

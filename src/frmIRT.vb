@@ -1070,7 +1070,7 @@ Err0:
                     If (ie = 1) Then GoTo Err1
                 End If
                 ie = mat_inv(imat, lp, imatinv)
-                If (ie = 1) Then GoTo Err1
+                If (ie = 0) Then GoTo Err1
                 ' Newton step: each parameter moves by the inverse of imat times the score vector.
                 ' The diagonal of that inverse is kept in param1 as the error variance. It comes
                 ' from the inverse computed before this last step.

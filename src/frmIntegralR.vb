@@ -51,9 +51,7 @@ Public Class frmIntegralR
         Dim strMax2 As String, res1 As String, res2 As String
         Dim res3 As String
         Dim i0 As Integer, navail As Integer
-        ' GetLineFromCharIndex returns the index of the last line, so adding 1 gives the line
-        ' count.
-        Dim lin_tot As Integer = txtIntegrand.GetLineFromCharIndex(Len(txtIntegrand.Text)) + 1
+        Dim lin_tot As Integer = txtIntegrand.Lines.Length
         Dim lin_arr(lin_tot - 1) As String
 
         '有効行数の計算
@@ -279,7 +277,7 @@ L1:
             GoTo L0
         End If
 
-        Dim lin_tot As Integer = txtIntegrand.GetLineFromCharIndex(Len(txtIntegrand.Text)) + 1
+        Dim lin_tot As Integer = txtIntegrand.Lines.Length
         Dim lin_arr(lin_tot - 1) As String
 
         k = 0

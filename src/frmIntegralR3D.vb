@@ -78,7 +78,7 @@ Public Class frmIntegralR3D
         txtValue.Text = ""
 
         '変数配列のセット
-        Dim rows As Integer = txtIntegrand.GetLineFromCharIndex(Len(txtIntegrand.Text)) + 1
+        Dim rows As Integer = txtIntegrand.Lines.Length
         ' Sized for every text line. Only the first cfunc entries are filled, because blank lines
         ' and lines starting with # are treated as comments and skipped.
         Dim func(rows - 1) As String
@@ -484,7 +484,7 @@ ErrorHandler1:
         End If
 
         '変数配列のセット
-        rows = txtIntegrand.GetLineFromCharIndex(Len(txtIntegrand.Text)) + 1
+        rows = txtIntegrand.Lines.Length
         Dim func(rows - 1) As String
         cfunc = 0
         For i = 0 To rows - 1

@@ -441,8 +441,7 @@ LABEL_set_nydata_ERR:
 
                     '２次導関数行列の逆行列
                     isw = mat_inv(dbmat, xnumber + 1, dbinv)
-                    ' A return of -1 from mat_inv abandons the whole fit with an error message.
-                    If isw = -1 Then GoTo LABEL_logistic_ERR
+                    If isw = 0 Then GoTo LABEL_logistic_ERR
 
                     'パラメータの修正
                     For i = 0 To xnumber
@@ -630,7 +629,7 @@ LABEL_logistic_ERR:
 
                 '  ２次導関数行列の逆行列
                 isw = mat_inv(dbmat, xnumber + 1, dbinv)
-                If isw = -1 Then GoTo LABEL_logistic4_ERR
+                If isw = 0 Then GoTo LABEL_logistic4_ERR
 
                 '　パラメータの修正
                 For i = 0 To xnumber

@@ -74,7 +74,7 @@ Public Class frmMatrix
         If vale = 1 Then GoTo L1
 
         '行数を計算
-        lines = txtExpression.GetLineFromCharIndex(Len(txtExpression.Text)) + 1
+        lines = txtExpression.Lines.Length
 
         '要素数を決める(2004.3.10 option explicitを入れた際に追加)
         ReDim expr3(lines - 1)

@@ -187,7 +187,7 @@ err_Renamed: 'エラー処理ルーチン
 			' Counting stops at the first blank cell in column 3*i+1, so rows after a gap are
 			' not plotted.
 			For j = 0 To g_resgraphrow - 1
-				If g_resgraphdata(j, 3 * i + 1) <> "" Then
+				If CStr(g_resgraphdata(j, 3 * i + 1)) <> "" Then
 					roc_real += 1
 				Else
 					Exit For

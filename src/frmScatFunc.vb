@@ -43,7 +43,7 @@ Public Class frmScatFunc
 
         'x,yデータの収集
         'textboxから文字の抽出：CommLine：改行数
-        LineNmb = Me.txtFunc.GetLineFromCharIndex(Len(txtFunc.Text)) + 1
+        LineNmb = Me.txtFunc.Lines.Length
         ' Func is sized for every physical line, since the count of kept lines is known only after
         ' filtering.
         ReDim Func(LineNmb - 1)
