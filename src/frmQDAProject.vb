@@ -1214,7 +1214,7 @@ L0:
             Exit Sub
         End If
         g_answer = 0
-        x = g_code
+        x = g_editcode
         If Len(x) = 0 Then
             GoTo L0
         End If

@@ -30,7 +30,7 @@ Partial Friend Class frmResultGraph
         ' Seeds both bounds from the first non-empty cell in column 1. If all cells are empty,
         ' both stay 0.
         For i = 0 To g_resgraphrow - 1
-            If g_resgraphdata(i + 1, 1) <> "" Then
+            If CStr(g_resgraphdata(i + 1, 1)) <> "" Then
                 ymin = g_resgraphdata(i + 1, 1)
                 ymax = g_resgraphdata(i + 1, 1)
                 Exit For
@@ -38,7 +38,7 @@ Partial Friend Class frmResultGraph
         Next
         For j = 0 To g_resgraphcol - 1
             For i = 0 To g_resgraphrow - 1
-                If g_resgraphdata(i + 1, j + 1) <> "" Then
+                If CStr(g_resgraphdata(i + 1, j + 1)) <> "" Then
                     ' After this loop ymin holds the largest value and ymax the smallest, so
                     ' set_yaxis below receives the lower bound first, as in disp_pareto.
                     If ymin < g_resgraphdata(i + 1, j + 1) Then ymin = g_resgraphdata(i + 1, j + 1)
@@ -174,8 +174,8 @@ Partial Friend Class frmResultGraph
         For k = 1 To disp_max - 1
             xstart = 100 + (k - 1) * xinc
             xend = 100 + k * xinc
-            y1st = g_resgraphdata(k, 1)
-            y2nd = g_resgraphdata(k + 1, 1)
+            y1st = CStr(g_resgraphdata(k, 1))
+            y2nd = CStr(g_resgraphdata(k + 1, 1))
             If y1st <> "" And y2nd <> "" Then
                 yvalue1 = 900 - (y1st - yfirst) / (ylast - yfirst) * 800
                 yvalue = 900 - (y2nd - yfirst) / (ylast - yfirst) * 800

@@ -213,7 +213,7 @@ ErrorHandler:
 
         ier = igen_vector2(f, rcat, ival, ivec)
 
-        If ier <> 0 Then
+        If ier = 0 Then
             g_message = "分析の行列計算に問題があります。(set_correspond)"
             set_correspond = 1
             Exit Function

@@ -356,7 +356,7 @@ OutputError:
 		Dim coltoken As String
 		Dim gridarray(,) As String
 
-		linemax = txtData.GetLineFromCharIndex(Len(txtData.Text)) + 1
+		linemax = txtData.Lines.Length
 		ReDim textline(linemax - 1)
 		For i = 0 To linemax - 1
 			textline(i) = txtData.Lines(i)

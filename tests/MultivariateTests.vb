@@ -1,0 +1,306 @@
+Imports System.Reflection
+
+''' <summary>
+''' 分析 > 多変量解析他: each job opened from its menu item, fed data typed into the grid, run by its
+''' buttons, and one shown figure checked against a value worked out by hand.
+''' </summary>
+Public Class MultivariateTests
+    ''' <summary>A control of a form by its name (the designers declare most of them Friend).</summary>
+    Private Shared Function Ctl(f As Object, name As String) As Object
+        Dim flags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
+        Dim p = f.GetType().GetProperty(name, flags)
+        If p IsNot Nothing Then Return p.GetValue(f)
+        Return f.GetType().GetField(name, flags).GetValue(f)
+    End Function
+
+    Private Shared Sub Press(f As Object, ParamArray buttons As String())
+        For Each b In buttons
+            DirectCast(Ctl(f, b), Button).PerformClick()
+        Next
+    End Sub
+
+    ''' <summary>Opens a job from its menu item on a new sheet, chooses the columns and presses the buttons.</summary>
+    Private Shared Sub RunJob(cells As String(,), menu As Func(Of ToolStripItem), form As Func(Of Form), cols As Integer(), ParamArray buttons As String())
+        App.Run(Sub()
+                    App.TypeSheet(cells)
+                    menu().PerformClick()
+                    If cols IsNot Nothing Then
+                        App.ChooseVariables(cols)
+                        Press(form(), "cmdSet")
+                    End If
+                    Press(form(), buttons)
+                End Sub)
+    End Sub
+
+    ''' <summary>The result grid cell in the row whose header is rowName (headers excluded, column from 0).</summary>
+    Private Shared Function Cell(rowName As String, col As Integer) As String
+        Dim g = g_frmResultGrid.grdData
+        For r = 0 To g.RowCount - 1
+            If CStr(g.Rows(r).HeaderCell.Value) = rowName Then Return CStr(g.Item(col, r).Value)
+        Next
+        Throw New Exception("no result row " & rowName)
+    End Function
+
+    Private Shared Function Num(rowName As String, col As Integer) As Double
+        Return CDbl(Cell(rowName, col))
+    End Function
+
+    ' y = 3,4,8,9,13 on x1 = 1..5, x2 = 2,1,4,3,5: the normal equations give b1 = 11/6, b2 = 5/6,
+    ' a = 7.4 - 3*11/6 - 3*5/6 = -0.6.
+    Private Shared ReadOnly RegData As String(,) = {{"", "y", "x1", "x2"}, {"1", "3", "1", "2"}, {"2", "4", "2", "1"}, {"3", "8", "3", "4"}, {"4", "9", "4", "3"}, {"5", "13", "5", "5"}}
+
+    <Fact>
+    Public Sub MultipleRegressionGivesTheCoefficientsOfTheNormalEquations()
+        RunJob(RegData, Function() g_frmMDIAnalysis.MAMR_Reg, Function() g_frmStm_Reg, {1, 2, 3}, "cmdReg")
+        Assert.Equal("1.8333", App.ResultCell(0, 0))
+        Assert.Equal("0.8333", App.ResultCell(1, 0))
+        Assert.Equal("-0.6000", Cell("切片", 0))
+    End Sub
+
+    <Fact>
+    Public Sub RegressionWithOneVariableAsksForTwo()
+        RunJob(RegData, Function() g_frmMDIAnalysis.MAMR_Reg, Function() g_frmStm_Reg, {1}, "cmdReg")
+        Assert.Contains("変数を２つ以上選んで下さい。", App.Messages)
+    End Sub
+
+    <Fact>
+    Public Sub RidgeRegressionAtZeroPenaltyGivesTheLeastSquaresFit()
+        RunJob(RegData, Function() g_frmMDIAnalysis.MAMR_RidgeReg, Function() g_frmRidgeReg, {1, 2, 3}, "cmdReg")
+        Assert.Equal(1.8333, Num("x1", 0), 4)
+        Assert.Equal(-0.6, Num("切片", 0), 4)
+    End Sub
+
+    <Fact>
+    Public Sub TobitRegressionWithoutCensoredDataGivesLeastSquaresAndTheMlSigma()
+        ' y = 2,1,5,3,6,5 on x = 1..6, nothing at the floor 0: b = 14/17.5 = 0.8, a = 0.8667,
+        ' sigma = sqrt(RSS/n) = sqrt(8.1333/6) = 1.1643.
+        Dim cells = New String(,) {{"", "y", "x"}, {"1", "2", "1"}, {"2", "1", "2"}, {"3", "5", "3"}, {"4", "3", "4"}, {"5", "6", "5"}, {"6", "5", "6"}}
+        RunJob(cells, Function() g_frmMDIAnalysis.ToolStripMenuItem1, Function() g_frmTorbitReg, {1, 2}, "cmdTReg")
+        Assert.Equal(0.8, Num("x", 0), 4)
+        Assert.Equal(0.8667, Num("切片", 0), 4)
+        Assert.Equal(1.1643, Num("σ", 0), 3)
+    End Sub
+
+    <Fact>
+    Public Sub BinaryLogisticRegressionGivesTheLogOddsRatio()
+        ' x = 0: one 1 in four; x = 1: three in four. Slope ln 9 = 2.1972, intercept ln(1/3).
+        Dim cells = New String(,) {{"", "y", "x"}, {"1", "0", "0"}, {"2", "0", "0"}, {"3", "0", "0"}, {"4", "1", "0"}, {"5", "0", "1"}, {"6", "1", "1"}, {"7", "1", "1"}, {"8", "1", "1"}}
+        RunJob(cells, Function() g_frmMDIAnalysis.MAMD_Logistic, Function() g_frmLogistic, {1, 2}, "cmdReset", "cmdReg")
+        Assert.Equal(2.1972, Num("x", 0), 3)
+        Assert.Equal(-1.0986, Num("切片", 0), 3)
+        Assert.Equal(9.0, Num("x", 6), 3)
+    End Sub
+
+    <Fact>
+    Public Sub PrincipalComponentsOfTwoVariablesCorrelatedAt08()
+        Dim cells = New String(,) {{"", "x", "y"}, {"1", "1", "2"}, {"2", "2", "1"}, {"3", "3", "4"}, {"4", "4", "3"}, {"5", "5", "5"}}
+        App.Run(Sub()
+                    App.TypeSheet(cells)
+                    g_frmMDIAnalysis.MAMG_PComp.PerformClick()
+                    App.ChooseVariables(1, 2)
+                    g_frmStm_PComp.cmdSet.PerformClick()
+                    g_frmStm_PComp.optModel2.Checked = True
+                    g_frmStm_PComp.cmdPComp.PerformClick()
+                End Sub)
+        Assert.Equal(1.8, Num("固有値", 0), 3)
+        Assert.Equal(0.2, Num("固有値", 1), 3)
+        Assert.Equal(0.9, Num("寄与率", 0), 3)
+    End Sub
+
+    ' Five points a(0,0) b(0,1) c(5,5) d(5,6) e(10,0).
+    Private Shared ReadOnly Points As String(,) = {{"", "x", "y"}, {"a", "0", "0"}, {"b", "0", "1"}, {"c", "5", "5"}, {"d", "5", "6"}, {"e", "10", "0"}}
+
+    <Fact>
+    Public Sub ClusterAnalysisJoinsTheNearestPairFirst()
+        ' On standardized data a and b differ by 1/sd(y) = 1/sqrt(8.3) = 0.347.
+        RunJob(Points, Function() g_frmMDIAnalysis.MAMG_Cluster, Function() g_frmStm_Cluster, {1, 2}, "cmdCluster")
+        Assert.Equal("0.347", App.ResultCell(0, 2))
+    End Sub
+
+    <Fact>
+    Public Sub KMeansFindsTheThreeGroupsAndTheirMeans()
+        RunJob(Points, Function() g_frmMDIAnalysis.MAMG_KMeans, Function() g_frmKMeans, {1, 2}, "cmdKMeans")
+        Dim means = Enumerable.Range(0, 3).Select(Function(r) App.ResultCell(r, 1) & "," & App.ResultCell(r, 2)).OrderBy(Function(s) s).ToList()
+        Assert.Equal({"0.000,0.500", "10.000,0.000", "5.000,5.500"}, means)
+    End Sub
+
+    ' A 3-4-5 triangle as a distance (or similarity) matrix.
+    Private Shared ReadOnly Triangle As String(,) = {{"", "A", "B", "C"}, {"A", "0", "3", "4"}, {"B", "3", "0", "5"}, {"C", "4", "5", "0"}}
+
+    <Fact>
+    Public Sub MultidimensionalScalingRebuildsTheDistances()
+        RunJob(Triangle, Function() g_frmMDIAnalysis.MAMC_MDScaling, Function() g_frmMDScaling, {1, 2, 3}, "cmdMDS")
+        Dim d = Function(p As String, q As String) Math.Sqrt((Num(p, 0) - Num(q, 0)) ^ 2 + (Num(p, 1) - Num(q, 1)) ^ 2)
+        Assert.Equal(3.0, d("A", "B"), 2)
+        Assert.Equal(4.0, d("A", "C"), 2)
+        Assert.Equal(5.0, d("B", "C"), 2)
+    End Sub
+
+    <Fact>
+    Public Sub QuantificationIVGivesTheEigenvaluesOfTheSimilarityMatrix()
+        ' H = [[14,-6,-8],[-6,16,-10],[-8,-10,18]] (pairs counted both ways): trace 48, minors 564,
+        ' so the eigenvalues are 24 +- sqrt(12).
+        RunJob(Triangle, Function() g_frmMDIAnalysis.数量化類QToolStripMenuItem, Function() g_frmStm_Quant4, {1, 2, 3}, "cmdQuant4")
+        Assert.Equal(24 + Math.Sqrt(12), Num("固有値", 0), 2)
+        Assert.Equal(24 - Math.Sqrt(12), Num("固有値", 1), 2)
+    End Sub
+
+    <Fact>
+    Public Sub TukeyMultipleComparisonFromTheExperimentalDesignForm()
+        ' Means 2, 5, 8 with pooled variance 1 on 6 df: q(A,B) = 3/sqrt(1/3) = 5.196 (p<0.05),
+        ' q(A,C) = 10.39 (p<0.01).
+        App.Run(Sub()
+                    App.TypeSheet(New String(,) {{"", "A", "B", "C"}, {"1", "1", "4", "7"}, {"2", "2", "5", "8"}, {"3", "3", "6", "9"}})
+                    g_frmMDIAnalysis.MAMA_Anova.PerformClick()
+                    g_frmStm_Anova.optData2.Checked = True
+                    g_frmStm_Anova.cmdMultiCo.PerformClick()
+                    App.ChooseVariables(1, 2, 3)
+                    g_frmMultiCo.cmdSet.PerformClick()
+                    g_frmMultiCo.cmdTurkey.PerformClick()
+                End Sub)
+        Assert.Equal("p<0.05", Cell("  A", 1))
+        Assert.Equal("p<0.01", Cell("  A", 2))
+    End Sub
+    <Fact>
+    Public Sub MultinomialLogisticRegressionGivesTheLogOddsRatiosAgainstTheBase()
+        ' x = 0: a 2, b 1, c 1; x = 1: a 1, b 2, c 3. b/a: slope ln 4 = 1.3863, c/a: ln 6 = 1.7918,
+        ' intercepts ln(1/2) = -0.6931.
+        Dim cells = New String(,) {{"", "y", "x"}, {"1", "a", "0"}, {"2", "a", "0"}, {"3", "b", "0"}, {"4", "c", "0"}, {"5", "a", "1"}, {"6", "b", "1"}, {"7", "b", "1"}, {"8", "c", "1"}, {"9", "c", "1"}, {"10", "c", "1"}}
+        RunJob(cells, Function() g_frmMDIAnalysis.MAMD_Logistic2, Function() g_frmLogistic2, {1, 2}, "cmdReset", "cmdReg")
+        Assert.Equal(1.3863, CDbl(App.ResultCell(1, 0)), 3)
+        Assert.Equal(-0.6931, CDbl(App.ResultCell(2, 0)), 3)
+        Assert.Equal(1.7918, CDbl(App.ResultCell(4, 0)), 3)
+    End Sub
+
+    ' Groups 1 {(1,2),(2,1),(3,3)} and 2 {(4,6),(5,5),(6,7)}.
+    Private Shared ReadOnly TwoGroups As String(,) = {{"", "g", "x1", "x2"}, {"1", "1", "1", "2"}, {"2", "1", "2", "1"}, {"3", "1", "3", "3"}, {"4", "2", "4", "6"}, {"5", "2", "5", "5"}, {"6", "2", "6", "7"}}
+
+    <Fact>
+    Public Sub DiscriminantAnalysisGivesTheMahalanobisDistance()
+        ' Mean difference (3,4), pooled covariance [[1,.5],[.5,1]]: D^2 = (9 - 12 + 16)/0.75 = 17.333.
+        RunJob(TwoGroups, Function() g_frmMDIAnalysis.MAMD_Disc, Function() g_frmStm_Disc, {1, 2, 3}, "cmdDisc1")
+        Assert.Equal("17.333", Cell("マハラノビスの距離", 0))
+        Assert.Equal("1.000", Cell("正解率", 0))
+    End Sub
+
+    <Fact>
+    Public Sub OneWayManovaGivesWilksLambda()
+        ' Within SSCP [[4,2],[2,4]] (det 12), total [[17.5,20],[20,28]] (det 90): 12/90 = 0.1333.
+        RunJob(TwoGroups, Function() g_frmMDIAnalysis.MAMA_MAnova, Function() g_frmStm_MAnova, {1, 2, 3}, "cmdMAnova1")
+        Assert.Equal("0.1333", App.ResultCell(1, 3))
+    End Sub
+
+    <Fact>
+    Public Sub CanonicalCorrelationOfOneWithOneIsTheirCorrelation()
+        Dim cells = New String(,) {{"", "x", "y"}, {"1", "1", "2"}, {"2", "2", "1"}, {"3", "3", "4"}, {"4", "4", "3"}, {"5", "5", "5"}}
+        App.Run(Sub()
+                    App.TypeSheet(cells)
+                    g_frmMDIAnalysis.MAMC_Can.PerformClick()
+                    App.ChooseVariables(1, 2)
+                    Press(g_frmStm_Can, "cmdSet")
+                    DirectCast(Ctl(g_frmStm_Can, "txtNo"), TextBox).Text = "1"
+                    Press(g_frmStm_Can, "cmdCanCorr")
+                End Sub)
+        Assert.Equal("0.800", Cell("正準相関係数", 0))
+    End Sub
+
+    <Fact>
+    Public Sub OneWayAnovaOfTheExperimentalDesignForm()
+        ' Means 2, 5, 8: between SS 54 on 2 df, within SS 6 on 6 df, F = 27.
+        App.Run(Sub()
+                    App.TypeSheet(New String(,) {{"", "A", "B", "C"}, {"1", "1", "4", "7"}, {"2", "2", "5", "8"}, {"3", "3", "6", "9"}})
+                    g_frmMDIAnalysis.MAMA_Anova.PerformClick()
+                    g_frmStm_Anova.optData2.Checked = True
+                    App.ChooseVariables(1, 2, 3)
+                    g_frmStm_Anova.cmdSet.PerformClick()
+                    Press(g_frmStm_Anova, "cmdVar1")
+                End Sub)
+        Assert.Contains("Ｆ統計値　　27.0000", App.ResultText())
+        Assert.Equal("54.000", Cell("水準間", 0))
+    End Sub
+
+    <Fact>
+    Public Sub CorrespondenceAnalysisSplitsTheTotalInertia()
+        ' chi^2 of the table is 16.17 on n = 44, so the eigenvalues add up to 0.367.
+        Dim cells = New String(,) {{"", "p", "q", "r"}, {"A", "10", "2", "3"}, {"B", "3", "8", "4"}, {"C", "2", "3", "9"}}
+        RunJob(cells, Function() g_frmMDIAnalysis.MAMG_Correspond, Function() g_frmStm_Correspond, {1, 2, 3}, "cmdCorresp")
+        Assert.Equal(0.367, Num("固有値", 1) + Num("固有値", 2), 2)
+    End Sub
+
+    <Fact>
+    Public Sub QuantificationIGivesTheDummyRegressionWeights()
+        ' Cells (a,p) 3, (a,q) 4 and 5, (b,p) 6 and 7, (b,q) 8: y = 3 + 3.5 [b] + 1.5 [q] fits with
+        ' residuals that sum to zero in every category.
+        Dim cells = New String(,) {{"", "y", "s", "t"}, {"1", "3", "a", "p"}, {"2", "4", "a", "q"}, {"3", "6", "b", "p"}, {"4", "8", "b", "q"}, {"5", "5", "a", "q"}, {"6", "7", "b", "p"}}
+        RunJob(cells, Function() g_frmMDIAnalysis.MAMR_Quant1, Function() g_frmStm_Quant1, {1, 2, 3}, "cmdQuant1")
+        Assert.Equal("3.5000", Cell("s:b", 1))
+        Assert.Equal("1.5000", Cell("t:q", 1))
+        Assert.Equal("3.0000", Cell("定数項", 1))
+    End Sub
+
+    <Fact>
+    Public Sub QuantificationIIClassifiesTheGroups()
+        ' Only the row (a,q) of group 1 shares its pattern with group 2, so 6 of 7 are right.
+        Dim cells = New String(,) {{"", "g", "s", "t"}, {"1", "1", "a", "p"}, {"2", "1", "a", "q"}, {"3", "1", "a", "p"}, {"4", "2", "b", "q"}, {"5", "2", "b", "q"}, {"6", "2", "a", "q"}, {"7", "1", "b", "p"}}
+        RunJob(cells, Function() g_frmMDIAnalysis.MAMD_Quant2, Function() g_frmStm_Quant2_New, {1, 2, 3}, "cmdQuant2")
+        Assert.Equal("0.857", Cell("正解率", 0))
+    End Sub
+
+    <Fact>
+    Public Sub QuantificationIIIGivesCorrelationsThatAreTheRootsOfTheEigenvalues()
+        Dim cells = New String(,) {{"", "i1", "i2", "i3", "i4"}, {"a", "1", "1", "0", "0"}, {"b", "1", "1", "1", "0"}, {"c", "0", "1", "1", "1"}, {"d", "0", "0", "1", "1"}, {"e", "1", "0", "0", "1"}}
+        RunJob(cells, Function() g_frmMDIAnalysis.MAMG_Quant3, Function() g_frmStm_Quant3_New, {1, 2, 3, 4}, "cmdIValue")
+        Assert.Equal(Math.Sqrt(Num("固有値", 0)), Num("相関係数", 0), 2)
+        Assert.Equal(1.0, Num("累積寄与率", 2), 3)
+    End Sub
+
+    <Fact>
+    Public Sub RaschModelPutsTheMiddleItemAtZeroAndTheOthersSymmetric()
+        ' Items answered right by 6, 4 and 2 of 8 people, in mirror patterns.
+        Dim cells = New String(,) {{"", "i1", "i2", "i3"}, {"1", "1", "1", "1"}, {"2", "1", "1", "0"}, {"3", "1", "0", "0"}, {"4", "0", "0", "0"}, {"5", "1", "0", "1"}, {"6", "1", "1", "0"}, {"7", "0", "1", "0"}, {"8", "1", "0", "0"}}
+        RunJob(cells, Function() g_frmMDIAnalysis.MAMK_IRT, Function() g_frmIRT, {1, 2, 3}, "cmdIRT")
+        Assert.Equal(0.0, Num("i2", 0), 3)
+        Assert.Equal(-Num("i1", 0), Num("i3", 0), 3)
+        Assert.True(Num("i1", 0) < 0)
+    End Sub
+    <Fact>
+    Public Sub LocalRegressionOfAnExactPlaneGivesThePlane()
+        ' y = 1 + 2 x1 + x2 exactly, so any weighting gives b = (2, 1) and intercept 1.
+        Dim cells = New String(,) {{"", "y", "x1", "x2"}, {"1", "5", "1", "2"}, {"2", "6", "2", "1"}, {"3", "11", "3", "4"}, {"4", "12", "4", "3"}, {"5", "16", "5", "5"}, {"6", "14", "6", "1"}}
+        RunJob(cells, Function() g_frmMDIAnalysis.MAMR_LReg, Function() g_frmLocalReg, {1, 2, 3}, "cmdLocalReg")
+        Assert.Equal("2.0000", Cell("x1", 0))
+        Assert.Equal("1.0000", Cell("x2", 0))
+    End Sub
+
+    <Fact>
+    Public Sub NonlinearLeastSquaresFitsAnExponential()
+        ' y = 2 exp(0.5 x) at x = 0..4.
+        Dim cells = New String(,) {{"", "y", "x"}, {"1", "2", "0"}, {"2", "3.2974", "1"}, {"3", "5.4366", "2"}, {"4", "8.9634", "3"}, {"5", "14.7781", "4"}}
+        App.Run(Sub()
+                    App.TypeSheet(cells)
+                    g_frmMDIAnalysis.MAMR_NLReg.PerformClick()
+                    App.ChooseVariables(1, 2)
+                    Press(g_frmMSquare_New, "cmdSet")
+                    DirectCast(Ctl(g_frmMSquare_New, "txtData"), TextBox).Text = "a*exp(b*'002x')"
+                    Press(g_frmMSquare_New, "cmdNLinear")
+                End Sub)
+        Assert.Equal(2.0, Num("A", 0), 3)
+        Assert.Equal(0.5, Num("B", 0), 3)
+    End Sub
+
+    <Fact>
+    Public Sub SurvivalWeibullMaximumLikelihood()
+        ' Times 2,3,4,5,8,10, none censored: the likelihood equations give shape 2.043, scale 6.056.
+        Dim cells = New String(,) {{"", "t"}, {"1", "2"}, {"2", "3"}, {"3", "4"}, {"4", "5"}, {"5", "8"}, {"6", "10"}}
+        RunJob(cells, Function() g_frmMDIAnalysis.MAM_Survival, Function() g_frmSurvival, {1}, "cmdLikelihood")
+        Assert.Equal("2.043", Cell("a", 0))
+        Assert.Equal("6.056", Cell("b=exp(-β/a)", 0))
+    End Sub
+    <Fact>
+    Public Sub InstrumentalVariableRegressionWithOneInstrument()
+        ' @x endogenous, $z its instrument: b = cov(z,y)/cov(z,x) = 22.667/11 = 2.0606 (sums of cross products).
+        Dim cells = New String(,) {{"", "y", "@x", "$z"}, {"1", "3", "1", "1"}, {"2", "4", "2", "1"}, {"3", "8", "3", "2"}, {"4", "9", "4", "3"}, {"5", "13", "5", "3"}, {"6", "12", "6", "4"}}
+        RunJob(cells, Function() g_frmMDIAnalysis.MAME_IVReg, Function() g_frmIVReg, {1, 2, 3}, "cmdIVReg")
+        Assert.Equal(2.0606, Num("@x", 0), 3)
+    End Sub
+End Class
