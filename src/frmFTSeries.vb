@@ -554,7 +554,7 @@ LbErr:
         'トレンドの分離
         If chkTrend.Checked = False Then
             g_message = "傾向変動は設定していません。"
-            Exit Sub
+            GoTo LbErr
         Else
             rtn = set_trend()
             If rtn = 1 Then GoTo LbErr

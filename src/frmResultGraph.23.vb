@@ -62,7 +62,7 @@ Partial Friend Class frmResultGraph
             ymin = Math.Abs(-9.99999999E+99)
             For i = 0 To yigcol - 2 Step 2
                 For j = 0 To xigrow - 1
-                    If g_resgraphdata(j + 1, i + 1) <> "" Then
+                    If CStr(g_resgraphdata(j + 1, i + 1)) <> "" Then
                         If ymax < g_resgraphdata(j + 1, i + 1) Then ymax = g_resgraphdata(j + 1, i + 1)
                         If ymin > g_resgraphdata(j + 1, i + 1) Then ymin = g_resgraphdata(j + 1, i + 1)
                     End If
@@ -93,7 +93,7 @@ Partial Friend Class frmResultGraph
             ' way.
             For i = 1 To yigcol - 1 Step 2
                 For j = 0 To xigrow - 1
-                    If g_resgraphdata(j + 1, i + 1) <> "" Then
+                    If CStr(g_resgraphdata(j + 1, i + 1)) <> "" Then
                         If xmax < g_resgraphdata(j + 1, i + 1) Then xmax = g_resgraphdata(j + 1, i + 1)
                         If xmin > g_resgraphdata(j + 1, i + 1) Then xmin = g_resgraphdata(j + 1, i + 1)
                     End If
@@ -168,7 +168,7 @@ Partial Friend Class frmResultGraph
 
                     ' A segment needs both of its endpoints. A blank cell breaks the curve instead
                     ' of joining across the gap.
-                    If xnow <> "" And xnext <> "" And ynow <> "" And ynext <> "" Then
+                    If CStr(xnow) <> "" And CStr(xnext) <> "" And CStr(ynow) <> "" And CStr(ynext) <> "" Then
                         ' Each filled triangle joins the origin to two consecutive points, so
                         ' together they shade the area swept from the origin. The fill is drawn
                         ' before the axes and curves, which then paint over it.
@@ -324,7 +324,7 @@ nextj:
                     ynext = g_resgraphdata(j + 1, i + 2)
 
 
-                    If xnow <> "" And xnext <> "" And ynow <> "" And ynext <> "" Then
+                    If CStr(xnow) <> "" And CStr(xnext) <> "" And CStr(ynow) <> "" And CStr(ynext) <> "" Then
 
 
                         xpos = 100 + (xnow - ifirst) / (ilast - ifirst) * 800
