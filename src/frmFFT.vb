@@ -773,8 +773,8 @@ L1:
                 k = k + (i2 - Int(i2 / d) * d) * d ^ (deg - j)
                 i2 = Int(i2 / d)
             Next j
-            fdata(i) = data(i)
-            fidata(i) = ddata(i)
+            fdata(i) = data(k)
+            fidata(i) = ddata(k)
         Next i
         Return 0
 L0:

@@ -362,19 +362,19 @@ ErrorHandler:
                         If ichange = 0 Then GoTo ErrorHandler
                         mcolor = set_color(0, ichange)
                         mybrush.Color = mcolor
-                        gimage.FillRectangle(mybrush, edsize + i, gsize - edsize - j, 0.5!, 0.5!)
+                        gimage.FillRectangle(mybrush, edsize + i, gsize - edsize - j, 1, 1)
                     ElseIf (selmode >= 4) And (selmode <= 7) Then
                         ichange = julia(selmode - 4, xx, yy)
                         If ichange = 0 Then GoTo ErrorHandler
                         mcolor = set_color(0, ichange)
                         mybrush.Color = mcolor
-                        gimage.FillRectangle(mybrush, edsize + i, gsize - edsize - j, 0.5!, 0.5!)
+                        gimage.FillRectangle(mybrush, edsize + i, gsize - edsize - j, 1, 1)
                     ElseIf selmode = 8 Then
                         ichange = bship(0, xx, yy)
                         If ichange = 0 Then GoTo ErrorHandler
                         mcolor = set_color(0, ichange)
                         mybrush.Color = mcolor
-                        gimage.FillRectangle(mybrush, edsize + i, gsize - edsize - j, 0.5!, 0.5!)
+                        gimage.FillRectangle(mybrush, edsize + i, gsize - edsize - j, 1, 1)
                     End If
                 Next j
                 ' The progress bar is updated every 10 columns, as a percentage of dsize.
@@ -400,7 +400,7 @@ ErrorHandler:
                     If ichange = 0 Then GoTo ErrorHandler
                     mcolor = set_color(0, ichange)
                     mybrush.Color = mcolor
-                    gimage.FillRectangle(mybrush, edsize + i, gsize - edsize - j, 0.5!, 0.5!)
+                    gimage.FillRectangle(mybrush, edsize + i, gsize - edsize - j, 1, 1)
                 Next j
                 If i Mod 10 = 0 Then
                     pgbRun.Value = i / dsize * 100
@@ -416,7 +416,7 @@ ErrorHandler:
                     If ichange = 0 Then GoTo ErrorHandler
                     mcolor = set_color(0, ichange)
                     mybrush.Color = mcolor
-                    gimage.FillRectangle(mybrush, edsize + i, gsize - edsize - j, 0.5!, 0.5!)
+                    gimage.FillRectangle(mybrush, edsize + i, gsize - edsize - j, 1, 1)
                 Next j
                 If i Mod 10 = 0 Then
                     pgbRun.Value = i / dsize * 100
@@ -911,7 +911,7 @@ ErrorHandler:
         ' Points outside the plot area are not drawn but are still recursed on, since their
         ' preimages may fall inside.
         If xx >= 0 And xx < dsize And yy >= 0 And yy < dsize Then
-            gimage.FillRectangle(mybrush, edsize + xx, gsize - edsize - yy, 0.5!, 0.5!)
+            gimage.FillRectangle(mybrush, edsize + xx, gsize - edsize - yy, 1, 1)
         End If
         julia2(n + 1, mode, zs.x, zs.y)
         If mode = 0 Then
@@ -931,7 +931,7 @@ ErrorHandler:
         xx = (zs.x - xmin) / (xmax - xmin) * dsize
         yy = (zs.y - ymin) / (ymax - ymin) * dsize
         If xx >= 0 And xx < dsize And yy >= 0 And yy < dsize Then
-            gimage.FillRectangle(mybrush, edsize + xx, gsize - edsize - yy, 0.5!, 0.5!)
+            gimage.FillRectangle(mybrush, edsize + xx, gsize - edsize - yy, 1, 1)
         End If
         julia2(n + 1, mode, zs.x, zs.y)
 

@@ -548,10 +548,10 @@ L0:
                 ben = valexpB(exprstr)
                 If ben = 1 Then
                     mybrush.Color = currentcolor
-                    gimage.FillRectangle(mybrush, CSng(i), CSng((gsize - j)), 0.5!, 0.5!)
+                    gimage.FillRectangle(mybrush, CSng(i), CSng((gsize - j)), 1.0!, 1.0!)
                 ElseIf ben = -1 Then
                     mybrush.Color = System.Drawing.Color.Gray
-                    gimage.FillRectangle(mybrush, CSng(i), CSng((gsize - j)), 0.5!, 0.5!)
+                    gimage.FillRectangle(mybrush, CSng(i), CSng((gsize - j)), 1.0!, 1.0!)
                 End If
             Next
         Next

@@ -123,9 +123,7 @@ Public Class frmMagnet
         ' 
         Dim i1, rows As Integer
         Dim ldata() As String
-        ' The line count comes from the index of the last character. WordWrap is off, so it equals
-        ' the number of text lines.
-        rows = txtProg.GetLineFromCharIndex(Len(txtProg.Text)) + 1
+        rows = txtProg.Lines.Length
         ReDim ldata(rows - 1)
         For i1 = 0 To rows - 1
             ldata(i1) = txtProg.Lines(i1)

@@ -299,9 +299,7 @@ Public Class frmMotionEq
         If retval = MsgBoxResult.Cancel Then
             Exit Sub
         End If
-        ' WordWrap is off, so each text line has its own line index and the count is the last
-        ' index + 1.
-        gno = txtEquation.GetLineFromCharIndex(Len(txtEquation.Text)) + 1
+        gno = txtEquation.Lines.Length
         ReDim sline(gno - 1)
         For i As Integer = 0 To gno - 1
             sline(i) = txtEquation.Lines(i)

@@ -41,10 +41,7 @@ Partial Public Class frmPSimulation
         ' 2 is the Cancel result of an OkCancel box.
         If ans = 2 Then Exit Sub
         Dim linenumber As Integer
-        ' Counts the lines from the index of the last character. For example, "a" CRLF "b" has
-        ' length 4 and ends on line index 1, which gives 2 rows. Empty text still gives 1 row,
-        ' which is written as one empty cell.
-        linenumber = Me.txtProg.GetLineFromCharIndex(Len(txtProg.Text)) + 1
+        linenumber = Me.txtProg.Lines.Length
         Dim s(linenumber - 1) As String
         For i = 0 To linenumber - 1
             s(i) = txtProg.Lines(i)   '次の行の取得            

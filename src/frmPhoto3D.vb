@@ -531,12 +531,13 @@ ErrorHandler:
     Private Sub cmdPaste1_Click(sender As Object, e As EventArgs) Handles cmdPaste1.Click
         On Error GoTo ErrorHandler
 
+        ' If the clipboard holds no image, GetImage returns Nothing and making the copy throws
+        ' into the handler before the pictures shown are disposed.
+        Dim pasted As New Bitmap(Clipboard.GetImage)
         sbmp1.Dispose()
         pctFile1.Image.Dispose()
 
-        ' If the clipboard holds no image, GetImage returns Nothing and making the copy throws
-        ' into the handler.
-        sbmp1 = Clipboard.GetImage
+        sbmp1 = pasted
         pctFile1.Image = New Bitmap(sbmp1)
 
         Exit Sub
@@ -547,10 +548,11 @@ ErrorHandler:
     Private Sub cmdPaste2_Click(sender As Object, e As EventArgs) Handles cmdPaste2.Click
         On Error GoTo ErrorHandler
 
+        Dim pasted As New Bitmap(Clipboard.GetImage)
         sbmp2.Dispose()
         pctFile2.Image.Dispose()
 
-        sbmp2 = Clipboard.GetImage
+        sbmp2 = pasted
         pctFile2.Image = New Bitmap(sbmp2)
 
         Exit Sub

@@ -717,9 +717,8 @@ L0:
         g_message = "グリッドへの書き出しに問題があります。"
         i = MsgBox("グリッドへ上書きします。よろしいですか。", MsgBoxStyle.OkCancel)
         If i = 2 Then Exit Sub
-        ' The line count is the line of the last character + 1, so a final empty line is also
-        ' written.
-        row = txtInitval.GetLineFromCharIndex(Len(txtInitval.Text)) + 1
+        ' A final empty line is also written.
+        row = txtInitval.Lines.Length
         ReDim st(row - 1)
         For i = 0 To row - 1
             st(i) = txtInitval.Lines(i)

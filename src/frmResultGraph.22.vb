@@ -24,13 +24,13 @@ Partial Friend Class frmResultGraph
 		Dim dummy As Integer
 		Dim d31 As Object
 		'最小值，最大值の取得
-        Dim xstart As Double = g_double(0)
+        Dim xstart As Double = graph_double(0)
         ' g_double layout: 0/2/4 are x start, x last and x tick step. 1/3/5 are the same for y. 6
         ' is the first x tick. -9.99999999E+99 in 1 or 6 means "not set".
-        Dim xlast As Double = g_double(2)
+        Dim xlast As Double = graph_double(2)
         Dim xfirst As Double
-        Dim xdiv As Double = g_double(4)
-        xfirst = g_double(6)
+        Dim xdiv As Double = graph_double(4)
+        xfirst = graph_double(6)
 
         ' Number of line segments, one fewer than the number of rows. Samples are spaced evenly by
         ' row index, so the x values in column 0 do not affect horizontal position.
@@ -44,7 +44,7 @@ Partial Friend Class frmResultGraph
 			For i = 0 To g_resgraphrow - 1
                 ' Row 0 holds series names and column 0 holds x values, so the data lives at
                 ' indices 1..n. Empty cells count toward neither bound.
-                If g_resgraphdata(i + 1, j + 1) <> "" Then
+                If CStr(g_resgraphdata(i + 1, j + 1)) <> "" Then
                     If ymax < g_resgraphdata(i + 1, j + 1) Then
                         ymax = g_resgraphdata(i + 1, j + 1)
                     End If
@@ -55,20 +55,20 @@ Partial Friend Class frmResultGraph
             Next i
 		Next j
 		If Stat.gs_axismode = 0 Then
-			If g_double(1) = -9.99999999E+99 Then
+			If graph_double(1) = -9.99999999E+99 Then
 				' A return of 1 from set_yaxis is treated like a runtime error.
 				dummy = set_yaxis(ymin, ymax)
 				If dummy = 1 Then
                     GoTo line_err
                 End If
                 ' The range is auto-scaled, but a tick step the user supplied is still honoured.
-                If g_double(5) <> -9.99999999E+99 Then
-                    ydiv = g_double(5)
+                If graph_double(5) <> -9.99999999E+99 Then
+                    ydiv = graph_double(5)
                 End If
             Else
-                yfirst = g_double(1)
-                ylast = g_double(3)
-                ydiv = g_double(5)
+                yfirst = graph_double(1)
+                ylast = graph_double(3)
+                ydiv = graph_double(5)
                 ' A zero ydiv makes this division infinite or NaN, CInt then overflows, and the
                 ' error path returns 1.
                 ynd = CInt((ymax - ymin) / ydiv)
@@ -128,7 +128,7 @@ Partial Friend Class frmResultGraph
                         ' A segment is shaded only when both of its endpoint x values fall inside
                         ' the range, with a 1e-6 tolerance, and both y cells are filled.
                         If g_resgraphdata(i, 0) >= integmin1 - 0.000001 And g_resgraphdata(i + 1, 0) <= integmax1 + 0.000001 _
-                            And g_resgraphdata(i, 1) <> "" And g_resgraphdata(i + 1, 1) <> "" Then
+                            And CStr(g_resgraphdata(i, 1)) <> "" And CStr(g_resgraphdata(i + 1, 1)) <> "" Then
                             message = g_resgraphdata(i, 1)
                             d31 = g_resgraphdata(i + 1, 1)
                             ydmin = 900 - (message - yfirst) / (ylast - yfirst) * 800
@@ -179,7 +179,7 @@ Partial Friend Class frmResultGraph
                         End If
 
                         If g_resgraphdata(i, 0) >= integmin2 - 0.000001 And g_resgraphdata(i + 1, 0) <= integmax2 + 0.000001 _
-                           And g_resgraphdata(i, 1) <> "" And g_resgraphdata(i + 1, 1) <> "" Then
+                           And CStr(g_resgraphdata(i, 1)) <> "" And CStr(g_resgraphdata(i + 1, 1)) <> "" Then
                             message = g_resgraphdata(i, 1)
                             d31 = g_resgraphdata(i + 1, 1)
 
@@ -235,8 +235,8 @@ Partial Friend Class frmResultGraph
                         xdmax = 100 + i * gydash
                         ' Unlike the single-series case, these bounds have no 1e-6 tolerance.
                         If g_resgraphdata(i, 0) >= integmin1 And g_resgraphdata(i + 1, 0) <= integmax1 _
-                            And g_resgraphdata(i, 1) <> "" And g_resgraphdata(i + 1, 1) <> "" _
-                            And g_resgraphdata(i, 2) <> "" And g_resgraphdata(i + 1, 2) <> "" Then
+                            And CStr(g_resgraphdata(i, 1)) <> "" And CStr(g_resgraphdata(i + 1, 1)) <> "" _
+                            And CStr(g_resgraphdata(i, 2)) <> "" And CStr(g_resgraphdata(i + 1, 2)) <> "" Then
                             message = g_resgraphdata(i, 1)
                             d31 = g_resgraphdata(i + 1, 1)
                             Dim message5 As Double = g_resgraphdata(i, 2)
@@ -285,8 +285,8 @@ Partial Friend Class frmResultGraph
                         End If
 
                         If g_resgraphdata(i, 0) >= integmin2 And g_resgraphdata(i + 1, 0) <= integmax2 _
-                           And g_resgraphdata(i, 1) <> "" And g_resgraphdata(i + 1, 1) <> "" _
-                           And g_resgraphdata(i, 2) <> "" And g_resgraphdata(i + 1, 2) <> "" Then
+                           And CStr(g_resgraphdata(i, 1)) <> "" And CStr(g_resgraphdata(i + 1, 1)) <> "" _
+                           And CStr(g_resgraphdata(i, 2)) <> "" And CStr(g_resgraphdata(i + 1, 2)) <> "" Then
                             message = g_resgraphdata(i, 1)
                             d31 = g_resgraphdata(i + 1, 1)
                             Dim message5 As Double = g_resgraphdata(i, 2)
@@ -453,7 +453,7 @@ Partial Friend Class frmResultGraph
                     d31 = g_resgraphdata(i + 1, j + 1)
                     ' A segment is drawn only when both endpoints are filled, so empty cells leave
                     ' gaps in the curve.
-                    If message <> "" And d31 <> "" Then
+                    If CStr(message) <> "" And CStr(d31) <> "" Then
                         ydmin = 900 - (message - yfirst) / (ylast - yfirst) * 800
                         ydmax = 900 - (d31 - yfirst) / (ylast - yfirst) * 800
 

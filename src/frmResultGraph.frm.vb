@@ -183,6 +183,12 @@ Partial Friend Class frmResultGraph
 				Exit Sub
 			End If
 
+		ElseIf (g_graphtype = 11) Then
+			' The function graph keeps its own axis settings, as the shared slots are reset by other forms.
+			For scno1 = 0 To 6
+				graph_double(scno1) = g_double(scno1)
+			Next scno1
+
 		ElseIf (g_graphtype = 2) Then
 			graph_xvertical = 0
 			dendroymin = 0

@@ -423,9 +423,7 @@ ErrorHandler:
             Exit Sub
         End If
 
-        ' GetLineFromCharIndex is zero-based, hence the +1. WordWrap is off, so displayed lines
-        ' match the Lines array.
-        l = txtEquation.GetLineFromCharIndex(Len(txtEquation.Text)) + 1
+        l = txtEquation.Lines.Length
 
         ReDim lines(l - 1)
         For i = 0 To l - 1

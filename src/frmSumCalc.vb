@@ -615,7 +615,7 @@ e_init_data:
         Else
             ' The line count includes a trailing empty line; blank lines are then dropped and the
             ' rest packed to the front of expr, so function numbers follow non-blank lines only.
-            mline = txtFunc.GetLineFromCharIndex(Len(txtFunc.Text)) + 1     ' 行数の設定
+            mline = txtFunc.Lines.Length    ' 行数の設定
             ReDim expr(mline - 1)                                           ' 関数式の行数設定 
             '関数の設定
             j = 0

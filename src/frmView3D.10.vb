@@ -229,7 +229,8 @@ Partial Public Class frmView3D
 					' = 10 to 50. The sign of x2 is flipped.
 					mp(i).gp(j).x1 = (mp(i).gp(j).x1 - xmed(0)) * gscale / (xmax(0) - xmin(0))
 					mp(i).gp(j).x2 = -(mp(i).gp(j).x2 - xmed(1)) * gscale / (xmax(1) - xmin(1))
-					mp(i).gp(j).x3 = (mp(i).gp(j).x3 - xmed(2)) * gscale / (xmax(2) - xmin(2))
+					' A flat model (zero z span) sits on the centre plane, as the fallback range above puts it.
+					If xmax(2) = xmin(2) Then mp(i).gp(j).x3 = 0 Else mp(i).gp(j).x3 = (mp(i).gp(j).x3 - xmed(2)) * gscale / (xmax(2) - xmin(2))
 
 					' This is true only when mp(i).no is -1 or -2, and only then is the radius
 					' rescaled.

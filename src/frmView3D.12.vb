@@ -256,14 +256,14 @@ Partial Public Class frmView3D
         ' Trims mp to the n entries actually built.
         ReDim Preserve mp(dispno - 1)
 
-        ' Both later steps must return 1; any other result makes this return 0.
+        ' Either later step returning 1 makes this return 1.
         flag = change_3Ddata()
-        If flag <> 1 Then Return 0
+        If flag <> 0 Then Return 1
 
         flag = rep_model()
-        If flag <> 1 Then Return 0
+        If flag <> 0 Then Return 1
 
-        Return 1
+        Return 0
 ' Runtime errors, including an index past mp, land here and leave their text in g_message.
 ErrorHandler:
         disp_hebiline = 1

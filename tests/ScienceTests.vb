@@ -1,0 +1,307 @@
+''' <summary>
+''' 分析 > 科学・工学他: the simulations, chaos and fractal viewers, the fun tools, interpolation and
+''' the frequency analyses, each opened from its menu item on the main window. The expected figures
+''' were worked by hand.
+''' </summary>
+Public Class ScienceTests
+    ''' <summary>Presses the mouse on a control at (x, y) and lets it go at (x2, y2), as the user does.</summary>
+    Private Shared Sub Drag(c As Control, x As Integer, y As Integer, x2 As Integer, y2 As Integer)
+        Dim raise = Sub(name As String, px As Integer, py As Integer)
+                        c.GetType().GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {New MouseEventArgs(MouseButtons.Left, 1, px, py, 0)})
+                    End Sub
+        raise("OnMouseDown", x, y)
+        raise("OnMouseUp", x2, y2)
+    End Sub
+
+    Private Shared Function Cell3D(r As Integer, c As Integer) As Double
+        Return CDbl(g_3Dgraphdata(r, c))
+    End Function
+
+    <Fact>
+    Public Sub InterpolationFillsTheTimeStepsLinearlyAndWithTheNaturalCubicSpline()
+        App.Run(Sub()
+                    App.TypeSheet(New String(,) {{"", "t", "y"}, {"1", "0", "0"}, {"2", "1", "1"}, {"3", "2", "4"}, {"4", "3", "9"}})
+                    g_frmMDIAnalysis.MA_Interpolation.PerformClick()
+                    App.ChooseVariables(1, 2)
+                    g_frmInterpolation.cmdSet.PerformClick()
+                    g_frmInterpolation.txtDev.Text = "0.5"
+                    g_frmInterpolation.cmdRun.PerformClick()
+                    ' t = 1.5 lies halfway between (1, 1) and (2, 4): 2.5.
+                    Assert.Equal({"1.5", "2.5000"}, {App.ResultCell(3, 0), App.ResultCell(3, 1)})
+                    g_frmInterpolation.cmbMethod.Text = "3次スプライン"
+                    g_frmInterpolation.cmdRun.PerformClick()
+                    ' Natural spline: 4M1 + M2 = 12 = M1 + 4M2 gives M1 = M2 = 2.4, so S(0.5) = 0.05 + 0.3 = 0.35
+                    ' and S(1.5) = 0.1 + 0.3 + 1.8 = 2.2.
+                    Assert.Equal({"0.3500", "2.2000"}, {App.ResultCell(1, 1), App.ResultCell(3, 1)})
+                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub FrequencyAnalysisGivesThePhaseOfEachFrequency()
+        App.Run(Sub()
+                    App.TypeSheet(New String(,) {{"", "t", "y"}, {"1", "0", "2"}, {"2", "1", "1"}, {"3", "2", "0"}, {"4", "3", "0"}, {"5", "4", "0"}, {"6", "5", "0"}, {"7", "6", "0"}, {"8", "7", "0"}})
+                    g_frmMDIAnalysis.MA_FFT.PerformClick()
+                    App.ChooseVariables(1, 2)
+                    g_frmFFT.cmdSet.PerformClick()
+                    g_frmFFT.chkPower.Checked = False
+                    g_frmFFT.chkPhase1.Checked = True
+                    g_frmFFT.cmdPSpectrum.PerformClick()
+                    ' X(k) = 2 + exp(-2πik/8): phases atan(-0.7071/2.7071) = -14.639, atan(-1/2) = -26.565 and
+                    ' atan(-0.7071/1.2929) = -28.675 degrees for k = 1, 2, 3.
+                    Assert.Equal({"0.000", "-14.639", "-26.565", "-28.675"}, {App.ResultCell(0, 1), App.ResultCell(1, 1), App.ResultCell(2, 1), App.ResultCell(3, 1)})
+                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TimeSeriesEstimationFitsTheLinearTrend()
+        App.Run(Sub()
+                    App.TypeSheet(New String(,) {{"", "y", "t"}, {"1", "5", "1"}, {"2", "7", "2"}, {"3", "9", "3"}, {"4", "11", "4"}, {"5", "13", "5"}, {"6", "15", "6"}})
+                    g_frmMDIAnalysis.MA_FTSeries.PerformClick()
+                    App.ChooseVariables(1, 2)
+                    g_frmFTSeries.cmdSet.PerformClick()
+                    g_frmFTSeries.chkTrend.Checked = True
+                    g_frmFTSeries.cmbTrend.Text = "1次関数"
+                    g_frmFTSeries.cmdTrend.PerformClick()
+                    ' y = 3 + 2t exactly.
+                    Assert.Equal({"3.0000", "2.0000", "b0+b1*t"}, {App.ResultCell(0, 0), App.ResultCell(1, 0), App.ResultCell(2, 0)})
+                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ModelViewerDrawsTheFacesOfAModelTypedAsPointsAndFaces()
+        App.Run(Sub()
+                    ' 4 points, 2 faces: the triangle 1-2-3 and the triangle 1-2-4.
+                    App.TypeSheet(New String(,) {{"", "a", "b", "c", "d"}, {"1", "4", "2", "", ""}, {"2", "0", "0", "0", ""}, {"3", "2", "0", "0", ""}, {"4", "0", "2", "0", ""}, {"5", "0", "0", "2", ""},
+                                                 {"6", "3", "1", "2", "3"}, {"7", "3", "1", "2", "4"}})
+                    g_frmMDIAnalysis.M_A_E_D_Model3D.PerformClick()
+                    g_frmModel3D.rdbPoint.Checked = True
+                    g_frmModel3D.cmdDisp.PerformClick()
+                    ' Face 2 is 1-2-4: three corners, the last at point 4 = (0, 0, 2).
+                    Assert.Equal({2, 3, 0, 0, 2}, {g_3Dgraphrow, Cell3D(2, 1), Cell3D(2, 9), Cell3D(2, 10), Cell3D(2, 11)})
+                    Assert.True(g_frmView3D.Visible)
+                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub SpinEditorTurnsADrawnLineIntoASurfaceOfRevolution()
+        App.Run(Sub()
+                    g_frmMDIAnalysis.M_A_E_D_KEdit.PerformClick()
+                    Dim k = g_frmKuru
+                    k.cmdPoint.PerformClick()
+                    Drag(k.pctGraph, 25, 40, 25, 40)
+                    Drag(k.pctGraph, 45, 80, 45, 80)
+                    k.cmdLine.PerformClick()
+                    Drag(k.pctGraph, 25, 40, 45, 80)
+                    k.cmdGraphic.PerformClick()
+                    ' 360/20 = 18 quads; points at 20 and 40 px from the axis, 40 and 80 px down: the second
+                    ' quad starts at 20°, x = 20 cos 20° = 18.794 and 40 cos 20° = 37.588.
+                    Assert.Equal(18, g_3Dgraphrow)
+                    Assert.Equal(18.794, Cell3D(2, 3), 3)
+                    Assert.Equal(37.588, Cell3D(2, 6), 3)
+                    Assert.Equal({-40.0, -80.0}, {Cell3D(2, 5), Cell3D(2, 8)})
+                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub FunGraphDrawsTheSnakeLineOfTheChosenColumns()
+        App.Run(Sub()
+                    App.TypeSheet(New String(,) {{"", "x", "y"}, {"A", "3", "5"}, {"B", "4", "6"}, {"C", "2", "8"}})
+                    g_frmMDIAnalysis.M_A_E_D_OGraph.PerformClick()
+                    App.ChooseVariables(1, 2)
+                    g_frmOGraph.cmdSet.PerformClick()
+                    g_frmOGraph.cmbGraph.SelectedIndex = 0
+                    g_frmOGraph.cmdGraph.PerformClick()
+                    Assert.Equal({"8", "C", "2", "8"}, {CStr(g_3Dgraphtype), CStr(g_3Dgraphdata(3, 0)), CStr(g_3Dgraphdata(3, 1)), CStr(g_3Dgraphdata(3, 2))})
+                    Assert.True(g_frmView3D.Visible)
+                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ChaosViewerStepsTheLorenzEquations()
+        App.Run(Sub()
+                    g_frmMDIAnalysis.M_A_E_C_Chaos.PerformClick()
+                    Dim c = g_frmChaos
+                    c.cmbMap.Text = "ローレンツ写像(3D)"
+                    c.txtX.Text = "1" : c.txtY.Text = "1" : c.txtZ.Text = "1"
+                    c.txtRepeat.Text = "2000"
+                    c.cmdDraw.PerformClick()
+                    ' Euler step dt 0.01 from (1, 1, 1), a 10, b 25, c 8/3: (1, 1.23, 0.98333), then x = 1.023.
+                    Assert.Equal({1, 1.23, 0.98333, 1.023}, {Cell3D(2, 3), Cell3D(2, 4), Math.Round(Cell3D(2, 5), 5), Math.Round(Cell3D(2, 6), 5)})
+                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub BannerMakerTellsTheUserWhenTheClipboardHoldsNoPicture()
+        App.Run(Sub()
+                    Clipboard.SetText("文字")
+                    g_frmMDIAnalysis.M_A_E_D_Banner3D.PerformClick()
+                    g_frmBanner3D.cmdMake.PerformClick()
+                    g_frmBanner3D.cmd3D.PerformClick()
+                End Sub)
+        Assert.Equal({"バナー作成に問題があります。", "3次元データの作成に問題があります。"}, App.Messages)
+    End Sub
+
+    <Fact>
+    Public Sub PhotoMakerTakesRedFromTheLeftPictureAndGreenBlueFromTheRight()
+        App.Run(Sub()
+                    g_frmMDIAnalysis.M_A_E_D_Photo3D.PerformClick()
+                    Dim p = g_frmPhoto3D
+                    ' A paste with no picture on the clipboard keeps the sample picture.
+                    Clipboard.SetText("文字")
+                    p.cmdPaste1.PerformClick()
+                    p.cmbColor.Text = "黒"
+                    p.cmdRun.PerformClick()
+                    Dim cyan = 0, red = 0
+                    For x = 0 To g_bmp.Width - 1
+                        For y = 0 To g_bmp.Height - 1
+                            Dim c = g_bmp.GetPixel(x, y)
+                            If c.R = 0 AndAlso c.G = 255 AndAlso c.B = 255 Then cyan += 1
+                            If c.R = 255 AndAlso c.G = 0 AndAlso c.B = 0 Then red += 1
+                        Next
+                    Next
+                    ' The black caption stands 2% apart in the two white pictures: where only the left one has it,
+                    ' red is 0 (cyan); where only the right one has it, green and blue are 0 (red).
+                    Assert.Equal({640, 480}, {g_bmp.Width, g_bmp.Height})
+                    Assert.True(cyan > 0 AndAlso red > 0, "cyan " & cyan & ", red " & red)
+                    Assert.Equal(Drawing.Color.White.ToArgb(), g_bmp.GetPixel(0, 0).ToArgb())
+                End Sub)
+        Assert.Equal({"画像の貼り付けに問題があります。"}, App.Messages)
+    End Sub
+
+    <Fact>
+    Public Sub FractalViewer2DColoursTheMandelbrotSet()
+        App.Run(Sub()
+                    g_frmMDIAnalysis.M_A_E_C_Fractal2D.PerformClick()
+                    g_frmFractal2D.cmdComplex.PerformClick()
+                    ' Pixel (230, 230) is c = 0, which stays at 0: inside the set, in the first palette (Green
+                    ' Only). c = -2 - 2i at the corner escapes: third palette.
+                    Assert.Equal(Drawing.Color.Green.ToArgb(), g_bmp.GetPixel(230, 230).ToArgb())
+                    Assert.NotEqual(Drawing.Color.Green.ToArgb(), g_bmp.GetPixel(31, 429).ToArgb())
+                    Assert.NotEqual(Drawing.Color.White.ToArgb(), g_bmp.GetPixel(31, 429).ToArgb())
+                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub FractalViewer3DIteratesTheFunctionSystemOfTheGrid()
+        App.Run(Sub()
+                    App.TypeSheet(New String(,) {{"", "p", "a1", "a2", "a3", "b"}, {"1", "", "0", "0", "0", ""}, {"2", "1", "0.5", "0", "0", "0.5"}, {"3", "", "0", "0.5", "0", "0"}, {"4", "", "0", "0", "0.5", "0"}})
+                    g_frmMDIAnalysis.M_A_E_C_Fractal3D.PerformClick()
+                    g_frmFractal.txtRepeat.Text = "100"
+                    g_frmFractal.cmdRepeat.PerformClick()
+                    Dim r = ""
+                    For i = 0 To 3 : r &= CStr(g_3Dgraphdata(i, 1)) & ";" & CStr(g_3Dgraphdata(i, 3)) & "," & CStr(g_3Dgraphdata(i, 4)) & " " : Next
+                    ' x -> 0.5 + 0.5x from 0: 0, 0.5, 0.75.
+                    Assert.Equal("1;0,0 1;0.5,0 1;0.75,0 ", r.Substring(r.IndexOf(" ") + 1))
+                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub PlanetSimulationBringsTheEarthRoundTheSunInOneYear()
+        App.Run(Sub()
+                    g_frmMDIAnalysis.M_A_E_P_Planet.PerformClick()
+                    g_frmPlanet.cmdAnim.PerformClick()
+                    ' GM = 1, r = 1, v = 1: period 2π. After a quarter year the earth is at (0, 1), after a year
+                    ' back at (1, 0).
+                    Assert.Equal("地球", CStr(g_3Dgraphdata(500, 0)))
+                    Assert.Equal({0.0, 1.0, 1.0, 0.0}, {Math.Round(Cell3D(500, 6), 3), Math.Round(Cell3D(500, 7), 3), Math.Round(Cell3D(2000, 6), 3), Math.Round(Cell3D(2000, 7), 3)})
+                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub MotionOfPointMassesFollowsTheOscillator()
+        App.Run(Sub()
+                    g_frmMDIAnalysis.M_A_E_P_MotionEq.PerformClick()
+                    g_frmMotionEq.chkAnim.Checked = False
+                    g_frmMotionEq.cmdAnim.PerformClick()
+                    g_frmMotionEq.cmdData.PerformClick()
+                    ' ax = -x from x = 2.5 at rest: x = 2.5 cos t, vx = -2.5 sin t; at t = 3.14: -2.5000, -0.0040.
+                    Assert.Equal({"3.1400", "-2.5000", "-0.0040"}, {App.ResultCell(157, 0), App.ResultCell(157, 1), App.ResultCell(157, 2)})
+                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CurrentAndMagneticFieldOfARing()
+        App.Run(Sub()
+                    g_frmMDIAnalysis.M_A_E_P_Magnet.PerformClick()
+                    g_frmMagnet.cmdMField.PerformClick()
+                    ' The ring x = cos u, y = sin u in 30 pieces from u = -π; the first runs from (-1, 0) to
+                    ' (cos 168°, -sin 12°) = (-0.97815, -0.20791).
+                    Assert.Equal({-1, 0, -0.97815, -0.20791}, {Math.Round(Cell3D(1, 3), 5), Math.Round(Cell3D(1, 4), 5), Math.Round(Cell3D(1, 6), 5), Math.Round(Cell3D(1, 7), 5)})
+                    ' Field arrow at (-0.375, -0.375, -0.375), below the ring: Biot-Savart gives Bx/Bz = 0.2465.
+                    Dim arrow = Enumerable.Range(1, g_3Dgraphrow).First(Function(i) Math.Abs(Cell3D(i, 3) + Cell3D(i, 6) + 0.75) < 0.001 AndAlso Math.Abs(Cell3D(i, 4) + Cell3D(i, 7) + 0.75) < 0.001 AndAlso Math.Abs(Cell3D(i, 5) + Cell3D(i, 8) + 0.75) < 0.001)
+                    Assert.Equal(0.2465, (Cell3D(arrow, 6) - Cell3D(arrow, 3)) / (Cell3D(arrow, 8) - Cell3D(arrow, 5)), 2)
+                    Assert.True(Cell3D(arrow, 8) > Cell3D(arrow, 5))
+                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ChargesAndTheirElectricField()
+        App.Run(Sub()
+                    App.TypeSheet(New String(,) {{"", "q", "x", "y", "z"}, {"1", "1", "-2", "0", "0"}, {"2", "-1", "2", "0", "0"}})
+                    g_frmMDIAnalysis.M_A_E_P_EField.PerformClick()
+                    g_frmEField.cmdEField.PerformClick()
+                    Assert.Equal({-1, -2, 2}, {Cell3D(1, 1), Cell3D(1, 3), Cell3D(2, 3)})
+                    ' At (-8.75, -8.75, -8.75): E = r1/|r1|^3 - r2/|r2|^3 = (0.000031, -0.001137, -0.001137), so
+                    ' the arrow runs along y = z with dx/dy = -0.027.
+                    Dim dx = Cell3D(3, 6) - Cell3D(3, 3), dy = Cell3D(3, 7) - Cell3D(3, 4), dz = Cell3D(3, 8) - Cell3D(3, 5)
+                    Assert.Equal(-8.75, (Cell3D(3, 3) + Cell3D(3, 6)) / 2, 3)
+                    Assert.Equal(dy, dz, 9)
+                    Assert.Equal(-0.027, dx / dy, 3)
+                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub RelativityEffectsSetTheSpeedAndDirectionOfTheOpenView()
+        App.Run(Sub()
+                    g_frmMDIAnalysis.M_A_E_C_Chaos.PerformClick()
+                    g_frmChaos.cmdDraw.PerformClick()
+                    g_frmMDIAnalysis.M_A_E_P_SRelativity.PerformClick()
+                    Assert.Equal(1, g_frmView3D.relmode)
+                    Assert.True(g_frmRelativity.Visible)
+                    g_frmRelativity.txtVelocity.Text = "0.6"
+                    g_frmRelativity.txtTheta.Text = "90"
+                    ' 90 degrees is π/2 radians.
+                    Assert.Equal({0.6, 1.5708}, {g_frmView3D.relspeed, Math.Round(g_frmView3D.reltheta, 4)})
+                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub GeometricSimulationRunsTheTypedProgram()
+        App.Run(Sub()
+                    g_frmMDIAnalysis.M_A_E_P_PSimulation.PerformClick()
+                    Dim p = g_frmPSimulation
+                    p.txtProg.Text = "axis" & vbCrLf & "ball (cos(time), sin(time), 0), 0.2, 255" & vbCrLf & "tri (0,0,0)-(1,0,0)-(0,1,0), 65280, 1"
+                    Dim before = g_frmView3D
+                    p.cmdRep.PerformClick()
+                    ' The program is read in the background; the first tick after that opens a new view.
+                    Dim limit = DateTime.Now.AddSeconds(20)
+                    Do While (g_frmView3D Is Nothing OrElse g_frmView3D Is before) AndAlso DateTime.Now < limit
+                        Application.DoEvents()
+                    Loop
+                    ' At time 0 the ball stands at (cos 0, sin 0, 0) = (1, 0, 0) with radius 0.2; the triangle
+                    ' keeps its three corners.
+                    Assert.Equal(2, g_3Dgraphrow)
+                    Assert.Equal({-1, 255, 1, 0, 0, 0.2}, Enumerable.Range(1, 6).Select(Function(c) Cell3D(1, c)).ToArray())
+                    Assert.Equal({3, 65280, 0, 0, 0, 1, 0, 0, 0, 1, 0}, Enumerable.Range(1, 11).Select(Function(c) Cell3D(2, c)).ToArray())
+                    Assert.True(g_frmView3D.Visible)
+                    p.cmdStop.PerformClick()
+                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub MeasurementAnalysisDrawsTheSignalAndItsSamplingPeriod()
+        Dim cells(40, 2) As String
+        cells(0, 1) = "t" : cells(0, 2) = "y"
+        For r = 1 To 40 : cells(r, 0) = CStr(r) : cells(r, 1) = CStr((r - 1) / 2) : cells(r, 2) = CStr((r - 1) Mod 5) : Next
+        App.Run(Sub()
+                    App.TypeSheet(cells)
+                    g_frmMDIAnalysis.MA_Signal.PerformClick()
+                    App.ChooseVariables(1, 2)
+                    g_frmMGraph.cmdSet.PerformClick()
+                    g_frmMGraph.cmdGraph.PerformClick()
+                    ' Times 0, 0.5, ..., 19.5: a sampling period of 0.5 and all 40 samples shown.
+                    Assert.Equal("標本周期：0.50000", g_frmMGraph.lblPeriod.Text.Trim())
+                    Assert.Equal("40", g_frmMGraph.txtDispNo.Text)
+                End Sub)
+    End Sub
+End Class
