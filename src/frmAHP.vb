@@ -1247,7 +1247,7 @@ L0:
 			cmbField.Items.Clear()
 			cmbField.Items.Add("先頭ページ")
 			For r = 1 To Main.g_rownumber(0)
-				cmbField.Items.Add(g_grid(0, r, 0))
+				cmbField.Items.Add(g_grid(0, r, 0) & "")
 			Next r
 		End If
 	End Sub
