@@ -42,8 +42,8 @@ Public Class MathematicsTests
                     g_frmMDIAnalysis.M_A_T_Solver.PerformClick()
                     g_frmSolver.txtEquation.Text = "x^2-2=0"
                     g_frmSolver.cmdEquation.PerformClick()
-                    ' x = -sqrt(2), sqrt(2), searched from random starts in -10..10
-                    Assert.Equal({"-1.4142", "1.4142"}, {App.ResultCell(0, 0), App.ResultCell(0, 1)})
+                    ' x = -sqrt(2), sqrt(2), searched from random starts in -10..10, so found in either order
+                    Assert.Equal({"-1.4142", "1.4142"}, {App.ResultCell(0, 0), App.ResultCell(0, 1)}.OrderBy(Function(v) Val(v)))
                 End Sub)
     End Sub
 
