@@ -80,6 +80,11 @@ Public Class frmBayesEst2
         g_frmSt_Set = New frmSt_Set()
     End Sub
 
+    Private Sub cmdBSet_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdBSet.Click
+        If Not IsNothing(g_frmBayesSet) Then g_frmBayesSet.Dispose()
+        g_frmBayesSet = New frmBayesSet
+    End Sub
+
     Private Function calc_norm1() As Integer
         On Error GoTo L0
         Dim rtn As Integer
@@ -272,6 +277,8 @@ L0:
         ' histogram reads column 1.
         If cmbPreDist2.Text = "確定" Then
             ReDim rdata(0 To ruse - 1, 0 To 0)
+            gb_param.init = par1
+            accept = bayesMHrand1(dist, rdata, 1)
             If accept = -1.0# Then GoTo L1
             Dim w_var As Double
             w_var = 0.0#
@@ -284,6 +291,7 @@ L0:
             Return 0
         Else
             ReDim rdata(0 To ruse - 1, 0 To 1)
+            accept = beyesMHrand2(dist, raband, ruse, rdata, par1, par2, sig_c, sig_mu)
             ' This path returns 1 without setting g_message, so the caller shows the message it
             ' set beforehand.
             If accept = -1.0# Then Return (1)

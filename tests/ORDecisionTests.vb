@@ -294,6 +294,31 @@ Public Class ORDecisionTests
         Assert.InRange(Cell(2, 0), 0.62, 0.71)
     End Sub
     <Fact>
+    Public Sub BayesMeanEstimateWithAKnownVarianceFollowsTheNormalPosterior()
+        ' n = 10, mean 5, known variance 4, prior N(0, 100): posterior mean
+        ' (10 * 5 / 4) / (10 / 4 + 1 / 100) = 4.980, posterior sd 0.631 (MCMC, so roughly).
+        App.Run(Sub()
+                    Menu("MAB_Est2").PerformClick()
+                    g_frmBayesEst2.cmdBSet.PerformClick()
+                    g_frmBayesSet.txtAband.Text = "1000"
+                    g_frmBayesSet.txtUse.Text = "2000"
+                    g_frmBayesSet.txtStd1.Text = "0.5"
+                    g_frmBayesSet.cmdSet.PerformClick()
+                    g_frmBayesEst2.rdbData4.Checked = True
+                    g_frmBayesEst2.txtNo.Text = "10"
+                    g_frmBayesEst2.txtMean.Text = "5"
+                    g_frmBayesEst2.txtVarp.Text = "4"
+                    g_frmBayesEst2.cmbPreDist2.Text = "確定"
+                    g_frmBayesEst2.txtVPar11.Text = "4"
+                    g_frmBayesEst2.txtMPar11.Text = "0"
+                    g_frmBayesEst2.txtMPar12.Text = "100"
+                    g_frmBayesEst2.cmdEst1.PerformClick()
+                End Sub)
+        Assert.Equal(10, Cell(0, 0))
+        Assert.InRange(Cell(4, 0), 4.85, 5.11)
+    End Sub
+
+    <Fact>
     Public Sub MultiObjectiveLPBuildsThePayoffTableAndCompromise()
         ' f1 = 3x + 5y is best at (2, 6) with 36, f2 = 2x + y at (4, 3) with 11; the compromise
         ' minimises 2 - f1/36 - f2/11, which is 1/11 = 0.091 at (2, 6).
