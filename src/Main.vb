@@ -315,6 +315,8 @@ Module Main
     ''' </summary>
     Public Const g_undefined As Double = G_DATAERROR
     Public Const g_nullvalue As Double = G_DATAERROR
+    ''' <summary>The program's shared objects: gRes holds its message strings.</summary>
+    Public g_gobj As New GlobalObjects
 
 	Public g_newfile As Integer
 	Public g_editchange As Integer

@@ -20,7 +20,7 @@ Partial Class frmSEM
       ' The source is recorded before the editor check, so it is set even when this returns 1.
       gridorgraphic = 1
       If IsNothing(g_frmGraphEdit) Then
-        g_message = "グラフィックエディタが開いていません。"
+        g_message = g_gobj.gRes.GetString("analy-10")
         Return 1
       End If
       ' The graphic editor copies its own data, and gr_data is left untouched.
@@ -28,7 +28,7 @@ Partial Class frmSEM
     Else
       gridorgraphic = 0
       If IsNothing(g_frmGridEdit) Then
-        g_message = "グリッドエディタが開いていません。"
+        g_message = g_gobj.gRes.GetString("analy-11")
         Return 1
       End If
       gr_rownumber = g_rownumber(g_currentpage)
@@ -46,7 +46,7 @@ Partial Class frmSEM
     End If
     Return 0
 eee:
-    g_message = "データの設定に問題があります。(set_grdata)"
+    g_message = g_gobj.gRes.GetString("analy-67")
     Return 1
   End Function
 

@@ -208,6 +208,14 @@ Public Class StructureAndDecisionTests
         Assert.Empty(Problems())
         Assert.Equal(0.9791, Val(g_resgriddata(1, 2)), 3)
         Assert.InRange(Val(g_resgriddata(3, 2)), 0.2025, 0.2045)
+        ' The structure read from the graphic editor while none is open: the message comes from
+        ' the program's message strings (g_gobj.gRes).
+        App.Run(Sub()
+                    If g_frmGraphEdit IsNot Nothing Then g_frmGraphEdit.Dispose()
+                    g_frmSEM.rdbGraph.Checked = True
+                    g_frmSEM.cmdAnalyze.PerformClick()
+                End Sub)
+        Assert.Contains("グラフィックエディタが開いていません。", App.Messages)
     End Sub
 
     <Fact>
