@@ -131,4 +131,32 @@ Public Module App
     Public Function ResultCell(row As Integer, col As Integer) As String
         Return CStr(g_frmResultGrid.grdData.Item(col, row).Value)
     End Function
+    ''' <summary>A member of a form by its name, a control or menu item whatever its access.</summary>
+    Public Function Member(target As Object, name As String) As Object
+        Dim flags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic
+        Dim p = target.GetType().GetProperty(name, flags)
+        If p IsNot Nothing Then Return p.GetValue(target)
+        Return target.GetType().GetField(name, flags).GetValue(target)
+    End Function
+
+    ''' <summary>A menu item of the main window by its name.</summary>
+    Public Function Menu(name As String) As ToolStripItem
+        Return DirectCast(Member(g_frmMDIAnalysis, name), ToolStripItem)
+    End Function
+
+    ''' <summary>Clicks the named buttons of a form in turn.</summary>
+    Public Sub Press(target As Object, ParamArray buttons As String())
+        For Each b In buttons
+            DirectCast(Member(target, b), Button).PerformClick()
+        Next
+    End Sub
+
+    ''' <summary>Answers the next file dialog with this file name, as typed into Mono's dialog.</summary>
+    Public Sub PickFile(dialog As FileDialog, fileName As String)
+        Dialogs.Enqueue(Sub(f)
+                            Dim field = Function(n As String) GetType(FileDialog).GetField(n, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(dialog)
+                            DirectCast(field("fileNameComboBox"), ComboBox).Text = fileName
+                            DirectCast(field("openSaveButton"), Button).PerformClick()
+                        End Sub)
+    End Sub
 End Module

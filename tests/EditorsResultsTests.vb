@@ -14,15 +14,6 @@ Public Class EditorsResultsTests
         Directory.CreateDirectory(Dir)
     End Sub
 
-    ''' <summary>Answers the next file dialog (Mono's FileDialog) with this file name.</summary>
-    Private Shared Sub PickFile(dialog As FileDialog, fileName As String)
-        App.Dialogs.Enqueue(Sub(f)
-                                Dim field = Function(n As String) GetType(FileDialog).GetField(n, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(dialog)
-                                DirectCast(field("fileNameComboBox"), ComboBox).Text = fileName
-                                DirectCast(field("openSaveButton"), Button).PerformClick()
-                            End Sub)
-    End Sub
-
     Private Shared ReadOnly PdfDir As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), "PDF")
 
     ''' <summary>Waits until the PDF printer has written a new file after the given count.</summary>
@@ -92,7 +83,7 @@ Public Class EditorsResultsTests
                     g_frmSt_Q1.txtPop.Text = "5"
                     g_frmSt_Q1.cmdTest.PerformClick()
                     shown = App.ResultText()
-                    PickFile(g_frmResultText.SaveFileDialog1, file)
+                    App.PickFile(g_frmResultText.SaveFileDialog1, file)
                     g_frmResultText.M_F_Save.PerformClick()
                     g_frmResultText.M_E_Acopy.PerformClick()
                     g_frmResultText.M_F_Print.PerformClick()
@@ -114,7 +105,7 @@ Public Class EditorsResultsTests
                     g_frmMDIAnalysis.M_H_Color.PerformClick()
                     cols = g_frmResultGrid.grdData.ColumnCount
                     first = g_frmResultGrid.grdData(1, 9).Style.BackColor
-                    PickFile(g_frmResultGrid.SaveFileDialog1, file)
+                    App.PickFile(g_frmResultGrid.SaveFileDialog1, file)
                     g_frmResultGrid.M_F_Save.PerformClick()
                     g_frmResultGrid.M_E_Acopy.PerformClick()
                     g_frmResultGrid.M_F_Print.PerformClick()
@@ -139,7 +130,7 @@ Public Class EditorsResultsTests
                     App.TypeSheet(Sample)
                     g_frmMDIAnalysis.M_A_S_QBase.PerformClick()
                     g_frmSt_QBase.cmdHist.PerformClick()
-                    PickFile(g_frmResultGraph.SaveFileDialog1, file)
+                    App.PickFile(g_frmResultGraph.SaveFileDialog1, file)
                     g_frmResultGraph.M_F_Save.PerformClick()
                     imageSize = g_frmResultGraph.pctGraph.Image.Size
                     App.Dialogs.Enqueue(Sub(f)
@@ -197,10 +188,10 @@ Public Class EditorsResultsTests
                     g_frmTextSearch.txtSearch.Text = "BOB"
                     g_frmTextSearch.cmdNext.PerformClick()
                     found = g_frmTextEdit.txtData.SelectionStart
-                    PickFile(g_frmTextEdit.SaveFileDialog1, file)
+                    App.PickFile(g_frmTextEdit.SaveFileDialog1, file)
                     g_frmTextEdit.M_F_Save.PerformClick()
                     g_frmTextEdit.M_F_New.PerformClick()
-                    PickFile(g_frmTextEdit.OpenFileDialog1, file)
+                    App.PickFile(g_frmTextEdit.OpenFileDialog1, file)
                     g_frmTextEdit.M_F_Open.PerformClick()
                     reopened = g_frmTextEdit.txtData.Text
                     g_frmTextEdit.MT_ToGrid1.PerformClick()

@@ -13,15 +13,6 @@ Public Class GraphsAndEditorsTests
         Directory.CreateDirectory(Dir)
     End Sub
 
-    ''' <summary>Answers the next file dialog (Mono's FileDialog) with this file name.</summary>
-    Private Shared Sub PickFile(dialog As FileDialog, fileName As String)
-        App.Dialogs.Enqueue(Sub(f)
-                                Dim field = Function(n As String) GetType(FileDialog).GetField(n, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(dialog)
-                                DirectCast(field("fileNameComboBox"), ComboBox).Text = fileName
-                                DirectCast(field("openSaveButton"), Button).PerformClick()
-                            End Sub)
-    End Sub
-
     <Fact>
     Public Sub ThreeDimensionalBarGraphOfTwoVariablesShowsEachBar()
         App.Run(Sub()
@@ -105,13 +96,13 @@ Public Class GraphsAndEditorsTests
                         {"B", "", "", "2", "1", "200", "20", "60", "30", ""}})
                     g_frmMDIAnalysis.M_O_Graphic.PerformClick()
                     g_frmGraphEdit.M_E_fromGrid.PerformClick()
-                    PickFile(g_frmGraphEdit.SaveFileDialog1, file)
+                    App.PickFile(g_frmGraphEdit.SaveFileDialog1, file)
                     g_frmGraphEdit.M_F_Save.PerformClick()
-                    PickFile(g_frmGraphEdit.SaveFileDialog1, image)
+                    App.PickFile(g_frmGraphEdit.SaveFileDialog1, image)
                     g_frmGraphEdit.M_F_GSave.PerformClick()
                     shown = g_frmGraphEdit.pctGraph.Image.Size
                     g_frmGraphEdit.M_F_New.PerformClick()
-                    PickFile(g_frmGraphEdit.OpenFileDialog1, file)
+                    App.PickFile(g_frmGraphEdit.OpenFileDialog1, file)
                     g_frmGraphEdit.M_F_Open.PerformClick()
                     App.TypeSheet(New String(,) {{"", "x"}, {"1", ""}})
                     g_frmGraphEdit.M_E_toGrid.PerformClick()
@@ -135,11 +126,11 @@ Public Class GraphsAndEditorsTests
         Dim shown As Size
         App.Run(Sub()
                     g_frmMDIAnalysis.MO_3DView.PerformClick()
-                    PickFile(g_frmView3D.OpenFileDialog1, input)
+                    App.PickFile(g_frmView3D.OpenFileDialog1, input)
                     g_frmView3D.MF_COpen.PerformClick()
-                    PickFile(g_frmView3D.SaveFileDialog1, output)
+                    App.PickFile(g_frmView3D.SaveFileDialog1, output)
                     g_frmView3D.MF_CSave.PerformClick()
-                    PickFile(g_frmView3D.SaveFileDialog1, image)
+                    App.PickFile(g_frmView3D.SaveFileDialog1, image)
                     g_frmView3D.M_F_Save.PerformClick()
                     shown = g_frmView3D.pctGraph.Image.Size
                     g_frmView3D.M_E_Data.PerformClick()
@@ -159,7 +150,7 @@ Public Class GraphsAndEditorsTests
         Dim file = Path.Combine(Dir, "v.txt")
         App.Run(Sub()
                     g_frmMDIAnalysis.MO_3DView.PerformClick()
-                    PickFile(g_frmView3D.SaveFileDialog1, file)
+                    App.PickFile(g_frmView3D.SaveFileDialog1, file)
                     g_frmView3D.M_F_Save.PerformClick()
                 End Sub)
         Assert.Equal({"このファイル形式での保存はできません。"}, App.Messages.ToArray())
@@ -174,7 +165,7 @@ Public Class GraphsAndEditorsTests
                     g_frmMDIAnalysis.M_Q_QDA.PerformClick()
                     g_frmQDAProject.M_P_New.PerformClick()
                     g_frmQDAText.rtbData.Text = "the class was fun" & vbLf & "too much homework, bad"
-                    PickFile(g_frmQDAText.SaveFileDialog1, doc)
+                    App.PickFile(g_frmQDAText.SaveFileDialog1, doc)
                     g_frmQDAText.M_F_Save.PerformClick()
                     g_frmQDAText.rtbData.Select(g_frmQDAText.rtbData.Text.IndexOf("homework"), 8)
                     App.Dialogs.Enqueue(Sub(f)
@@ -189,7 +180,7 @@ Public Class GraphsAndEditorsTests
                     g_frmQDAProject.trvData.Focus()
                     g_frmQDAProject.trvData.SelectedNode = g_frmQDAProject.trvData.Nodes(0)
                     g_frmQDAProject.M_F_DAdd.PerformClick()
-                    PickFile(g_frmQDAProject.SaveFileDialog1, prj)
+                    App.PickFile(g_frmQDAProject.SaveFileDialog1, prj)
                     g_frmQDAProject.M_P_Save.PerformClick()
                     g_frmQDAProject.M_Search.PerformClick()
                     g_frmQDASearch.rdbSearch2.Checked = True
@@ -198,7 +189,7 @@ Public Class GraphsAndEditorsTests
                     g_frmQDASearch.cmdSearch.PerformClick()
                     found = g_frmQDAResult.rtbData.Text
                     g_frmQDAProject.M_P_New.PerformClick()
-                    PickFile(g_frmQDAProject.OpenFileDialog1, prj)
+                    App.PickFile(g_frmQDAProject.OpenFileDialog1, prj)
                     g_frmQDAProject.M_P_Open.PerformClick()
                     reopened = g_frmQDAProject.trvData.Nodes(0).Text & ">" & g_frmQDAProject.trvData.Nodes(0).Nodes(0).Text & ">" & g_rtfdata(0).data.Text
                 End Sub)

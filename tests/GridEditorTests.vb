@@ -13,15 +13,6 @@ Public Class GridEditorTests
         Directory.CreateDirectory(Dir)
     End Sub
 
-    ''' <summary>Answers the next file dialog (Mono's FileDialog) with this file name.</summary>
-    Private Shared Sub PickFile(dialog As FileDialog, fileName As String)
-        App.Dialogs.Enqueue(Sub(f)
-                                Dim field = Function(n As String) GetType(FileDialog).GetField(n, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(dialog)
-                                DirectCast(field("fileNameComboBox"), ComboBox).Text = fileName
-                                DirectCast(field("openSaveButton"), Button).PerformClick()
-                            End Sub)
-    End Sub
-
     ''' <summary>Answers the next frmQInput (e.g. the separator of a CSV file) with this text.</summary>
     Private Shared Sub Reply(text As String)
         App.Dialogs.Enqueue(Sub(f)
@@ -59,19 +50,19 @@ Public Class GridEditorTests
         App.Run(Sub()
                     App.TypeSheet(Small)
                     g_editchange = 0
-                    PickFile(g_frmGridEdit.OpenFileDialog1, own)
+                    App.PickFile(g_frmGridEdit.OpenFileDialog1, own)
                     g_frmGridEdit.M_F_Open.PerformClick()
                     Assert.Equal("s1,x,y / a,1,2 / b,3,,4", Shown())
                     Assert.Equal("analysis", g_frmGridEdit.txtAnalysis.Text)
                     g_frmGridEdit.M_V_Next.PerformClick()
                     Assert.Equal("s2,p,q,r / c,5,6,7", Shown())
-                    PickFile(g_frmGridEdit.OpenFileDialog1, csv)
+                    App.PickFile(g_frmGridEdit.OpenFileDialog1, csv)
                     App.Answers.Enqueue(DialogResult.Yes)
                     Reply(",")
                     g_frmGridEdit.M_F_Open.PerformClick()
                     Assert.Equal("id,x,y / a,1,""2,5"" / b,3,4", Shown())
                     ' A tab-separated text read through the separator question.
-                    PickFile(g_frmGridEdit.OpenFileDialog1, tabs)
+                    App.PickFile(g_frmGridEdit.OpenFileDialog1, tabs)
                     App.Answers.Enqueue(DialogResult.Yes)
                     Reply(vbTab)
                     g_frmGridEdit.M_F_Open.PerformClick()
@@ -86,20 +77,20 @@ Public Class GridEditorTests
         Dim csv = Path.Combine(Dir, "saved.csv")
         App.Run(Sub()
                     App.TypeSheet(cells)
-                    PickFile(g_frmGridEdit.SaveFileDialog1, own)
+                    App.PickFile(g_frmGridEdit.SaveFileDialog1, own)
                     g_frmGridEdit.M_F_Save.PerformClick()
                     App.TypeSheet(Small)
                     g_editchange = 0
-                    PickFile(g_frmGridEdit.OpenFileDialog1, own)
+                    App.PickFile(g_frmGridEdit.OpenFileDialog1, own)
                     g_frmGridEdit.M_F_Open.PerformClick()
                     Assert.Equal(AsText(cells), Shown())
-                    PickFile(g_frmGridEdit.SaveFileDialog1, csv)
+                    App.PickFile(g_frmGridEdit.SaveFileDialog1, csv)
                     App.Answers.Enqueue(DialogResult.OK)
                     App.Answers.Enqueue(DialogResult.Yes)
                     g_frmGridEdit.M_F_Save.PerformClick()
                     App.TypeSheet(Small)
                     g_editchange = 0
-                    PickFile(g_frmGridEdit.OpenFileDialog1, csv)
+                    App.PickFile(g_frmGridEdit.OpenFileDialog1, csv)
                     App.Answers.Enqueue(DialogResult.Yes)
                     Reply(",")
                     g_frmGridEdit.M_F_Open.PerformClick()
@@ -176,11 +167,11 @@ Public Class GridEditorTests
         App.Run(Sub()
                     App.TypeSheet(Small)
                     g_frmGridEdit.M_F_ASave.PerformClick()
-                    PickFile(g_frmGridEdit.SaveFileDialog1, saved)
+                    App.PickFile(g_frmGridEdit.SaveFileDialog1, saved)
                     g_frmGridEdit.M_F_Save.PerformClick()
                     g_frmGridEdit.grdData.Item(0, 0).Value = "100"
                     g_frmGridEdit.M_F_ASave.PerformClick()
-                    PickFile(g_frmGridEdit.OpenFileDialog1, lines)
+                    App.PickFile(g_frmGridEdit.OpenFileDialog1, lines)
                     g_frmGridEdit.MF_Confirm.PerformClick()
                     ' The loop stops once more than 20 lines were read: line1 to line21.
                     Assert.Equal(String.Join(vbCrLf, Enumerable.Range(1, 21).Select(Function(i) "line" & i)) & vbCrLf, App.ResultText())
@@ -430,7 +421,7 @@ Public Class GridEditorTests
                                             End Sub)
                     Toolbar(0) ' 新規
                     Assert.Equal({2, 4}, {g.grdData.RowCount, g.grdData.ColumnCount})
-                    PickFile(g.OpenFileDialog1, own)
+                    App.PickFile(g.OpenFileDialog1, own)
                     Toolbar(1) ' 開く
                     Assert.Equal(",p / r,5", Shown())
                 End Sub)
@@ -725,7 +716,7 @@ Public Class GridEditorTests
         Dim longExt = Path.Combine(Dir, "long.textx")
         File.WriteAllBytes(longExt, sjis.GetBytes(text))
         App.Run(Sub()
-                    PickFile(G.OpenFileDialog1, sample)
+                    App.PickFile(G.OpenFileDialog1, sample)
                     G.MTE_Code.PerformClick()
                 End Sub)
         Assert.Equal({"選択されたファイルを utf-8 のコードに変換します。"}, App.Messages)
@@ -733,7 +724,7 @@ Public Class GridEditorTests
         Assert.Equal(New Byte() {&HEF, &HBB, &HBF}, bytes.Take(3).ToArray())
         Assert.Equal(text, New UTF8Encoding(False, True).GetString(bytes, 3, bytes.Length - 3))
         App.Run(Sub()
-                    PickFile(G.OpenFileDialog1, longExt)
+                    App.PickFile(G.OpenFileDialog1, longExt)
                     G.MTE_Code.PerformClick()
                 End Sub)
         Assert.Contains("4文字以内の拡張子のあるファイルに利用して下さい。", App.Messages)

@@ -1,32 +1,16 @@
-Imports System.Reflection
-
 ''' <summary>
 ''' 分析 > 多変量解析他, the jobs not in MultivariateTests: each opened from its menu item, fed data
 ''' typed into the grid, run by its buttons, and one shown figure checked against a value worked
 ''' out by hand.
 ''' </summary>
 Public Class Multivariate2Tests
-    ''' <summary>A control of a form by its name (the designers declare most of them Friend).</summary>
-    Private Shared Function Ctl(f As Object, name As String) As Object
-        Dim flags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
-        Dim p = f.GetType().GetProperty(name, flags)
-        If p IsNot Nothing Then Return p.GetValue(f)
-        Return f.GetType().GetField(name, flags).GetValue(f)
-    End Function
-
-    Private Shared Sub Press(f As Object, ParamArray buttons As String())
-        For Each b In buttons
-            DirectCast(Ctl(f, b), Button).PerformClick()
-        Next
-    End Sub
-
     Private Shared Sub Check(f As Object, name As String)
-        Dim c = Ctl(f, name)
+        Dim c = App.Member(f, name)
         If TypeOf c Is RadioButton Then DirectCast(c, RadioButton).Checked = True Else DirectCast(c, CheckBox).Checked = True
     End Sub
 
     Private Shared Sub SetText(f As Object, name As String, text As String)
-        DirectCast(Ctl(f, name), TextBox).Text = text
+        DirectCast(App.Member(f, name), TextBox).Text = text
     End Sub
 
     ''' <summary>The result grid cell in the row whose header is rowName (headers excluded, column from 0).</summary>
@@ -47,10 +31,10 @@ Public Class Multivariate2Tests
                     App.TypeSheet(cells)
                     g_frmMDIAnalysis.MAME_PanelData.PerformClick()
                     App.ChooseVariables(1, 2)
-                    Press(g_frmPanelData, "cmdSet")
+                    App.Press(g_frmPanelData, "cmdSet")
                     SetText(g_frmPanelData, "txtTime", "3")
                     Check(g_frmPanelData, "chkFEffect")
-                    Press(g_frmPanelData, "cmdReg")
+                    App.Press(g_frmPanelData, "cmdReg")
                 End Sub)
         Assert.Equal("1.1500", Cell("x", 0))
     End Sub
@@ -63,19 +47,19 @@ Public Class Multivariate2Tests
                     App.TypeSheet(cells)
                     g_frmMDIAnalysis.MAMT_FTSeries.PerformClick()
                     App.ChooseVariables(1, 2)
-                    Press(g_frmFTSeries, "cmdSet")
-                    Press(g_frmFTSeries, "cmdTrend")
+                    App.Press(g_frmFTSeries, "cmdSet")
+                    App.Press(g_frmFTSeries, "cmdTrend")
                 End Sub)
         Assert.Contains("傾向変動は設定していません。", App.Messages)
         App.Run(Sub()
                     Check(g_frmFTSeries, "chkTrend")
-                    Press(g_frmFTSeries, "cmdTrend")
+                    App.Press(g_frmFTSeries, "cmdTrend")
                 End Sub)
         Assert.Equal("10.0000", Cell("b0", 0))
         App.Run(Sub()
                     Check(g_frmFTSeries, "chkCycle")
                     SetText(g_frmFTSeries, "txtCycle", "4")
-                    Press(g_frmFTSeries, "cmdCycle")
+                    App.Press(g_frmFTSeries, "cmdCycle")
                 End Sub)
         Assert.Equal("2.0000", Cell("振幅:A", 0))
         Assert.Equal("1.5708", Cell("角振動数:ω", 0))
@@ -89,8 +73,8 @@ Public Class Multivariate2Tests
                     App.TypeSheet(cells)
                     g_frmMDIAnalysis.MAMT_TSeries.PerformClick()
                     App.ChooseVariables(1)
-                    Press(g_frmStm_TSeries, "cmdSet")
-                    Press(g_frmStm_TSeries, "cmdATParam")
+                    App.Press(g_frmStm_TSeries, "cmdSet")
+                    App.Press(g_frmStm_TSeries, "cmdATParam")
                 End Sub)
         Assert.Equal("1.5000", Cell("a", 0))
         Assert.Equal("0.7000", Cell("b", 0))
@@ -104,9 +88,9 @@ Public Class Multivariate2Tests
                     App.TypeSheet(cells)
                     g_frmMDIAnalysis.MAMT_PanelTSeries.PerformClick()
                     App.ChooseVariables(1)
-                    Press(g_frmPanelTSeries, "cmdSet")
+                    App.Press(g_frmPanelTSeries, "cmdSet")
                     SetText(g_frmPanelTSeries, "txtPeriod", "1")
-                    Press(g_frmPanelTSeries, "cmdPanelReg")
+                    App.Press(g_frmPanelTSeries, "cmdPanelReg")
                 End Sub)
         Assert.Equal("0.9737", Cell("y_1", 0))
         Assert.Equal("1.5000", Cell("切片", 0))
@@ -120,11 +104,11 @@ Public Class Multivariate2Tests
                     App.TypeSheet(cells)
                     g_frmMDIAnalysis.MAM_Meta.PerformClick()
                     App.ChooseVariables(1, 2, 3, 4)
-                    Press(g_frmMeta, "cmdSet", "cmdResult")
+                    App.Press(g_frmMeta, "cmdSet", "cmdResult")
                 End Sub)
         Assert.Equal("0.458", Cell("結合", 1))
         Assert.Equal("0.103", Cell("結合", 4))
-        App.Run(Sub() Press(g_frmMeta, "cmdHomo"))
+        App.Run(Sub() App.Press(g_frmMeta, "cmdHomo"))
         Assert.Contains("Ｑ値　　　　3.6316", App.ResultText())
     End Sub
 
@@ -137,7 +121,7 @@ Public Class Multivariate2Tests
                     App.TypeSheet(cells)
                     g_frmMDIAnalysis.MAMAO_OEDesign.PerformClick()
                     App.ChooseVariables(1, 2, 3, 4)
-                    Press(g_frmOEDesign, "cmdSet", "cmdOAnova")
+                    App.Press(g_frmOEDesign, "cmdSet", "cmdOAnova")
                 End Sub)
         Assert.Equal("12.250", Cell("A", 0))
         Assert.Equal("49.000", Cell("A", 3))
@@ -152,10 +136,10 @@ Public Class Multivariate2Tests
                     App.TypeSheet(cells)
                     g_frmMDIAnalysis.MAMG_CRText.PerformClick()
                     App.ChooseVariables(1, 2, 3)
-                    Press(g_frmCRText, "cmdSet")
+                    App.Press(g_frmCRText, "cmdSet")
                     Check(g_frmCRText, "rdbAdjust0")
                     Check(g_frmCRText, "rdbSellect1")
-                    Press(g_frmCRText, "cmdCR")
+                    App.Press(g_frmCRText, "cmdCR")
                 End Sub)
         Assert.Equal(0.367, CDbl(Cell("固有値", 1)) + CDbl(Cell("固有値", 2)), 2)
     End Sub
@@ -170,7 +154,7 @@ Public Class Multivariate2Tests
                     For Each kv In {({"txtIndustry", "2"}), ({"txtDomDemand", "1"}), ({"txtExport", "0"}), ({"txtImport", "0"}), ({"txtVImport", "0"}), ({"txtValue", "1"}), ({"txtError", "0"})}
                         SetText(g_frmIOAnalysis, kv(0), kv(1))
                     Next
-                    Press(g_frmIOAnalysis, "cmdLMatrix")
+                    App.Press(g_frmIOAnalysis, "cmdLMatrix")
                 End Sub)
         Assert.Equal({"1.400", "0.300", "0.800", "1.600"}, {Cell("A", 0), Cell("A", 1), Cell("B", 0), Cell("B", 1)})
     End Sub

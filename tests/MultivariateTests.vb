@@ -1,24 +1,8 @@
-Imports System.Reflection
-
 ''' <summary>
 ''' 分析 > 多変量解析他: each job opened from its menu item, fed data typed into the grid, run by its
 ''' buttons, and one shown figure checked against a value worked out by hand.
 ''' </summary>
 Public Class MultivariateTests
-    ''' <summary>A control of a form by its name (the designers declare most of them Friend).</summary>
-    Private Shared Function Ctl(f As Object, name As String) As Object
-        Dim flags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
-        Dim p = f.GetType().GetProperty(name, flags)
-        If p IsNot Nothing Then Return p.GetValue(f)
-        Return f.GetType().GetField(name, flags).GetValue(f)
-    End Function
-
-    Private Shared Sub Press(f As Object, ParamArray buttons As String())
-        For Each b In buttons
-            DirectCast(Ctl(f, b), Button).PerformClick()
-        Next
-    End Sub
-
     ''' <summary>Opens a job from its menu item on a new sheet, chooses the columns and presses the buttons.</summary>
     Private Shared Sub RunJob(cells As String(,), menu As Func(Of ToolStripItem), form As Func(Of Form), cols As Integer(), ParamArray buttons As String())
         App.Run(Sub()
@@ -26,9 +10,9 @@ Public Class MultivariateTests
                     menu().PerformClick()
                     If cols IsNot Nothing Then
                         App.ChooseVariables(cols)
-                        Press(form(), "cmdSet")
+                        App.Press(form(), "cmdSet")
                     End If
-                    Press(form(), buttons)
+                    App.Press(form(), buttons)
                 End Sub)
     End Sub
 
@@ -197,9 +181,9 @@ Public Class MultivariateTests
                     App.TypeSheet(cells)
                     g_frmMDIAnalysis.MAMC_Can.PerformClick()
                     App.ChooseVariables(1, 2)
-                    Press(g_frmStm_Can, "cmdSet")
-                    DirectCast(Ctl(g_frmStm_Can, "txtNo"), TextBox).Text = "1"
-                    Press(g_frmStm_Can, "cmdCanCorr")
+                    App.Press(g_frmStm_Can, "cmdSet")
+                    DirectCast(App.Member(g_frmStm_Can, "txtNo"), TextBox).Text = "1"
+                    App.Press(g_frmStm_Can, "cmdCanCorr")
                 End Sub)
         Assert.Equal("0.800", Cell("正準相関係数", 0))
     End Sub
@@ -213,7 +197,7 @@ Public Class MultivariateTests
                     g_frmStm_Anova.optData2.Checked = True
                     App.ChooseVariables(1, 2, 3)
                     g_frmStm_Anova.cmdSet.PerformClick()
-                    Press(g_frmStm_Anova, "cmdVar1")
+                    App.Press(g_frmStm_Anova, "cmdVar1")
                 End Sub)
         Assert.Contains("Ｆ統計値　　27.0000", App.ResultText())
         Assert.Equal("54.000", Cell("水準間", 0))
@@ -280,9 +264,9 @@ Public Class MultivariateTests
                     App.TypeSheet(cells)
                     g_frmMDIAnalysis.MAMR_NLReg.PerformClick()
                     App.ChooseVariables(1, 2)
-                    Press(g_frmMSquare_New, "cmdSet")
-                    DirectCast(Ctl(g_frmMSquare_New, "txtData"), TextBox).Text = "a*exp(b*'002x')"
-                    Press(g_frmMSquare_New, "cmdNLinear")
+                    App.Press(g_frmMSquare_New, "cmdSet")
+                    DirectCast(App.Member(g_frmMSquare_New, "txtData"), TextBox).Text = "a*exp(b*'002x')"
+                    App.Press(g_frmMSquare_New, "cmdNLinear")
                 End Sub)
         Assert.Equal(2.0, Num("A", 0), 3)
         Assert.Equal(0.5, Num("B", 0), 3)

@@ -3,10 +3,6 @@
 ''' a small sheet typed into the grid, with one figure checked by hand.
 ''' </summary>
 Public Class ORDecisionTests
-    Private Shared Function Menu(name As String) As ToolStripItem
-        Return g_frmMDIAnalysis.GetType().GetProperty(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).GetValue(g_frmMDIAnalysis)
-    End Function
-
     ''' <summary>Types a sheet given as rows of cells split by "," (or by "|" when the row holds one).</summary>
     Private Shared Sub Sheet(ParamArray rows As String())
         Dim cells = rows.Select(Function(r) r.Split(If(r.Contains("|"), "|"c, ","c))).ToArray()
@@ -28,7 +24,7 @@ Public Class ORDecisionTests
         ' max 3x + 5y, x <= 4, 2y <= 12, 3x + 2y <= 18: x = 2, y = 6, z = 36, dual prices 0, 1.5, 1.
         App.Run(Sub()
                     Sheet(",x,y,comp,rhs", "obj,3,5,0,MAX", "c1,1,0,<=,4", "c2,0,2,<=,12", "c3,3,2,<=,18")
-                    Menu("M_A_O_LP").PerformClick()
+                    App.Menu("M_A_O_LP").PerformClick()
                     g_frmLinear.cmdResult.PerformClick()
                 End Sub)
         Assert.Equal(36, Cell(0, 1), 3)
@@ -44,7 +40,7 @@ Public Class ORDecisionTests
         ' one input, one output: y/x = 2, 1.5, 1, so the CCR efficiencies are 1, 0.75, 0.5.
         App.Run(Sub()
                     Sheet(",x,y", "A,2,4", "B,4,6", "C,5,5")
-                    Menu("M_A_O_DEA").PerformClick()
+                    App.Menu("M_A_O_DEA").PerformClick()
                     App.ChooseVariables(1, 2)
                     g_frmDEA.cmdVar.PerformClick()
                     g_frmDEA.txtInput.Text = "1"
@@ -59,7 +55,7 @@ Public Class ORDecisionTests
     Public Sub DEAWithoutInputVariablesIsRefused()
         App.Run(Sub()
                     Sheet(",x,y", "A,2,4", "B,4,6", "C,5,5")
-                    Menu("M_A_O_DEA").PerformClick()
+                    App.Menu("M_A_O_DEA").PerformClick()
                     App.ChooseVariables(1, 2)
                     g_frmDEA.cmdVar.PerformClick()
                     g_frmDEA.txtInput.Text = "0"
@@ -72,7 +68,7 @@ Public Class ORDecisionTests
     Public Sub QueueShowsTheMM1TheoreticalValues()
         ' M/M/1 with arrival rate 3 and service rate 4: Lq = 9/4 = 2.25, L = 3, Wq = 0.75, P0 = 0.25.
         App.Run(Sub()
-                    Menu("M_A_O_Queue").PerformClick()
+                    App.Menu("M_A_O_Queue").PerformClick()
                     g_frmQueue.rdArrival2.Checked = True
                     g_frmQueue.rdService2.Checked = True
                     g_frmQueue.cmdRun.PerformClick()
@@ -84,7 +80,7 @@ Public Class ORDecisionTests
     <Fact>
     Public Sub InventorySimulationAveragesItsOrders()
         App.Run(Sub()
-                    Menu("M_A_O_Inventory").PerformClick()
+                    App.Menu("M_A_O_Inventory").PerformClick()
                     g_frmInventory.cmdSimuration.PerformClick()
                     g_frmResultGraph.Refresh()
                 End Sub)
@@ -103,7 +99,7 @@ Public Class ORDecisionTests
         ' A(3); B(2), C(4) after A; D(1) after B and C: the project takes 8 days and B has 2 days float.
         App.Run(Sub()
                     Sheet("|name|prev|days", "1|A||3", "2|B|A|2", "3|C|A|4", "4|D|B,C|1")
-                    Menu("M_A_O_Schedule").PerformClick()
+                    App.Menu("M_A_O_Schedule").PerformClick()
                     g_frmSchedule.cmdSchedule.PerformClick()
                 End Sub)
         Assert.Equal(8, Cell(3, 4))
@@ -116,7 +112,7 @@ Public Class ORDecisionTests
         ' A = [[3,0],[5,1]], B = [[3,5],[0,1]]: the only pure equilibrium is (row 2, column 2).
         App.Run(Sub()
                     Sheet(",c1,c2,c3,c4,c5", "r1,A=,3,0,,", "r2,,5,1,,", "r3,,,,,", "r4,B=,3,5,,", "r5,,0,1,,")
-                    Menu("MAO_Nash").PerformClick()
+                    App.Menu("MAO_Nash").PerformClick()
                     g_frmNash.cmdSetMat.PerformClick()
                     g_frmNash.cmbMat2.Text = "B"
                     g_frmNash.cmdDAns.PerformClick()
@@ -130,7 +126,7 @@ Public Class ORDecisionTests
         ' x = 1..5: mean 3, variance 2.5, so x = 1 lies (1 - 3)^2 / 2.5 = 1.6 away.
         App.Run(Sub()
                     Sheet(",x", "1,1", "2,2", "3,3", "4,4", "5,5")
-                    Menu("MAOC_Mahara").PerformClick()
+                    App.Menu("MAOC_Mahara").PerformClick()
                     App.ChooseVariables(1)
                     g_frmMahala.cmdSet.PerformClick()
                     g_frmMahala.txtBase.Text = "1"
@@ -146,7 +142,7 @@ Public Class ORDecisionTests
         ' mean 6.25, variance (divided by n) 11.4375: x = 4 scores 2.25^2 / 11.4375 = 0.443.
         App.Run(Sub()
                     Sheet(",x", "1,4", "2,5", "3,6", "4,5", "5,5", "6,4", "7,6", "8,15")
-                    Menu("MAOC_ADetection").PerformClick()
+                    App.Menu("MAOC_ADetection").PerformClick()
                     App.ChooseVariables(1)
                     g_frmADetection.cmdSet.PerformClick()
                     g_frmADetection.cmdNDetect.PerformClick()
@@ -161,7 +157,7 @@ Public Class ORDecisionTests
         ' the structure keeps A->{B,C}->D and drops A->D.
         App.Run(Sub()
                     Sheet(",A,B,C,D", "A,0,1,0,0", "B,0,0,1,0", "C,0,1,0,1", "D,0,0,0,0")
-                    Menu("M_A_E_ISM").PerformClick()
+                    App.Menu("M_A_E_ISM").PerformClick()
                     App.ChooseVariables(1, 2, 3, 4)
                     g_frmISM.cmdVar.PerformClick()
                     g_frmISM.cmdRMatrix.PerformClick()
@@ -182,7 +178,7 @@ Public Class ORDecisionTests
         ' [[0,2],[1,0]]: largest row and column sums are 2, so the direct matrix is [[0,1],[0.5,0]].
         App.Run(Sub()
                     Sheet(",A,B", "A,0,2", "B,1,0")
-                    Menu("M_A_E_Dematel").PerformClick()
+                    App.Menu("M_A_E_Dematel").PerformClick()
                     App.ChooseVariables(1, 2)
                     g_frmDematel.cmdSet.PerformClick()
                     g_frmDematel.cmdInf.PerformClick()
@@ -196,7 +192,7 @@ Public Class ORDecisionTests
         ' x2 fed by x1 with weight 0.5, dt 0.5, scale 0.1: x2 = 0.5 ^ (1 / (1 + 0.025 * 0.5)) = 0.5043.
         App.Run(Sub()
                     Sheet(",x1,x2", "init,0.5,0.5", "x1,0,0.5", "x2,0,0")
-                    Menu("M_A_E_KSIM").PerformClick()
+                    App.Menu("M_A_E_KSIM").PerformClick()
                     App.ChooseVariables(1, 2)
                     g_frmKSIM.cmdSet.PerformClick()
                     g_frmKSIM.cmdRun.PerformClick()
@@ -210,7 +206,7 @@ Public Class ORDecisionTests
         ' a is ranked 1, 1, 2 by three voters: 3 + 3 + 2 = 8 points, 2.667 on average.
         App.Run(Sub()
                     Sheet(",a,b,c", "v1,1,2,3", "v2,1,3,2", "v3,2,1,3")
-                    Menu("M_A_E_SocDM").PerformClick()
+                    App.Menu("M_A_E_SocDM").PerformClick()
                     App.ChooseVariables(1, 2, 3)
                     g_frmSocDM.cmdSet.PerformClick()
                     g_frmSocDM.cmdResRank.PerformClick()
@@ -224,7 +220,7 @@ Public Class ORDecisionTests
         ' x = 0: 1 of 4 is 1 (odds 1/3); x = 1: 3 of 4 (odds 3): slope ln 9 = 2.1972, intercept ln(1/3).
         App.Run(Sub()
                     Sheet(",y,x", "1,0,0", "2,0,0", "3,0,0", "4,1,0", "5,1,1", "6,1,1", "7,1,1", "8,0,1")
-                    Menu("MAD_Logistic").PerformClick()
+                    App.Menu("MAD_Logistic").PerformClick()
                     App.ChooseVariables(1, 2)
                     g_frmLogistic.cmdSet.PerformClick()
                     g_frmLogistic.cmdReset.PerformClick()
@@ -238,7 +234,7 @@ Public Class ORDecisionTests
     Public Sub PerceptronSeparatesTwoGroups()
         App.Run(Sub()
                     Sheet(",c,x,y", "1,a,1,1", "2,a,2,1", "3,a,1,2", "4,b,6,6", "5,b,7,6", "6,b,6,7")
-                    Menu("MAD_Perceptron").PerformClick()
+                    App.Menu("MAD_Perceptron").PerformClick()
                     App.ChooseVariables(1, 2, 3)
                     g_frmPerceptron.cmdSet.PerformClick()
                     g_frmPerceptron.cmdPerce.PerformClick()
@@ -254,7 +250,7 @@ Public Class ORDecisionTests
         ' Sxy = 21, Sxx = 10: y = 2.1 x + 0.9.
         App.Run(Sub()
                     Sheet(",y,x", "1,3,1", "2,5,2", "3,7,3", "4,10,4", "5,11,5")
-                    Menu("MAD_Reg").PerformClick()
+                    App.Menu("MAD_Reg").PerformClick()
                     App.ChooseVariables(1, 2)
                     g_frmStm_Reg.cmdSet.PerformClick()
                     g_frmStm_Reg.cmdReg.PerformClick()
@@ -267,7 +263,7 @@ Public Class ORDecisionTests
     Public Sub KMeansFindsTwoClusters()
         App.Run(Sub()
                     Sheet(",x,y", "1,1,1", "2,1.5,2", "3,1,1.5", "4,8,8", "5,9,8.5", "6,8.5,9")
-                    Menu("MAD_KMeans").PerformClick()
+                    App.Menu("MAD_KMeans").PerformClick()
                     App.ChooseVariables(1, 2)
                     g_frmKMeans.cmdSet.PerformClick()
                     g_frmKMeans.txtNCluster.Text = "2"
@@ -283,7 +279,7 @@ Public Class ORDecisionTests
     Public Sub BayesRatioEstimateFollowsTheBetaPosterior()
         ' 7 of 10 with a uniform prior: Beta(8, 4), posterior mean 8/12 = 0.667 (MCMC, so roughly).
         App.Run(Sub()
-                    Menu("MAB_Est1").PerformClick()
+                    App.Menu("MAB_Est1").PerformClick()
                     g_frmBayesEst1.rdbData3.Checked = True
                     g_frmBayesEst1.txtG1.Text = "7"
                     g_frmBayesEst1.txtG2.Text = "3"
@@ -298,7 +294,7 @@ Public Class ORDecisionTests
         ' n = 10, mean 5, known variance 4, prior N(0, 100): posterior mean
         ' (10 * 5 / 4) / (10 / 4 + 1 / 100) = 4.980, posterior sd 0.631 (MCMC, so roughly).
         App.Run(Sub()
-                    Menu("MAB_Est2").PerformClick()
+                    App.Menu("MAB_Est2").PerformClick()
                     g_frmBayesEst2.cmdBSet.PerformClick()
                     g_frmBayesSet.txtAband.Text = "1000"
                     g_frmBayesSet.txtUse.Text = "2000"
@@ -324,7 +320,7 @@ Public Class ORDecisionTests
         ' minimises 2 - f1/36 - f2/11, which is 1/11 = 0.091 at (2, 6).
         App.Run(Sub()
                     Sheet(",x,y,comp,rhs", "f1,3,5,0,MAX", "f2,2,1,0,MAX", "c1,1,0,<=,4", "c2,0,2,<=,12", "c3,3,2,<=,18")
-                    Menu("M_A_O_MLP").PerformClick()
+                    App.Menu("M_A_O_MLP").PerformClick()
                     g_frmMLinear.cmdRoad.PerformClick()
                     g_frmMLinear.cmdPayoff.PerformClick()
                 End Sub)
@@ -341,7 +337,7 @@ Public Class ORDecisionTests
     Public Sub KNearestNeighboursPredictsTheNearGroup()
         App.Run(Sub()
                     Sheet(",c,x,y", "1,a,1,1", "2,a,2,1", "3,a,1,2", "4,b,6,6", "5,b,7,6", "6,b,6,7")
-                    Menu("MAD_KNN").PerformClick()
+                    App.Menu("MAD_KNN").PerformClick()
                     App.ChooseVariables(1, 2, 3)
                     g_frmKNN.cmdSet.PerformClick()
                     g_frmKNN.cmdLoad.PerformClick()
@@ -360,7 +356,7 @@ Public Class ORDecisionTests
         ' below and takes both o2 and o3 above.
         App.Run(Sub()
                     Sheet(",d,a,b", "o1,y,1,1", "o2,y,1,2", "o3,n,1,2", "o4,n,2,1")
-                    Menu("M_A_E_Rough").PerformClick()
+                    App.Menu("M_A_E_Rough").PerformClick()
                     App.ChooseVariables(1, 2, 3)
                     g_frmRough.cmdVar.PerformClick()
                     g_frmRough.cmdUnder.PerformClick()
@@ -375,7 +371,7 @@ Public Class ORDecisionTests
         ' Y = 9, 11: Sm = 200, Ve = 2, SN = 10 log10(99 / 2) = 16.946 dB, sensitivity 10 log10 99 = 19.956.
         App.Run(Sub()
                     Sheet(",e1,e2", "1,9,11", "2,10,10")
-                    Menu("MAOC_PDesign").PerformClick()
+                    App.Menu("MAOC_PDesign").PerformClick()
                     App.ChooseVariables(1, 2)
                     g_frmPDesign.cmdSet.PerformClick()
                     g_frmPDesign.rdbStatic.Checked = True
@@ -393,7 +389,7 @@ Public Class ORDecisionTests
         ' UCL = 10.333 + 3.760 = 14.093.
         App.Run(Sub()
                     Sheet(",s1,s2", "1,9,11", "2,10,12", "3,11,9")
-                    Menu("MAOC_QC").PerformClick()
+                    App.Menu("MAOC_QC").PerformClick()
                     g_frmQC.cmdQGraph.PerformClick()
                     App.ChooseVariables(1, 2)
                     g_frmQGraph.cmdSet.PerformClick()
@@ -412,7 +408,7 @@ Public Class ORDecisionTests
         ' 0.143, lambda max 3, C.I. 0.
         App.Run(Sub()
                     Sheet(",C1,C2,C3", "Goal,1,1,1")
-                    Menu("M_A_E_AHP").PerformClick()
+                    App.Menu("M_A_E_AHP").PerformClick()
                     g_frmAHP.cmdCompare.PerformClick()
                     g_frmAHP.cmdPageset.PerformClick()
                     g_frmAHP.cmbField.SelectedIndex = 1

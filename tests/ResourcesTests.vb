@@ -3,10 +3,6 @@
 ''' title and sample pictures) open from their menu items without an exception.
 ''' </summary>
 Public Class ResourcesTests
-    Private Shared Function Member(form As Form, name As String) As Object
-        Return form.GetType().GetProperty(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic).GetValue(form)
-    End Function
-
     <Fact>
     Public Sub EachFormThatReadsResourcesOpensFromItsMenu()
         Dim main = {"M_A_E_AHP", "M_A_E_C_Chaos", "M_A_Correct", "M_A_O_DEA", "MASU_Data", "M_A_E_Dematel",
@@ -22,10 +18,10 @@ Public Class ResourcesTests
         App.Run(Sub()
                     App.TypeSheet(New String(,) {{"", "a", "b"}, {"1", "1", "2"}, {"2", "3", "5"}})
                     For Each item In main
-                        App.Click(Member(g_frmMDIAnalysis, item))
+                        App.Click(App.Member(g_frmMDIAnalysis, item))
                     Next
                     For Each item In grid
-                        App.Click(Member(g_frmGridEdit, item))
+                        App.Click(App.Member(g_frmGridEdit, item))
                     Next
                     Assert.Equal(11, g_frmGridEdit.ImageList1.Images.Count)
                     ' ３Ｄフォトメーカー merges its two sample pictures into one image.

@@ -4,10 +4,6 @@
 ''' the AHP page list: each opened from its menu item, with one figure checked by hand.
 ''' </summary>
 Public Class StructureAndDecisionTests
-    Private Shared Function Menu(name As String) As ToolStripItem
-        Return g_frmMDIAnalysis.GetType().GetProperty(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).GetValue(g_frmMDIAnalysis)
-    End Function
-
     Private Shared Function Table(rows As String()) As String(,)
         Dim cells = rows.Select(Function(r) r.Split(","c)).ToArray()
         Dim a(cells.Length - 1, cells(0).Length - 1) As String
@@ -71,7 +67,7 @@ Public Class StructureAndDecisionTests
                              "m,,,a3;22;2;0;2;,1,0,100,10,60,30,",
                              "x,a1;22;0;1;0;,,a2;22;1;1;2;,1,1,10,100,60,30,",
                              "y,,,,1,2,190,100,60,30,")
-                    Menu("MAMS_Path").PerformClick()
+                    App.Menu("MAMS_Path").PerformClick()
                     g_frmPath.rdbGrid.Checked = True
                     g_frmPath.cmdPath.PerformClick()
                 End Sub)
@@ -97,7 +93,7 @@ Public Class StructureAndDecisionTests
                           "100,,,,,,9,,,,,,",
                           "0,,,,,,9,,,,,,",
                           "20,,,,,,9,,,,,,")
-                    Menu("M_A_E_DTree").PerformClick()
+                    App.Menu("M_A_E_DTree").PerformClick()
                     g_frmDTree.rdbGrid.Checked = True
                     g_frmDTree.cmdRun.PerformClick()
                 End Sub)
@@ -110,7 +106,7 @@ Public Class StructureAndDecisionTests
         ' Δ = 10, A = 80, B = 150, C = 1200, D0 = 5, U0 = 1200: optimal measuring interval
         ' sqrt(2*1200*150/80) * 10/5 = 134.164, optimal adjustment limit (3*1200/80 * 25/1200 * 100)^0.25 = 3.112.
         App.Run(Sub()
-                    Menu("MAOC_QCOnLine").PerformClick()
+                    App.Menu("MAOC_QCOnLine").PerformClick()
                     g_frmQCOnLine.txtDelta.Text = "10"
                     g_frmQCOnLine.cmdRun.PerformClick()
                 End Sub)
@@ -123,7 +119,7 @@ Public Class StructureAndDecisionTests
         ' stock S = 100 with an inflow valve of 10 per step: after 5 steps S = 150.
         App.Run(Sub()
                     Sheet(",S,IN,type,value", "S,,,6,100", "IN,0;22;0,,18,10")
-                    Menu("M_A_O_SDynamics").PerformClick()
+                    App.Menu("M_A_O_SDynamics").PerformClick()
                     g_frmSDynamics.rdbGrid.Checked = True
                     g_frmSDynamics.txtMaxcount.Text = "5"
                     g_frmSDynamics.cmdInput.PerformClick()
@@ -145,7 +141,7 @@ Public Class StructureAndDecisionTests
                           "Revenue,,,,a0;22;0;2;3;,6,2,50,10,60,30,",
                           "×,a1;22;1;3;0;,a2;22;2;3;1;,,,15,3,50,50,30,30,")
                     AddSheet(",変量値,基準値,最小値,最大値,変動[0/1]", "Price,120,,,,", "Qty,3,,,,")
-                    Menu("M_A_E_Risk").PerformClick()
+                    App.Menu("M_A_E_Risk").PerformClick()
                     ' an open graphic editor makes it ask whether to write the diagram to the grid: no
                     If g_frmGraphEdit IsNot Nothing Then App.Answers.Enqueue(DialogResult.Cancel)
                     g_frmRisk.cmdVarOutput.PerformClick()
@@ -159,7 +155,7 @@ Public Class StructureAndDecisionTests
 
     <Fact>
     Public Sub KJOpensTheGraphicEditorWithTheKJPalette()
-        App.Run(Sub() Menu("M_A_E_KJ").PerformClick())
+        App.Run(Sub() App.Menu("M_A_E_KJ").PerformClick())
         Assert.True(g_frmGraphEdit.M_A_KJ.Checked)
         Assert.Equal("トレイ", g_frmGraphEdit.cmdSel1.Text)
     End Sub
@@ -169,7 +165,7 @@ Public Class StructureAndDecisionTests
         ' A 1 + 3 = 4, B 5, C 2: B comes first with 5, then A with 4.
         App.Run(Sub()
                     Sheet(",basket,amount", "1,A,1", "2,B,5", "3,A,3", "4,C,2")
-                    Menu("MAD_Basket").PerformClick()
+                    App.Menu("MAD_Basket").PerformClick()
                     App.ChooseVariables(1, 2)
                     g_frmBasket.cmdSet.PerformClick()
                     g_frmBasket.txtOrder.PerformClick()
@@ -185,7 +181,7 @@ Public Class StructureAndDecisionTests
     Public Sub ColourReductionBeforeKMeansIsRefused()
         ' 減色表示 pressed before K 平均法 (with 3 groups asked and no 3-group result shown).
         App.Run(Sub()
-                    Menu("MAD_KMeansColor").PerformClick()
+                    App.Menu("MAD_KMeansColor").PerformClick()
                     g_frmKMeansColor.txtGroup.Text = "3"
                     g_frmKMeansColor.cmdReduce.PerformClick()
                 End Sub)
@@ -199,7 +195,7 @@ Public Class StructureAndDecisionTests
         App.Run(Sub()
                     Sheet(",x,y", "1,1,3", "2,2,4", "3,3,8", "4,4,9", "5,5,13")
                     AddSheet(",x,y,E1", "x,,b1,", "y,,,", "E1,,e1,")
-                    Menu("MAMS_SEM").PerformClick()
+                    App.Menu("MAMS_SEM").PerformClick()
                     g_frmSEM.rdbGrid.Checked = True
                     g_frmSEM.rdbEst1.Checked = True
                     g_frmSEM.cmdAnalyze.PerformClick()
@@ -229,7 +225,7 @@ Public Class StructureAndDecisionTests
                                             d.cmdRun.PerformClick()
                                         End Sub)
                     g_frmGridEdit.M_I_RAdd.PerformClick()
-                    Menu("M_A_E_AHP").PerformClick()
+                    App.Menu("M_A_E_AHP").PerformClick()
                 End Sub)
         Assert.Equal(3, g_rownumber(0))
         Assert.Equal(4, g_frmAHP.cmbField.Items.Count)
