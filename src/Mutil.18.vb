@@ -542,7 +542,7 @@ L1:
         Else
             z = (mean - w) / Math.Sqrt(v)
         End If
-        Return 1 - norm_cdf(z)
+        Return pnorm_dist(z)
 err_:
         g_message = "確率の計算に問題があります。(pswil_dist)"
         Return G_DATAERROR
@@ -648,7 +648,7 @@ err_:
         sum = 0
         For i = 0 To m
             z = -8 + i * h
-            d = norm_cdf(z) - norm_cdf(z - w)
+            d = pnorm_dist(z - w) - pnorm_dist(z)
             wgt = If(i = 0 Or i = m, 1, If(i Mod 2 = 1, 4, 2))
             If d > 0 Then sum = sum + wgt * Math.Exp(-z * z / 2) / Math.Sqrt(2 * Math.PI) * d ^ (k - 1)
         Next i
@@ -658,83 +658,22 @@ err_:
     End Function
 
     ''' <summary>
-    ''' Standard normal distribution function Phi(z), through the complementary error function
-    ''' (Chebyshev fit, relative error below 1.2e-7).
-    ''' </summary>
-    Private Function norm_cdf(ByVal z As Double) As Double
-        Dim x As Double, t As Double, r As Double
-        x = Math.Abs(z) / Math.Sqrt(2.0#)
-        t = 1 / (1 + 0.5 * x)
-        r = t * Math.Exp(-x * x - 1.26551223 + t * (1.00002368 + t * (0.37409196 + t * (0.09678418 + _
-            t * (-0.18628806 + t * (0.27886807 + t * (-1.13520398 + t * (1.48851587 + _
-            t * (-0.82215223 + t * 0.17087277)))))))))
-        ' r is erfc(|z|/sqrt 2), so Phi(-|z|) = r/2.
-        If z >= 0 Then Return 1 - r / 2 Else Return r / 2
-    End Function
-
-    ''' <summary>
     ''' Upper alpha point of the t distribution with df degrees of freedom, by bisection on the
-    ''' upper tail probability 0.5 * I_(df/(df+t^2))(df/2, 1/2).
+    ''' upper tail probability pt_dist.
     ''' </summary>
     Private Function t_upper_quantile(ByVal df As Integer, ByVal alpha As Double) As Double
         Dim lo As Double, hi As Double, mid As Double, i As Integer
         lo = 0 : hi = 1
-        Do While t_upper(df, hi) > alpha
+        Do While pt_dist(df, hi) > alpha
             hi = hi * 2
             If hi > 1.0E+15 Then Exit Do
         Loop
         For i = 1 To 200
             mid = (lo + hi) / 2
-            If t_upper(df, mid) > alpha Then lo = mid Else hi = mid
+            If pt_dist(df, mid) > alpha Then lo = mid Else hi = mid
             If hi - lo <= 0.000000000001 * hi Then Exit For
         Next i
         Return (lo + hi) / 2
-    End Function
-
-    Private Function t_upper(ByVal df As Integer, ByVal t As Double) As Double
-        If t <= 0 Then Return 0.5
-        Return 0.5 * betai_m(df / 2.0#, 0.5, df / (df + t * t))
-    End Function
-
-    ''' <summary>
-    ''' Regularized incomplete beta function I_x(a, b), by its continued fraction.
-    ''' </summary>
-    Private Function betai_m(ByVal a As Double, ByVal b As Double, ByVal x As Double) As Double
-        Dim bt As Double
-        If x <= 0 Then Return 0.0#
-        If x >= 1 Then Return 1.0#
-        bt = Math.Exp(lgamma_m(a + b) - lgamma_m(a) - lgamma_m(b) + a * Math.Log(x) + b * Math.Log(1 - x))
-        If x < (a + 1) / (a + b + 2) Then
-            Return bt * betacf_m(a, b, x) / a
-        Else
-            Return 1 - bt * betacf_m(b, a, 1 - x) / b
-        End If
-    End Function
-
-    Private Function betacf_m(ByVal a As Double, ByVal b As Double, ByVal x As Double) As Double
-        Dim m As Integer, m2 As Integer, aa As Double, c As Double, d As Double, del As Double, h As Double
-        Const fpmin As Double = 1.0E-300
-        c = 1
-        d = 1 - (a + b) * x / (a + 1)
-        If Math.Abs(d) < fpmin Then d = fpmin
-        d = 1 / d
-        h = d
-        For m = 1 To 1000
-            m2 = 2 * m
-            aa = m * (b - m) * x / ((a + m2 - 1) * (a + m2))
-            d = 1 + aa * d : If Math.Abs(d) < fpmin Then d = fpmin
-            c = 1 + aa / c : If Math.Abs(c) < fpmin Then c = fpmin
-            d = 1 / d
-            h = h * d * c
-            aa = -(a + m) * (a + b + m) * x / ((a + m2) * (a + m2 + 1))
-            d = 1 + aa * d : If Math.Abs(d) < fpmin Then d = fpmin
-            c = 1 + aa / c : If Math.Abs(c) < fpmin Then c = fpmin
-            d = 1 / d
-            del = d * c
-            h = h * del
-            If Math.Abs(del - 1) < 0.000000000000001 Then Exit For
-        Next m
-        Return h
     End Function
 
     ''' <summary>
