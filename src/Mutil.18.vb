@@ -693,4 +693,55 @@ err_:
         Next j
         Return -tmp + Math.Log(2.5066282746310007 * ser / x)
     End Function
+
+    ''' <summary>
+    ''' Fisher's exact test on the 2×2 table in gs_catdata: all tables with the observed margins
+    ''' are listed, and those no more likely than the observed one are summed. One-sided (the tail
+    ''' on the side of the observed table) when gs_signif = 1, otherwise both tails, at most 1.
+    ''' </summary>
+    Public Function fisher22() As Double
+        Dim a, b, c, d, i, amin, amax, stzf As Integer
+        Dim r0, r1, c0, c1, n As Integer
+        Dim p, p1, p2, p3 As Double
+
+        a = gs_catdata(0, 0)
+        b = gs_catdata(0, 1)
+        c = gs_catdata(1, 0)
+        d = gs_catdata(1, 1)
+        r0 = a + b : r1 = c + d
+        c0 = a + c : c1 = b + d
+        n = a + b + c + d
+
+        p = Math.Exp(logfact(r0) + logfact(r1) + logfact(c0) + logfact(c1) - _
+            logfact(a) - logfact(b) - logfact(c) - logfact(d) - logfact(n))
+
+        amin = r0 - c1
+        If c0 - r1 > amin Then amin = c0 - r1
+        If amin < 0 Then amin = 0
+        amax = r0
+        If c0 < amax Then amax = c0
+
+        p2 = 0 : p3 = 0 : stzf = 1
+        For i = amin To amax
+            p1 = Math.Exp(logfact(r0) + logfact(r1) + logfact(c0) + logfact(c1) - _
+                logfact(i) - logfact(r0 - i) - logfact(c0 - i) - logfact(n - r0 - c0 + i) - logfact(n))
+            If p1 <= p And stzf = 1 Then
+                p2 = p2 + p1
+            ElseIf p1 <= p And stzf = 0 Then
+                p3 = p3 + p1
+            Else
+                stzf = 0
+            End If
+        Next i
+
+        If gs_signif = 1 Then
+            If a / r0 < c / r1 Then
+                Return p2
+            Else
+                Return p3
+            End If
+        End If
+        If p2 + p3 > 1 Then Return 1
+        Return p2 + p3
+    End Function
 End Module

@@ -27,6 +27,9 @@ Public Class CategoryFormsTests
                     g_frmSt_Category.cmdC2.PerformClick()
                     g_frmSt_Category.cmdC3.PerformClick()
                     Assert.True(g_frmSt_C1.optData2.Checked AndAlso g_frmSt_C2.optData3.Checked AndAlso g_frmSt_C3.optData2.Checked)
+                    ' χ2検定's own Fisher button on the same table gives the same two-sided P.
+                    g_frmSt_C2.cmdFisher.PerformClick()
+                    Assert.Contains("両側確率Ｐ（χ2検定に相当）　0.4857", App.ResultText())
                     App.ChooseVariables(1)
                     g_frmSt_Category.cmdSet.PerformClick()
                     g_frmSt_Category.cmdAuto.PerformClick()
