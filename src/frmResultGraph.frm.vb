@@ -699,9 +699,9 @@ ErrHandler:
 	Sub M_E_Copy_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles M_E_Copy.Click
 
 		copymode = 1
-		' Refresh paints at once, so pctGraph.Image holds the new bitmap before it goes to the
-		' clipboard.
-		Me.Refresh()
+		' pctGraph's own Refresh paints it at once (the form's does not reach it under Mono), so
+		' pctGraph.Image holds the new bitmap before it goes to the clipboard.
+		pctGraph.Refresh()
 
 		System.Windows.Forms.Clipboard.SetDataObject(pctGraph.Image)
 

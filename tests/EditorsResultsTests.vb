@@ -92,7 +92,7 @@ Public Class EditorsResultsTests
         Assert.Contains("不偏分散　　　　2.5000" & vbCrLf, shown)
         Assert.Contains("両側確率Ｐ　　　0.2302" & vbCrLf, shown)
         Assert.Equal(shown, IO.File.ReadAllText(file, System.Text.Encoding.Default))
-        Assert.Equal(shown, Clipboard.GetText())
+        Assert.Equal(shown, My.Computer.Clipboard.GetText())
         Assert.NotNull(NewPdf(before))
     End Sub
 
@@ -117,7 +117,7 @@ Public Class EditorsResultsTests
         Assert.Equal("1,16," & g_maxcolor, lines(0))
         Assert.StartsWith(",Basic16sp,Spring,Aqua,", lines(2))
         Assert.Equal("15" & New String(","c, g_maxcolor), lines(18))
-        Assert.StartsWith(vbTab & "Basic16sp" & vbTab & "Spring", Clipboard.GetText())
+        Assert.StartsWith(vbTab & "Basic16sp" & vbTab & "Spring", My.Computer.Clipboard.GetText())
         Assert.NotNull(NewPdf(before))
     End Sub
 

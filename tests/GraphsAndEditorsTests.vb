@@ -205,4 +205,52 @@ Public Class GraphsAndEditorsTests
         Assert.Contains("too much <@bad>homework<bad@>, bad", found)
         Assert.StartsWith("ファイルツリー>" & doc & ">the class was fun" & vbLf & "too much <@bad>homework<bad@>, bad", reopened)
     End Sub
+
+    <Fact>
+    Public Sub ColourReductionTakesTheCopiedHistogramAndGroupsItsWhiteAndBlue()
+        App.Run(Sub()
+                    CopyHistogram()
+                    App.Menu("MAD_KMeansColor").PerformClick()
+                    g_frmKMeansColor.cmdPicture.PerformClick()
+                    g_frmKMeansColor.txtGroup.Text = "2"
+                    g_frmKMeansColor.cmdKMeans.PerformClick()
+                End Sub)
+        ' the 508 x 362 = 183896 pixels of the picture fall into the white ground (Blue, Green, Red
+        ' 255, 255, 255) and the blue bars, whose mean the black lines and text darken a little
+        Assert.Equal(183896, CInt(App.ResultCell(0, 0)) + CInt(App.ResultCell(1, 0)))
+        Assert.Equal({"255", "255", "255"}, {App.ResultCell(0, 1), App.ResultCell(0, 2), App.ResultCell(0, 3)})
+        Assert.InRange(CInt(App.ResultCell(1, 1)), 230, 255)
+        Assert.InRange(CInt(App.ResultCell(1, 2)) + CInt(App.ResultCell(1, 3)), 0, 10)
+    End Sub
+
+    <Fact>
+    Public Sub BannerMakerBuildsItsPictureAndModelFromTheCopiedHistogram()
+        Dim ground = 0, size As Size
+        App.Run(Sub()
+                    CopyHistogram()
+                    Dim img = DirectCast(g_frmResultGraph.pctGraph.Image, Bitmap)
+                    For x = 0 To img.Width - 1
+                        For y = 0 To img.Height - 1
+                            If img.GetPixel(x, y).ToArgb() = Color.White.ToArgb() Then ground += 1
+                        Next
+                    Next
+                    g_frmMDIAnalysis.M_A_E_D_Banner3D.PerformClick()
+                    g_frmBanner3D.cmbVDiff.Text = "10"
+                    g_frmBanner3D.cmdMake.PerformClick()
+                    size = g_bmp.Size
+                    g_frmBanner3D.cmd3D.PerformClick()
+                End Sub)
+        ' the red layer moved 10 pixels right widens the 508 x 362 picture to 518 x 362, and the flat
+        ' model has one square for each of its 183896 pixels that is not the white ground
+        Assert.Equal(New Size(518, 362), size)
+        Assert.Equal(183896 - ground, g_3Dgraphrow)
+    End Sub
+
+    ''' <summary>A histogram of x = 4, 6, 5, 7, 8 (量的データの集計), copied with its 編集 > コピー.</summary>
+    Private Sub CopyHistogram()
+        App.TypeSheet(New String(,) {{"", "x"}, {"1", "4"}, {"2", "6"}, {"3", "5"}, {"4", "7"}, {"5", "8"}})
+        g_frmMDIAnalysis.M_A_S_QBase.PerformClick()
+        g_frmSt_QBase.cmdHist.PerformClick()
+        g_frmResultGraph.M_E_Copy.PerformClick()
+    End Sub
 End Class

@@ -133,7 +133,7 @@ Public Class ScienceTests
     <Fact>
     Public Sub BannerMakerTellsTheUserWhenTheClipboardHoldsNoPicture()
         App.Run(Sub()
-                    Clipboard.SetText("文字")
+                    My.Computer.Clipboard.SetText("文字")
                     g_frmMDIAnalysis.M_A_E_D_Banner3D.PerformClick()
                     g_frmBanner3D.cmdMake.PerformClick()
                     g_frmBanner3D.cmd3D.PerformClick()
@@ -147,7 +147,7 @@ Public Class ScienceTests
                     g_frmMDIAnalysis.M_A_E_D_Photo3D.PerformClick()
                     Dim p = g_frmPhoto3D
                     ' A paste with no picture on the clipboard keeps the sample picture.
-                    Clipboard.SetText("文字")
+                    My.Computer.Clipboard.SetText("文字")
                     p.cmdPaste1.PerformClick()
                     p.cmbColor.Text = "黒"
                     p.cmdRun.PerformClick()
