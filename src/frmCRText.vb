@@ -565,7 +565,7 @@ ErrorHandler:
             Next i
         Next j
         ' 列（row）の固有ベクトルに相関を掛ける
-        ReDim uvecw(ccat - 1, lcat - 1)
+        ReDim uvecw(rcat - 1, lcat - 1)
         For i = 0 To rcat - 1
             For j = 0 To lcat - 1
                 uvecw(i, j) = uvec(i, j) * Math.Sqrt(ival(j))

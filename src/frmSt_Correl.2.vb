@@ -411,7 +411,7 @@ Partial Friend Class frmSt_Correl
 
         Dim cname_data() As String
         ReDim cname_data(g_rownumber(g_currentpage) - 1)
-        Dim xc(), yc() As Double
+        Dim xc() As Double, yc() As String
         ReDim xc(g_rownumber(g_currentpage) - 1)
         ReDim yc(g_rownumber(g_currentpage) - 1)
 
@@ -502,7 +502,7 @@ ErrorHandler:
         'data のコピー（データシートから）
         Dim cname_data() As String
         ReDim cname_data(g_rownumber(g_currentpage) - 1)
-        Dim xc(), yc() As Double
+        Dim xc() As Double, yc() As String
         ReDim xc(g_rownumber(g_currentpage) - 1)
         ReDim yc(g_rownumber(g_currentpage) - 1)
         j = 0

@@ -137,9 +137,9 @@ Err1:
                 m1 = 0
                 For m2 = 0 To gs_recnumber(i) - 1
                     For k = 0 To gs_recnumber(j) - 1
-                        If gs_data(m2, i) < gs_data(k, j) Then
+                        If CDbl(gs_data(m2, i)) < CDbl(gs_data(k, j)) Then
                             m1 = m1 + 1
-                        ElseIf gs_data(m2, i) = gs_data(k, j) Then
+                        ElseIf CDbl(gs_data(m2, i)) = CDbl(gs_data(k, j)) Then
                             m1 = m1 + 0.5
                         End If
                     Next

@@ -287,7 +287,7 @@ errcolumn:
             prereg(j).df = recnum - gs_varnumber
             ' gs_signif 0 or 2 gives a two-sided p-value by doubling pt_dist.
             If gs_signif = 0 Or gs_signif = 2 Then
-                wrk = 2 * pt_dist(prereg(j).df, prereg(j).t)
+                wrk = 2 * pt_dist(prereg(j).df, Math.Abs(prereg(j).t))
             Else
                 wrk = pt_dist(prereg(j).df, prereg(j).t)
             End If
@@ -355,11 +355,11 @@ errcolumn:
     End Function
 
     ''' <summary>
-    ''' Complement of pnorm_dist. set_torbit divides by it for lower censoring, and by 1 minus it
-    ''' for upper censoring.
+    ''' Complement of pnorm_dist, taken as its value at -x so that far tails do not round to 0.
+    ''' set_torbit divides by it for lower censoring, and by pnorm_dist itself for upper censoring.
     ''' </summary>
     Private Function nsdist(ByVal x As Double) As Double
-        nsdist = 1 - pnorm_dist(x)
+        nsdist = pnorm_dist(-x)
 
     End Function
     ''' <summary>
@@ -446,7 +446,7 @@ errcolumn:
                 ' flipped for upper censoring. This lets the same score and Hessian formulas below
                 ' serve both directions unchanged.
                 If upper = 1 Then
-                    bote1(k) = -nsfunc((vdelta - (bote(k))) / bs) / (1 - nsdist((vdelta - bote(k)) / bs))
+                    bote1(k) = -nsfunc((vdelta - (bote(k))) / bs) / pnorm_dist((vdelta - bote(k)) / bs)
                 Else
                     bote1(k) = nsfunc((vdelta - (bote(k))) / bs) / nsdist((vdelta - bote(k)) / bs)
                 End If

@@ -355,6 +355,15 @@ Public Class BasicStatsTests
         Assert.Contains("Ｊ統計値　　27.0000", App.ResultText())
         Assert.Contains("統計量平均　13.5000", App.ResultText())
         Assert.Contains("統計量分散　20.2500", App.ResultText())
+        ' 7 8 9 | 10 11 12, run again in the open window: the values are compared as numbers, not as
+        ' text, so all 9 pairs increase
+        App.Run(Sub()
+                    App.TypeSheet(Columns({"g", "y"}, {"1", "7"}, {"1", "8"}, {"1", "9"}, {"2", "10"}, {"2", "11"}, {"2", "12"}))
+                    App.ChooseVariables(1, 2)
+                    g_frmStm_Trend.cmdSet.PerformClick()
+                    g_frmStm_Trend.cmdJonck.PerformClick()
+                End Sub)
+        Assert.Contains("Ｊ統計値　　9.0000", App.ResultText())
     End Sub
 
     <Fact>
@@ -575,5 +584,19 @@ Public Class BasicStatsTests
                     g_frmSt_Q3.cmdTest.PerformClick()
                 End Sub)
         Assert.Contains("変数を２つ以上選択して下さい。", App.Messages)
+    End Sub
+
+    <Fact>
+    Public Sub RegressionOfGroupDataShowsPredictionsAndResiduals()
+        App.Run(Sub()
+                    App.TypeSheet(Columns({"y", "x"}, {"2", "1"}, {"4", "2"}, {"5", "3"}, {"4", "4"}, {"5", "5"}))
+                    g_frmMDIAnalysis.M_A_S_Correl.PerformClick()
+                    App.ChooseVariables(1, 2)
+                    g_frmSt_Correl.cmdSet.PerformClick()
+                    g_frmSt_Correl.cmdZan.PerformClick()
+                End Sub)
+        ' y on x: slope 6/10 = 0.6, intercept 4 - 0.6*3 = 2.2; row 1: 2.2 + 0.6 = 2.8, residual 2 - 2.8 = -0.8
+        Assert.Equal("2.800", App.ResultCell(0, 1))
+        Assert.Equal("-0.800", App.ResultCell(0, 2))
     End Sub
 End Class

@@ -142,6 +142,14 @@ Public Class Multivariate2Tests
                     App.Press(g_frmCRText, "cmdCR")
                 End Sub)
         Assert.Equal(0.367, CDbl(Cell("固有値", 1)) + CDbl(Cell("固有値", 2)), 2)
+        ' More texts than words, [[10,2,3],[3,8,4]], run again in the open window: the one eigenvalue
+        ' of its transpose, chi^2/n = 7.512/30
+        App.Run(Sub()
+                    App.TypeSheet(New String(,) {{"", "p", "q", "r"}, {"A", "10", "2", "3"}, {"B", "3", "8", "4"}})
+                    App.ChooseVariables(1, 2, 3)
+                    App.Press(g_frmCRText, "cmdSet", "cmdCR")
+                End Sub)
+        Assert.Equal({"0.250", "0.000"}, {Cell("固有値", 1), Cell("固有値", 2)})
     End Sub
 
     <Fact>

@@ -63,6 +63,17 @@ Public Class MultivariateTests
         Assert.Equal(0.8, Num("x", 0), 4)
         Assert.Equal(0.8667, Num("切片", 0), 4)
         Assert.Equal(1.1643, Num("σ", 0), 3)
+        ' y = 0,0,1,3,3,6,8,9 on x = 1..8, two at the floor and the top ones many sigmas above it. Least
+        ' squares: intercept -2.5714 with t = -3.7612 on 6 df, two-sided p = 0.0094. The Tobit
+        ' likelihood (maximised by Newton's method in python) peaks at b = 1.6717, a = -4.2065,
+        ' sigma = 0.5604.
+        cells = New String(,) {{"", "y", "x"}, {"1", "0", "1"}, {"2", "0", "2"}, {"3", "1", "3"}, {"4", "3", "4"}, {"5", "3", "5"}, {"6", "6", "6"}, {"7", "8", "7"}, {"8", "9", "8"}}
+        RunJob(cells, Function() g_frmMDIAnalysis.ToolStripMenuItem1, Function() g_frmTorbitReg, {1, 2}, "cmdReg")
+        Assert.Equal("0.0094", Cell("切片", 4))
+        App.Run(Sub() App.Press(g_frmTorbitReg, "cmdTReg"))
+        Assert.Equal(1.6717, Num("x", 0), 4)
+        Assert.Equal(-4.2065, Num("切片", 0), 4)
+        Assert.Equal(0.5604, Num("σ", 0), 4)
     End Sub
 
     <Fact>
