@@ -515,10 +515,13 @@ ErrorHandler: 'エラーが発生したときの処理
         g_message = "処理できません。"
 
         Dim i, j, k As Integer
+        Dim gs_Cratio, fval As Integer
+        Dim a, b, c, d As Integer
 
         Dim ja, ia As Integer
         Dim tatesum As Double
-        Dim p2d As Double
+        Dim p, p1, p2, p3, p2d As Double
+        Dim stzf, gs_itest As Integer
 
         If optData1.Checked = True Then                 '先頭数値データ指示
             ' Exactly two variables are needed, one for rows and one for columns.
@@ -575,6 +578,23 @@ ErrorHandler: 'エラーが発生したときの処理
             g_message = "2×2分割表以外では扱えません。"
             GoTo ErrorHandler
         End If
+        Dim xx(ia - 1) As Double
+        Dim yy(ja - 1) As Double
+
+        For i = 0 To ia - 1             '行の合計を求める
+            xx(i) = 0
+            For j = 0 To ja - 1
+                xx(i) = xx(i) + gs_catdata(i, j)
+            Next
+        Next
+
+        For j = 0 To ja - 1             '列の合計を求める  
+            yy(j) = 0
+            For i = 0 To ia - 1
+                yy(j) = yy(j) + gs_catdata(i, j)
+            Next
+        Next
+
         tatesum = 0
         For i = 0 To ia - 1             'データ総数 
             For j = 0 To ja - 1
@@ -582,7 +602,72 @@ ErrorHandler: 'エラーが発生したときの処理
             Next
         Next
 
-        p2d = fisher22()
+        a = gs_catdata(0, 0)
+        b = gs_catdata(0, 1)
+        c = gs_catdata(1, 0)
+        d = gs_catdata(1, 1)
+
+        'ln p = lnf[a+b]+lnf[c+d]+lnf[a+c]+lnf[b+d]-lnf[a]-lnf[b]-lnf[c]-lnf[d]-lnf[N]
+        Dim lnp As Double
+        ' Log factorials keep the probability of the observed table in range for large counts.
+        ' Example: a=1, b=2, c=3, d=4 gives p = 3!·7!·4!·6!/(1!·2!·3!·4!·10!) = 0.5.
+        lnp = logfact(a + b) + logfact(c + d) + logfact(a + c) + logfact(b + d) - _
+            logfact(a) - logfact(b) - logfact(c) - logfact(d) - logfact(tatesum)
+        p = Math.Exp(lnp)
+
+        ' gs_itest picks the one-sided tail. It is 1 when the first row's share in the first
+        ' column is below the second row's, which selects p2 (small a); otherwise p3.
+        If a / (a + b) < c / (c + d) Then
+            gs_itest = 1
+        Else
+            gs_itest = 0
+        End If
+
+        ' The highest a is the smaller of the first row total and the first column total.
+        If xx(0) <= yy(0) Then
+            gs_Cratio = xx(0)
+        Else
+            gs_Cratio = yy(0)
+        End If
+
+        p2 = 0.0#
+        p3 = 0.0#
+
+        stzf = 1
+
+        ' The lowest a is max(0, row0 − col1, col0 − row1); any lower value would make b, c or d
+        ' negative.
+        If xx(0) - yy(1) >= yy(0) - xx(1) Then
+            fval = xx(0) - yy(1)
+        Else
+            fval = yy(0) - xx(1)
+        End If
+
+        If fval < 0 Then fval = 0
+
+        For i = fval To gs_Cratio
+            a = i
+            b = xx(0) - a
+            c = yy(0) - a
+            d = tatesum - a - b - c
+
+            'ln p1 = lnf[a+b]+lnf[c+d]+lnf[a+c]+lnf[b+d]-lnf[a]-lnf[b]-lnf[c]-lnf[d]-lnf[N]
+            Dim lnp1 As Double
+            ' Same formula, but the margins come from xx and yy, which stay fixed while a changes;
+            ' b, c and d follow from them.
+            lnp1 = logfact(xx(0)) + logfact(xx(1)) + logfact(yy(0)) + logfact(yy(1)) - _
+                logfact(a) - logfact(b) - logfact(c) - logfact(d) - logfact(tatesum)
+            p1 = Math.Exp(lnp1)
+
+            'P値がしきい値以下の場合
+            If p1 <= p And stzf = 1 Then
+                p2 = p2 + p1
+            ElseIf p1 <= p And stzf = 0 Then
+                p3 = p3 + p1
+            Else
+                stzf = 0
+            End If
+        Next i
 
         Dim rtext As String
         rtext = "Fisher正確確率検定結果"
@@ -608,9 +693,17 @@ ErrorHandler: 'エラーが発生したときの処理
         ' Only gs_signif = 1 gives a one-sided P here; 0 takes the two-sided branch, whereas
         ' cmdTest_Click treats 0 and 1 alike.
         If gs_signif = 1 Then
+            If gs_itest = 1 Then
+                p2d = p2
+            Else
+                p2d = p3
+            End If
             rtext = "片側確率Ｐ　" & Format(p2d, "0.0000")
             Call resprint(rtext)
         Else
+            p2d = p2 + p3
+            ' Summed probabilities can pass 1 by rounding.
+            If p2d > 1 Then p2d = 1
             rtext = "両側確率Ｐ（χ2検定に相当）　" & Format(p2d, "0.0000")
             Call resprint(rtext)
         End If

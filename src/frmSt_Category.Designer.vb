@@ -31,8 +31,6 @@ Partial Class frmSt_Category
     Public WithEvents cmdC1 As System.Windows.Forms.Button
     Public WithEvents cmdC2 As System.Windows.Forms.Button
     Public WithEvents cmdC3 As System.Windows.Forms.Button
-    Friend WithEvents cmdAuto As System.Windows.Forms.Button
-    Friend WithEvents Label22 As System.Windows.Forms.Label
     'メモ: 以下のプロシージャは Windows フォーム デザイナで必要です。
     'Windows フォーム デイザイナを使用して変更できます。  
     'コード エディタを使って変更しないでください。
@@ -49,8 +47,6 @@ Partial Class frmSt_Category
         Me.cmdC1 = New System.Windows.Forms.Button()
         Me.cmdC2 = New System.Windows.Forms.Button()
         Me.cmdC3 = New System.Windows.Forms.Button()
-        Me.cmdAuto = New System.Windows.Forms.Button()
-        Me.Label22 = New System.Windows.Forms.Label()
         Me.SuspendLayout()
         '
         'Label1
@@ -129,14 +125,6 @@ Partial Class frmSt_Category
         Me.cmdC2.TabIndex = 8
         Me.cmdC2.Text = "χ2検定"
         '
-        'cmdAuto
-        '
-        Me.cmdAuto.Location = New System.Drawing.Point(318, 110)
-        Me.cmdAuto.Name = "cmdAuto"
-        Me.cmdAuto.Size = New System.Drawing.Size(67, 28)
-        Me.cmdAuto.TabIndex = 9
-        Me.cmdAuto.Text = "自動"
-        '
         'Label4
         '
         Me.Label4.Location = New System.Drawing.Point(16, 152)
@@ -153,22 +141,12 @@ Partial Class frmSt_Category
         Me.cmdC3.TabIndex = 11
         Me.cmdC3.Text = "マクネマー検定"
         '
-        'Label22
-        '
-        Me.Label22.Location = New System.Drawing.Point(16, 186)
-        Me.Label22.Name = "Label22"
-        Me.Label22.Size = New System.Drawing.Size(370, 30)
-        Me.Label22.TabIndex = 12
-        Me.Label22.Text = "「自動」は2×2分割表で期待度数5未満があればFisher正確確率検定、それ以外はχ2検定です。"
-        '
         'frmSt_Category
         '
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 12)
-        Me.ClientSize = New System.Drawing.Size(404, 226)
-        Me.Controls.Add(Me.Label22)
+        Me.ClientSize = New System.Drawing.Size(404, 186)
         Me.Controls.Add(Me.cmdC3)
         Me.Controls.Add(Me.Label4)
-        Me.Controls.Add(Me.cmdAuto)
         Me.Controls.Add(Me.cmdC2)
         Me.Controls.Add(Me.Label3)
         Me.Controls.Add(Me.cmdC1)

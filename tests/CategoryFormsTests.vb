@@ -8,33 +8,21 @@ Public Class CategoryFormsTests
     Private Shared ReadOnly Table As String(,) = {{"", "A", "B", "C"}, {"男", "10", "20", "30"}, {"女", "25", "15", "5"}}
 
     <Fact>
-    Public Sub CategoryMenuRunsTheTestThatFitsEachTableAndOpensEachTest()
+    Public Sub CategoryMenuOpensEachTestWithItsDataForm()
         App.Run(Sub()
-                    App.TypeSheet(Table)
+                    ' 3 1 / 1 3: tables as or less likely than 16/70 are a = 0, 1, 3, 4: 34/70 = 0.4857.
+                    App.TypeSheet(New String(,) {{"", "効果あり", "効果なし"}, {"処置", "3", "1"}, {"対照", "1", "3"}})
                     g_frmMDIAnalysis.M_A_S_C_Menu.PerformClick()
                     g_frmSt_Category.optData2.Checked = True
-                    App.ChooseVariables(1, 2, 3)
-                    g_frmSt_Category.cmdSet.PerformClick()
-                    g_frmSt_Category.cmdAuto.PerformClick()
-                    Assert.Equal({"15.00", "χ2検定", "21.0875", "0.0000"}, Enumerable.Range(0, 4).Select(Function(c) App.ResultCell(0, c)).ToArray())
-                    ' 3 1 / 1 3: min expected 4*4/8 = 2; tables as or less likely than 16/70 are a = 0, 1, 3, 4: 34/70 = 0.4857.
-                    App.TypeSheet(New String(,) {{"", "効果あり", "効果なし"}, {"処置", "3", "1"}, {"対照", "1", "3"}})
                     App.ChooseVariables(1, 2)
                     g_frmSt_Category.cmdSet.PerformClick()
-                    g_frmSt_Category.cmdAuto.PerformClick()
-                    Assert.Equal({"2.00", "Fisher正確確率検定", "0.4857"}, {App.ResultCell(0, 0), App.ResultCell(0, 1), App.ResultCell(0, 3)})
                     g_frmSt_Category.cmdC1.PerformClick()
                     g_frmSt_Category.cmdC2.PerformClick()
                     g_frmSt_Category.cmdC3.PerformClick()
                     Assert.True(g_frmSt_C1.optData2.Checked AndAlso g_frmSt_C2.optData3.Checked AndAlso g_frmSt_C3.optData2.Checked)
-                    ' χ2検定's own Fisher button on the same table gives the same two-sided P.
                     g_frmSt_C2.cmdFisher.PerformClick()
                     Assert.Contains("両側確率Ｐ（χ2検定に相当）　0.4857", App.ResultText())
-                    App.ChooseVariables(1)
-                    g_frmSt_Category.cmdSet.PerformClick()
-                    g_frmSt_Category.cmdAuto.PerformClick()
                 End Sub)
-        Assert.Contains("変数を２つ以上選んで下さい。", App.Messages)
     End Sub
 
     <Fact>
