@@ -98,7 +98,7 @@ L1:
         End If
         For i = 0 To n - 1
             For j = 0 To n - 1
-                ainv(i, j).x = If(i = j, 1.0#, 0.0#)
+                If i = j Then ainv(i, j).x = 1.0# Else ainv(i, j).x = 0.0#
                 ainv(i, j).y = 0.0#
             Next j
         Next i
@@ -343,7 +343,7 @@ L1:
             For j = 0 To n - 1
                 ' The symmetric part is used, so a slightly unsymmetric input is averaged.
                 w(i, j) = (a(i, j) + a(j, i)) / 2
-                v(i, j) = If(i = j, 1.0#, 0.0#)
+                If i = j Then v(i, j) = 1.0# Else v(i, j) = 0.0#
             Next j
         Next i
 
@@ -407,7 +407,7 @@ L1:
                 s = s + v(i, k)
             Next i
             For i = 0 To n - 1
-                evec(i, j) = If(s < 0, -v(i, k), v(i, k))
+                If s < 0 Then evec(i, j) = -v(i, k) Else evec(i, j) = v(i, k)
             Next i
         Next j
         igen_vector2 = True
@@ -567,7 +567,7 @@ err_:
         End If
         df = n - 2
         For k = 0 To 1
-            alpha = If(k = 0, 0.05, 0.01)
+            If k = 0 Then alpha = 0.05 Else alpha = 0.01
             tq = t_upper_quantile(df, alpha / n)
             crit(k) = (n - 1) / Math.Sqrt(n) * Math.Sqrt(tq * tq / (df + tq * tq))
         Next k
@@ -629,7 +629,7 @@ err_:
         For i = 0 To m
             s = lo + i * h
             If s > 0 Then
-                wgt = If(i = 0 Or i = m, 1, If(i Mod 2 = 1, 4, 2))
+                If i = 0 Or i = m Then wgt = 1 Else If i Mod 2 = 1 Then wgt = 4 Else wgt = 2
                 sum = sum + wgt * Math.Exp(c + (df - 1) * Math.Log(s) - df * s * s / 2) * prange(q * s, k)
             End If
         Next i
@@ -649,7 +649,7 @@ err_:
         For i = 0 To m
             z = -8 + i * h
             d = pnorm_dist(z - w) - pnorm_dist(z)
-            wgt = If(i = 0 Or i = m, 1, If(i Mod 2 = 1, 4, 2))
+            If i = 0 Or i = m Then wgt = 1 Else If i Mod 2 = 1 Then wgt = 4 Else wgt = 2
             If d > 0 Then sum = sum + wgt * Math.Exp(-z * z / 2) / Math.Sqrt(2 * Math.PI) * d ^ (k - 1)
         Next i
         sum = k * sum * h / 3

@@ -30,12 +30,13 @@ Public Class frm3DEdit
         g_message = "3次元データの作成に問題があります。"
         Dim lines() As String
         Dim vals() As String
-        Dim shapes As New List(Of String())
-        Dim i, j, n, maxn As Integer
+        Dim shapes() As String
+        Dim i, j, n, maxn, ns As Integer
 
         ' 入力の読み込み (空行は飛ばす)
         lines = Split(Replace(txtData.Text, vbCr, ""), vbLf)
         maxn = 0
+        ns = 0
         For i = 0 To UBound(lines)
             If Trim(lines(i)) <> "" Then
                 vals = Split(DelSpace(lines(i)), ",")
@@ -43,11 +44,13 @@ Public Class frm3DEdit
                     g_message = "座標は x,y,z の組で入力して下さい。（" & Format(i + 1, "") & "行目）"
                     GoTo ErrorHandler
                 End If
-                shapes.Add(vals)
+                ReDim Preserve shapes(ns)
+                shapes(ns) = DelSpace(lines(i))
+                ns = ns + 1
                 If (UBound(vals) + 1) \ 3 > maxn Then maxn = (UBound(vals) + 1) \ 3
             End If
         Next i
-        If shapes.Count = 0 Then
+        If ns = 0 Then
             g_message = "座標を入力して下さい。"
             GoTo ErrorHandler
         End If
@@ -55,7 +58,7 @@ Public Class frm3DEdit
         ' モデルの設定
         g_3Dgraphcaption = "３Ｄエディット"
         g_3Dgraphtype = 3
-        g_3Dgraphrow = shapes.Count
+        g_3Dgraphrow = ns
         ' A line keeps its width in column 9, so the table is at least 9 columns wide.
         g_3Dgraphcol = 2 + 3 * maxn
         If g_3Dgraphcol < 9 Then g_3Dgraphcol = 9
@@ -67,13 +70,14 @@ Public Class frm3DEdit
             g_3Dgraphdata(0, 3 * j + 4) = "y" & Format(j + 1, "")
             g_3Dgraphdata(0, 3 * j + 5) = "z" & Format(j + 1, "")
         Next j
-        For i = 0 To shapes.Count - 1
-            n = (UBound(shapes(i)) + 1) \ 3
+        For i = 0 To ns - 1
+            vals = Split(shapes(i), ",")
+            n = (UBound(vals) + 1) \ 3
             g_3Dgraphdata(i + 1, 0) = i + 1
             g_3Dgraphdata(i + 1, 1) = n
             g_3Dgraphdata(i + 1, 2) = 1
             For j = 0 To 3 * n - 1
-                g_3Dgraphdata(i + 1, j + 3) = CDbl(shapes(i)(j))
+                g_3Dgraphdata(i + 1, j + 3) = CDbl(vals(j))
             Next j
             If n = 2 Then g_3Dgraphdata(i + 1, 9) = 1
         Next i

@@ -135,47 +135,30 @@ Partial Class frmISM
             Next
         Next
 
-        ' Level of a node: 1 for a node that nothing reaches, else one more than the highest level
-        ' among the nodes that reach it. The condensed graph has no cycles, so this ends.
-        Dim lev(scol - 1) As Integer, maxlev As Integer
-        For i = 0 To scol - 1
-            lev(i) = 1
-        Next
-        Do
-            changed = False
-            For i = 0 To scol - 1
-                For j = 0 To scol - 1
-                    If i <> j And ca(i, j) <> "" And lev(j) < lev(i) + 1 Then
-                        lev(j) = lev(i) + 1 : changed = True
-                    End If
-                Next
+        ' set_hierarchy lists the variables in level order from the top, the members of a condensed
+        ' node together and in their own order; ord(pos) is the condensed node at position pos.
+        Dim ai(n - 1, n - 1) As Integer, ord(scol - 1) As Integer
+        For i = 0 To n - 1
+            For j = 0 To n - 1
+                If r(i, j) <> "" Then ai(i, j) = 1 Else ai(i, j) = 0
             Next
-        Loop While changed
-        maxlev = 0
-        For i = 0 To scol - 1
-            If lev(i) > maxlev Then maxlev = lev(i)
         Next
-        ' ord(pos) is the condensed node at position pos, by level and then by first member.
-        Dim ord(scol - 1) As Integer
-        k = 0
-        For m = 1 To maxlev
-            For i = 0 To scol - 1
-                If lev(i) = m Then ord(k) = i : k = k + 1
-            Next
+        ReDim sellist(n - 1)
+        If set_hierarchy(n, ai, sellist) = 1 Then GoTo error1
+        ord(0) = grp(sellist(0))
+        k = 1
+        For i = 1 To n - 1
+            If grp(sellist(i)) <> grp(sellist(i - 1)) Then ord(k) = grp(sellist(i)) : k = k + 1
         Next
 
         ReDim nvar(scol - 1)
-        ReDim sellist(n - 1)
         ReDim sname1(scol - 1)
         ReDim sname2(scol - 1)
-        k = 0
         For m = 0 To scol - 1
             nvar(m) = 0
             sname1(m) = "" : sname2(m) = ""
             For i = 0 To n - 1
                 If grp(i) = ord(m) Then
-                    sellist(k) = i
-                    k = k + 1
                     nvar(m) = nvar(m) + 1
                     If nvar(m) > 1 Then sname1(m) = sname1(m) & "," : sname2(m) = sname2(m) & ","
                     sname1(m) = sname1(m) & g_grid(g_currentpage, gs_vardata(i), 0)

@@ -236,7 +236,7 @@ Public Class frmQCClaim
             g_frmResultText.Dispose()
         End If
         g_frmResultText = New frmResultText
-        Return
+        Exit Sub
 err_Renamed:
         MsgBox(g_message, MsgBoxStyle.Exclamation)
     End Sub

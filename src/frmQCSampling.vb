@@ -179,7 +179,7 @@ Public Class frmQCSampling
         g_frmResultGraph.graph_point = 0
         g_frmResultGraph.graph_notes = 0
         g_frmResultGraph.Refresh()
-        Return
+        Exit Sub
 err_Renamed:
         MsgBox(g_message, MsgBoxStyle.Exclamation)
     End Sub

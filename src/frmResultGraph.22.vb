@@ -25,7 +25,7 @@ Partial Friend Class frmResultGraph
 		Dim d31 As Object
 		'最小值，最大值の取得
         Dim xstart As Double = graph_double(0)
-        ' g_double layout: 0/2/4 are x start, x last and x tick step. 1/3/5 are the same for y. 6
+        ' graph_double layout: 0/2/4 are x start, x last and x tick step. 1/3/5 are the same for y. 6
         ' is the first x tick. -9.99999999E+99 in 1 or 6 means "not set".
         Dim xlast As Double = graph_double(2)
         Dim xfirst As Double
