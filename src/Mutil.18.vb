@@ -98,7 +98,7 @@ L1:
         End If
         For i = 0 To n - 1
             For j = 0 To n - 1
-                ainv(i, j).x = If(i = j, 1.0#, 0.0#)
+                If i = j Then ainv(i, j).x = 1.0# Else ainv(i, j).x = 0.0#
                 ainv(i, j).y = 0.0#
             Next j
         Next i
@@ -343,7 +343,7 @@ L1:
             For j = 0 To n - 1
                 ' The symmetric part is used, so a slightly unsymmetric input is averaged.
                 w(i, j) = (a(i, j) + a(j, i)) / 2
-                v(i, j) = If(i = j, 1.0#, 0.0#)
+                If i = j Then v(i, j) = 1.0# Else v(i, j) = 0.0#
             Next j
         Next i
 
@@ -407,7 +407,7 @@ L1:
                 s = s + v(i, k)
             Next i
             For i = 0 To n - 1
-                evec(i, j) = If(s < 0, -v(i, k), v(i, k))
+                If s < 0 Then evec(i, j) = -v(i, k) Else evec(i, j) = v(i, k)
             Next i
         Next j
         igen_vector2 = True
@@ -567,7 +567,7 @@ err_:
         End If
         df = n - 2
         For k = 0 To 1
-            alpha = If(k = 0, 0.05, 0.01)
+            If k = 0 Then alpha = 0.05 Else alpha = 0.01
             tq = t_upper_quantile(df, alpha / n)
             crit(k) = (n - 1) / Math.Sqrt(n) * Math.Sqrt(tq * tq / (df + tq * tq))
         Next k
@@ -629,7 +629,7 @@ err_:
         For i = 0 To m
             s = lo + i * h
             If s > 0 Then
-                wgt = If(i = 0 Or i = m, 1, If(i Mod 2 = 1, 4, 2))
+                If i = 0 Or i = m Then wgt = 1 Else If i Mod 2 = 1 Then wgt = 4 Else wgt = 2
                 sum = sum + wgt * Math.Exp(c + (df - 1) * Math.Log(s) - df * s * s / 2) * prange(q * s, k)
             End If
         Next i
@@ -649,7 +649,7 @@ err_:
         For i = 0 To m
             z = -8 + i * h
             d = pnorm_dist(z - w) - pnorm_dist(z)
-            wgt = If(i = 0 Or i = m, 1, If(i Mod 2 = 1, 4, 2))
+            If i = 0 Or i = m Then wgt = 1 Else If i Mod 2 = 1 Then wgt = 4 Else wgt = 2
             If d > 0 Then sum = sum + wgt * Math.Exp(-z * z / 2) / Math.Sqrt(2 * Math.PI) * d ^ (k - 1)
         Next i
         sum = k * sum * h / 3
@@ -692,56 +692,5 @@ err_:
             ser = ser + cof(j) / y
         Next j
         Return -tmp + Math.Log(2.5066282746310007 * ser / x)
-    End Function
-
-    ''' <summary>
-    ''' Fisher's exact test on the 2×2 table in gs_catdata: all tables with the observed margins
-    ''' are listed, and those no more likely than the observed one are summed. One-sided (the tail
-    ''' on the side of the observed table) when gs_signif = 1, otherwise both tails, at most 1.
-    ''' </summary>
-    Public Function fisher22() As Double
-        Dim a, b, c, d, i, amin, amax, stzf As Integer
-        Dim r0, r1, c0, c1, n As Integer
-        Dim p, p1, p2, p3 As Double
-
-        a = gs_catdata(0, 0)
-        b = gs_catdata(0, 1)
-        c = gs_catdata(1, 0)
-        d = gs_catdata(1, 1)
-        r0 = a + b : r1 = c + d
-        c0 = a + c : c1 = b + d
-        n = a + b + c + d
-
-        p = Math.Exp(logfact(r0) + logfact(r1) + logfact(c0) + logfact(c1) - _
-            logfact(a) - logfact(b) - logfact(c) - logfact(d) - logfact(n))
-
-        amin = r0 - c1
-        If c0 - r1 > amin Then amin = c0 - r1
-        If amin < 0 Then amin = 0
-        amax = r0
-        If c0 < amax Then amax = c0
-
-        p2 = 0 : p3 = 0 : stzf = 1
-        For i = amin To amax
-            p1 = Math.Exp(logfact(r0) + logfact(r1) + logfact(c0) + logfact(c1) - _
-                logfact(i) - logfact(r0 - i) - logfact(c0 - i) - logfact(n - r0 - c0 + i) - logfact(n))
-            If p1 <= p And stzf = 1 Then
-                p2 = p2 + p1
-            ElseIf p1 <= p And stzf = 0 Then
-                p3 = p3 + p1
-            Else
-                stzf = 0
-            End If
-        Next i
-
-        If gs_signif = 1 Then
-            If a / r0 < c / r1 Then
-                Return p2
-            Else
-                Return p3
-            End If
-        End If
-        If p2 + p3 > 1 Then Return 1
-        Return p2 + p3
     End Function
 End Module
