@@ -181,13 +181,23 @@ Public Class BasicStatsTests
     End Sub
 
     <Fact>
-    Public Sub ChiSquareTestOfATwoByTwoTable()
+    Public Sub ChiSquareTestOfATwoByTwoTableGivesYatesValueAndResiduals()
         App.Run(Sub()
                     App.TypeSheet(TwoByTwo)
                     g_frmMDIAnalysis.M_A_S_C_C2.PerformClick()
                     App.ChooseVariables(1, 2)
                     g_frmSt_C2.cmdSet.PerformClick()
                     g_frmSt_C2.cmdTest.PerformClick()
+                    g_frmSt_C2.cmdRes.PerformClick()
+                    ' adjusted residuals (3-2)/sqrt(2*(1-4/8)*(1-4/8)) = 1.4142
+                    Assert.Equal({"残差分析", "1.4142", "-1.4142"}, {g_frmResultGrid.Text, App.ResultCell(0, 0), App.ResultCell(0, 1)})
+                    ' the result grid's own グリッド幅: 9 pixels a digit plus 5, 9*10+5 = 95
+                    g_frmResultGrid.grdData.Item(0, 0).Selected = True
+                    g_frmResultGrid.M_V_Grid.PerformClick()
+                    g_frmGridWidth.txtGridWidth.Text = "10"
+                    g_frmGridWidth.cmdRefresh.PerformClick()
+                    Assert.Equal(95, g_frmResultGrid.grdData.Columns(0).Width)
+                    g_frmGridWidth.Close()
                 End Sub)
         ' with Yates' correction chi2 = 8*(|9-1|-4)^2/4^4 = 0.5, p = 0.4795
         Assert.Contains("χ2統計値　 0.5000", App.ResultText())
@@ -462,8 +472,9 @@ Public Class BasicStatsTests
                     g_frmSt_NLinear.cmdSet.PerformClick()
                     g_frmSt_NLinear.cmdReg.PerformClick()
                 End Sub)
-        ' the first model, a line, with y chosen first: slope = Sxy/Sxx = 338.60/10 = 33.86
-        Assert.StartsWith("(33.8", g_frmSt_NLinear.txtResult.Text)
+        ' the first model, a line, with y chosen first: slope = Sxy/Sxx = 338.5989/10 = 33.85989,
+        ' intercept 46.64086 - 3*33.85989 = -54.93881
+        Assert.StartsWith("(33.85989)*x+(-54.93881", g_frmSt_NLinear.txtResult.Text)
     End Sub
 
     <Fact>
@@ -475,8 +486,9 @@ Public Class BasicStatsTests
                     g_frmSt_Graph.cmdSet.PerformClick()
                     g_frmSt_Graph.cmdGraph.PerformClick()
                 End Sub)
-        Assert.Equal(New String() {}, App.Messages.Skip(1).ToArray())
-        Assert.True(g_frmResultGraph.Visible)
+        Assert.All(App.Messages, Sub(m) Assert.Equal("編集中のグリッドデータを保存しますか？", m))
+        ' record 3 of x, y drawn at (3, 5)
+        Assert.Equal({"x", "y", "3", "5"}, {CStr(g_resgraphdata(0, 1)), CStr(g_resgraphdata(0, 2)), CStr(g_resgraphdata(3, 1)), CStr(g_resgraphdata(3, 2))})
     End Sub
 
     <Fact>
@@ -488,22 +500,24 @@ Public Class BasicStatsTests
                     g_frmGraph3D.cmdSet.PerformClick()
                     g_frmGraph3D.cmdGraph.PerformClick()
                 End Sub)
-        Assert.Equal(New String() {}, App.Messages.Skip(1).ToArray())
-        Assert.True(g_frmView3D.Visible)
+        Assert.All(App.Messages, Sub(m) Assert.Equal("編集中のグリッドデータを保存しますか？", m))
+        ' a bar graph (type 4) of the three columns: record 2 is (2, 4, 1)
+        Assert.Equal({4.0, 2, 4, 1}, {g_3Dgraphtype, CDbl(g_3Dgraphdata(2, 1)), CDbl(g_3Dgraphdata(2, 2)), CDbl(g_3Dgraphdata(2, 3))})
     End Sub
 
     <Fact>
     Public Sub ScatterPlotWithAFunction()
         App.Run(Sub()
-                    App.TypeSheet(Columns({"g", "x", "y"}, {"1", "1", "2"}, {"1", "2", "4"}, {"2", "3", "5"}))
+                    App.TypeSheet(Columns({"x", "y"}, {"1", "2"}, {"2", "4"}, {"3", "5"}))
                     g_frmMDIAnalysis.MASG_ScatFunc.PerformClick()
-                    App.ChooseVariables(1, 2, 3)
+                    App.ChooseVariables(1, 2)
                     g_frmScatFunc.cmdSet.PerformClick()
                     g_frmScatFunc.txtFunc.Text = "2*x"
                     g_frmScatFunc.cmdGraph.PerformClick()
                 End Sub)
-        Assert.Equal(New String() {}, App.Messages.Skip(1).ToArray())
-        Assert.True(g_frmResultGraph.Visible)
+        Assert.All(App.Messages, Sub(m) Assert.Equal("編集中のグリッドデータを保存しますか？", m))
+        ' the pair x, y (record 3 at (3, 5)) and the curve 2*x handed to the result graph
+        Assert.Equal({"3", "5", "2*x"}, {CStr(g_resgraphdata(3, 1)), CStr(g_resgraphdata(3, 2)), g_frmResultGraph.graph_sfunc(0)})
     End Sub
 
     <Fact>
@@ -534,21 +548,6 @@ Public Class BasicStatsTests
         Assert.Equal("6.0000", App.ResultCell(0, 0))
         Assert.Equal("0.6325", App.ResultCell(0, 1))
         Assert.Equal("1.4142", App.ResultCell(1, 0))
-    End Sub
-
-    <Fact>
-    Public Sub GeneratedDataIsWrittenOut()
-        App.Run(Sub()
-                    App.TypeSheet(Column("x", "1", "1", "1"))
-                    g_frmMDIAnalysis.MASU_Data.PerformClick()
-                    g_frmDataOutput.optData2.Checked = True
-                    g_frmDataOutput.txtDStart.Text = "1"
-                    g_frmDataOutput.txtDx.Text = "2"
-                    g_frmDataOutput.cmdOutput.PerformClick()
-                End Sub)
-        ' from 1 by 2 over the three rows of the sheet
-        Assert.Equal("1", App.ResultCell(0, 0))
-        Assert.Equal("5", App.ResultCell(2, 0))
     End Sub
 
     <Fact>

@@ -276,10 +276,14 @@ Public Class EditorsResultsTests
                     grid = g_frmGridEdit
                     g_frmMDIAnalysis.M_O_Grid.PerformClick()
                     same = g_frmGridEdit Is grid
+                    ' a 3D graph left by an earlier job (a bar graph of 3 records) is not drawn again: the
+                    ' viewer opens on no rows and graph type 0, a blank picture
+                    g_3Dgraphtype = 4 : g_3Dgraphrow = 3
                     g_frmMDIAnalysis.MO_3DView.PerformClick()
-                                        view = g_frmView3D.Visible
+                    view = g_3Dgraphtype = 0 AndAlso g_3Dgraphrow = 0 AndAlso g_3Dgraphdata Is Nothing
                     g_frmMDIAnalysis.M_O_Graphic.PerformClick()
-                    graphic = g_frmGraphEdit.Visible AndAlso g_frmMDIAnalysis.M_O_Graphic.Checked
+                    ' the graphic editor opens on an empty drawing: no figures and no arrows
+                    graphic = CInt(App.Member(g_frmGraphEdit, "maxvar")) = 0 AndAlso CInt(App.Member(g_frmGraphEdit, "maxarrow")) = 0 AndAlso g_frmMDIAnalysis.M_O_Graphic.Checked
                 End Sub)
         Assert.True(same)
         Assert.True(view)

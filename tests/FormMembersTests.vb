@@ -1,9 +1,8 @@
 ''' <summary>
-''' グリッド幅, χ2検定 and 量的データ検定メニュー with their result grids, 幾何シミュレーション, 計測データ分析
+''' グリッド幅, 量的データ検定メニュー with their result grids, 幾何シミュレーション
 ''' and 経済時系列分析, each opened from its menu item. The expected figures were worked by hand.
 ''' </summary>
 Public Class FormMembersTests
-    ' Row sums 30, 70, column sums 40, 60, N = 100; expected count of X-A is 12.
     Private Shared ReadOnly Table As String(,) = {{"表1", "A", "B"}, {"X", "10", "20"}, {"Y", "30", "40"}}
 
     <Fact>
@@ -25,34 +24,6 @@ Public Class FormMembersTests
                 End Sub)
         Assert.Equal({113, 113}, widths)
         Assert.Contains("出力範囲を指定して下さい。", App.Messages)
-    End Sub
-
-    <Fact>
-    Public Sub ChiSquareTestOfATwoByTwoTableGivesYatesValueAndFourDecimalResiduals()
-        Dim width = 0
-        App.Run(Sub()
-                    App.TypeSheet(Table)
-                    g_frmMDIAnalysis.M_A_S_C_C2.PerformClick()
-                    g_frmSt_C2.optData3.Checked = True
-                    App.ChooseVariables(1, 2)
-                    g_frmSt_C2.cmdSet.PerformClick()
-                    g_frmSt_C2.cmdTest.PerformClick()
-                    g_frmSt_C2.cmdRes.PerformClick()
-                    Assert.Equal("残差分析", g_frmResultGrid.Text)
-                    ' (10-12)/sqrt(12)/sqrt(0.7*0.6) = -0.8909.
-                    Assert.Equal({"-0.8909", "0.8909"}, {App.ResultCell(0, 0), App.ResultCell(0, 1)})
-                    ' The result grid's own グリッド幅: 9*10+5 = 95.
-                    g_frmResultGrid.grdData.Item(0, 0).Selected = True
-                    g_frmResultGrid.M_V_Grid.PerformClick()
-                    g_frmGridWidth.txtGridWidth.Text = "10"
-                    g_frmGridWidth.cmdRefresh.PerformClick()
-                    width = g_frmResultGrid.grdData.Columns(0).Width
-                    g_frmGridWidth.Close()
-                End Sub)
-        ' Yates: 100*(|400-600|-50)^2/(30*70*40*60) = 0.4464, P = 0.5040 (df 1).
-        Assert.Contains("χ2統計値　 0.4464", App.ResultText())
-        Assert.Contains("片側確率Ｐ　0.5040", App.ResultText())
-        Assert.Equal(95, width)
     End Sub
 
     <Fact>
@@ -107,30 +78,6 @@ Public Class FormMembersTests
                     Assert.Equal(13, g_3Dgraphrow)
                     Assert.All(Enumerable.Range(2, 12), Sub(r) Assert.Equal({2.0, 16711680}, {CDbl(g_3Dgraphdata(r, 1)), CDbl(g_3Dgraphdata(r, 2))}))
                     Assert.Equal({1.0, 0, 0, 0.866, 0.5, 0}, Enumerable.Range(3, 6).Select(Function(c) Math.Round(CDbl(g_3Dgraphdata(2, c)), 3)).ToArray())
-                End Sub)
-    End Sub
-
-    <Fact>
-    Public Sub MeasurementAnalysisReportsTheDataBetweenTheVerticalCursors()
-        Dim cells(30, 3) As String
-        cells(0, 1) = "t" : cells(0, 2) = "y1" : cells(0, 3) = "y2"
-        For t = 1 To 30
-            cells(t, 0) = CStr(t) : cells(t, 1) = CStr(t) : cells(t, 2) = CStr(t * t) : cells(t, 3) = CStr(100 - 2 * t)
-        Next
-        App.Run(Sub()
-                    App.TypeSheet(cells)
-                    g_frmMDIAnalysis.MA_Signal.PerformClick()
-                    App.ChooseVariables(1, 2, 3)
-                    g_frmMGraph.cmdSet.PerformClick()
-                    g_frmMGraph.cmdGraph.PerformClick()
-                    Assert.Equal({"*y1", "*y2"}, g_frmMGraph.lstVisual.Items.Cast(Of Object)().Select(Function(o) CStr(o)).ToArray())
-                    Assert.Equal("30", g_frmMGraph.txtDispNo.Text)
-                    g_frmMGraph.cmdVCursor.PerformClick()
-                    g_frmMGraph.cmdInfo.PerformClick()
-                    Assert.Equal("縦カーソル情報表示", g_frmResultGrid.Text)
-                    ' Cursors at t = 9 and 23: 15 points, y1 from 81 to 529, mean 4120/15; y2 mean 100-2*16.
-                    Assert.Equal({"9", "23", "15", "81", "529", "274.6667"}, {0, 1, 3, 4, 5, 6}.Select(Function(r) App.ResultCell(r, 0)).ToArray())
-                    Assert.Equal("68.0000", App.ResultCell(6, 1))
                 End Sub)
     End Sub
 

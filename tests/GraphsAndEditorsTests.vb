@@ -32,22 +32,6 @@ Public Class GraphsAndEditorsTests
     End Sub
 
     <Fact>
-    Public Sub ThreeDimensionalScatterOfThreeVariablesPlacesEachPoint()
-        App.Run(Sub()
-                    App.TypeSheet(New String(,) {{"", "x", "y", "z"}, {"1", "1", "2", "3"}, {"2", "2", "4", "1"}, {"3", "3", "5", "2"}})
-                    g_frmMDIAnalysis.MASG_SGraph3D.PerformClick()
-                    App.ChooseVariables(1, 2, 3)
-                    g_frmGraph3D.cmdSet.PerformClick()
-                    g_frmGraph3D.cmbGraph.Text = "散布図"
-                    g_frmGraph3D.cmdGraph.PerformClick()
-                    g_frmView3D.M_E_Data.PerformClick()
-                End Sub)
-        ' one point (-1) per record at (x, y, z), drawn as a sphere of size 5: record 2 is (2, 4, 1)
-        Assert.Equal(3, g_frmResultGrid.grdData.RowCount)
-        Assert.Equal({"-1", "2", "4", "1", "5"}, Enumerable.Range(0, 6).Where(Function(c) c <> 1).Select(Function(c) App.ResultCell(1, c)).ToArray())
-    End Sub
-
-    <Fact>
     Public Sub McmcDensityIsDrawnOverTheRange()
         Dim mes = "", atZero = 0.0, atThree = 0.0
         App.Run(Sub()

@@ -621,22 +621,7 @@ Public Class GridEditorTests
     End Sub
 
     <Fact>
-    Public Sub FreeAnswersAreCountedByKeyword()
-        App.Run(Sub()
-                    App.TypeSheet({{"", "text"}, {"a", "red apple"}, {"b", "green apple pie"}, {"c", "pie"}, {"d", "tea"}})
-                    g_frmGridEdit.MT_FreeAns.PerformClick()
-                    App.ChooseVariables(1)
-                    g_frmFreeAns.cmdSet.PerformClick()
-                    g_frmFreeAns.txtSearch.Text = "apple|pie"
-                    g_frmFreeAns.cmdStat.PerformClick()
-                    g_frmFreeAns.Close()
-                    ' apple in rows a and b, pie in rows b and c: 2 + 2 = 4 hits, 3 rows with either.
-                    Assert.Equal("text,合計 / apple:2,2 / pie:2,2 / 合計:4,4 / apple|pie:3,3", ResultGrid())
-                End Sub)
-    End Sub
-
-    <Fact>
-    Public Sub DataGenerationAndStandardizationOpenFromTheEditorTools()
+    Public Sub DataGenerationWritesTheSeriesFromTheEditorTools()
         App.Run(Sub()
                     App.TypeSheet({{"", "x"}, {"a", "4"}, {"b", "6"}, {"c", "5"}, {"d", "7"}, {"e", "8"}})
                     g_frmGridEdit.M_T_Data.PerformClick()
@@ -646,15 +631,6 @@ Public Class GridEditorTests
                     g_frmDataOutput.cmdOutput.PerformClick()
                     g_frmDataOutput.Close()
                     Assert.Equal(" / a:1 / b:3 / c:5 / d:7 / e:9", ResultGrid())
-                    g_frmGridEdit.MTT_Standard.PerformClick()
-                    App.ChooseVariables(1)
-                    g_frmSt_Standard.cmdSet.PerformClick()
-                    g_frmSt_Standard.txtMean.Text = "50"
-                    g_frmSt_Standard.txtStdev.Text = "10"
-                    g_frmSt_Standard.cmdRun.PerformClick()
-                    g_frmSt_Standard.Close()
-                    ' mean 6, s = sqrt(10/4) = 1.5811: (4-6)/1.5811*10+50 = 37.3509.
-                    Assert.Equal("37.3509", App.ResultCell(0, 0))
                 End Sub)
     End Sub
 

@@ -167,22 +167,6 @@ Public Class Mathematics2Tests
     End Sub
 
     <Fact>
-    Public Sub NonlinearLeastSquaresFitsAStraightLine()
-        App.Run(Sub()
-                    App.TypeSheet(New String(,) {{"", "y", "x"}, {"1", "3", "1"}, {"2", "5", "2"}, {"3", "7", "3"}, {"4", "9", "4"}, {"5", "11", "5"}})
-                    g_frmMDIAnalysis.MAT_NLReg.PerformClick()
-                    App.ChooseVariables(1, 2)
-                    g_frmMSquare_New.cmdSet.PerformClick()
-                    g_frmMSquare_New.txtData.Text = "a*'002x'+b"
-                    g_frmMSquare_New.cmdNLinear.PerformClick()
-                    ' y = 2x + 1 exactly
-                    Assert.Equal({"2.0000", "1.0000"}, {App.ResultCell(0, 0), App.ResultCell(1, 0)})
-                    g_frmMSquare_New.cmdScat.PerformClick()
-                    Assert.True(g_frmResultGraph.Visible)
-                End Sub)
-    End Sub
-
-    <Fact>
     Public Sub OldNonlinearLeastSquaresFitsAStraightLine()
         App.Run(Sub()
                     App.TypeSheet(New String(,) {{"", "y", "x"}, {"1", "3", "1"}, {"2", "5", "2"}, {"3", "7", "3"}, {"4", "9", "4"}, {"5", "11", "5"}})
@@ -208,7 +192,10 @@ Public Class Mathematics2Tests
                         Application.DoEvents()
                         Threading.Thread.Sleep(50)
                     Next
-                    Assert.True(g_frmView2D.Visible)
+                    ' the default program ball (cos(time),sin(time)),0.3,&Hff: a ball (-1) of colour &Hff = 255
+                    ' and size 0.3 on the unit circle
+                    Dim d = g_2Dgraphdata
+                    Assert.Equal({-1.0, 255, 0.3, 1.0}, {CDbl(d(1, 1)), CDbl(d(1, 2)), Math.Round(CDbl(d(1, 5)), 4), Math.Round(Math.Sqrt(CDbl(d(1, 3)) ^ 2 + CDbl(d(1, 4)) ^ 2), 4)})
                     g_frmGeoAnim2D.cmdStop.PerformClick()
                     g_frmMDIAnalysis.M_A_T_A_Anim3D.PerformClick()
                     g_frmGeoAnim3D.cmdRep.PerformClick()
@@ -217,7 +204,9 @@ Public Class Mathematics2Tests
                         Application.DoEvents()
                         Threading.Thread.Sleep(50)
                     Next
-                    Assert.True(g_frmView3D.Visible)
+                    ' ball(2*cos(time),2*sin(time),0),0.2,&Hff: size 0.2 on the circle of radius 2 at z = 0
+                    d = g_3Dgraphdata
+                    Assert.Equal({-1.0, 255, 0, 0.2, 2.0}, {CDbl(d(1, 1)), CDbl(d(1, 2)), CDbl(d(1, 5)), Math.Round(CDbl(d(1, 6)), 4), Math.Round(Math.Sqrt(CDbl(d(1, 3)) ^ 2 + CDbl(d(1, 4)) ^ 2), 4)})
                     g_frmGeoAnim3D.cmdStop.PerformClick()
                 End Sub)
         Assert.Empty(App.Messages)

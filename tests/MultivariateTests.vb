@@ -266,10 +266,12 @@ Public Class MultivariateTests
                     App.ChooseVariables(1, 2)
                     App.Press(g_frmMSquare_New, "cmdSet")
                     DirectCast(App.Member(g_frmMSquare_New, "txtData"), TextBox).Text = "a*exp(b*'002x')"
-                    App.Press(g_frmMSquare_New, "cmdNLinear")
+                    App.Press(g_frmMSquare_New, "cmdNLinear", "cmdScat")
                 End Sub)
         Assert.Equal(2.0, Num("A", 0), 3)
         Assert.Equal(0.5, Num("B", 0), 3)
+        ' 散布図 draws the data: the last point (4, 14.7781)
+        Assert.Equal({4.0, 14.7781}, {CDbl(g_resgraphdata(5, 1)), CDbl(g_resgraphdata(5, 2))})
     End Sub
 
     <Fact>

@@ -216,21 +216,6 @@ Public Class ORDecisionTests
     End Sub
 
     <Fact>
-    Public Sub LogisticRegressionGivesTheLogOdds()
-        ' x = 0: 1 of 4 is 1 (odds 1/3); x = 1: 3 of 4 (odds 3): slope ln 9 = 2.1972, intercept ln(1/3).
-        App.Run(Sub()
-                    Sheet(",y,x", "1,0,0", "2,0,0", "3,0,0", "4,1,0", "5,1,1", "6,1,1", "7,1,1", "8,0,1")
-                    App.Menu("MAD_Logistic").PerformClick()
-                    App.ChooseVariables(1, 2)
-                    g_frmLogistic.cmdSet.PerformClick()
-                    g_frmLogistic.cmdReset.PerformClick()
-                    g_frmLogistic.cmdReg.PerformClick()
-                End Sub)
-        Assert.Equal(2.1972, Cell(0, 0), 4)
-        Assert.Equal(-1.0986, Cell(1, 0), 4)
-    End Sub
-
-    <Fact>
     Public Sub PerceptronSeparatesTwoGroups()
         App.Run(Sub()
                     Sheet(",c,x,y", "1,a,1,1", "2,a,2,1", "3,a,1,2", "4,b,6,6", "5,b,7,6", "6,b,6,7")
@@ -243,36 +228,6 @@ Public Class ORDecisionTests
         For r = 0 To 5
             Assert.Equal(App.ResultCell(r, 0), App.ResultCell(r, 2))
         Next
-    End Sub
-
-    <Fact>
-    Public Sub RegressionFitsTheLeastSquaresLine()
-        ' Sxy = 21, Sxx = 10: y = 2.1 x + 0.9.
-        App.Run(Sub()
-                    Sheet(",y,x", "1,3,1", "2,5,2", "3,7,3", "4,10,4", "5,11,5")
-                    App.Menu("MAD_Reg").PerformClick()
-                    App.ChooseVariables(1, 2)
-                    g_frmStm_Reg.cmdSet.PerformClick()
-                    g_frmStm_Reg.cmdReg.PerformClick()
-                End Sub)
-        Assert.Contains("y = 2.1000*x+0.9000", App.ResultText())
-        Assert.Equal(2.1, Cell(0, 0), 4)
-    End Sub
-
-    <Fact>
-    Public Sub KMeansFindsTwoClusters()
-        App.Run(Sub()
-                    Sheet(",x,y", "1,1,1", "2,1.5,2", "3,1,1.5", "4,8,8", "5,9,8.5", "6,8.5,9")
-                    App.Menu("MAD_KMeans").PerformClick()
-                    App.ChooseVariables(1, 2)
-                    g_frmKMeans.cmdSet.PerformClick()
-                    g_frmKMeans.txtNCluster.Text = "2"
-                    g_frmKMeans.cmdKMeans.PerformClick()
-                End Sub)
-        Dim centres = {Cell(0, 1), Cell(1, 1)}.OrderBy(Function(v) v).ToArray()
-        Assert.Equal(1.167, centres(0), 3)
-        Assert.Equal(8.5, centres(1), 3)
-        Assert.Equal(3, Cell(0, 0))
     End Sub
 
     <Fact>

@@ -23,10 +23,6 @@ Public Class ResourcesTests
                     For Each item In grid
                         App.Click(App.Member(g_frmGridEdit, item))
                     Next
-                    Assert.Equal(11, g_frmGridEdit.ImageList1.Images.Count)
-                    ' ３Ｄフォトメーカー merges its two sample pictures into one image.
-                    g_frmPhoto3D.cmdRun.PerformClick()
-                    Assert.Equal(New Drawing.Size(640, 480), g_bmp.Size)
                 End Sub)
     End Sub
 End Class

@@ -53,21 +53,6 @@ Public Class ScienceTests
     End Sub
 
     <Fact>
-    Public Sub TimeSeriesEstimationFitsTheLinearTrend()
-        App.Run(Sub()
-                    App.TypeSheet(New String(,) {{"", "y", "t"}, {"1", "5", "1"}, {"2", "7", "2"}, {"3", "9", "3"}, {"4", "11", "4"}, {"5", "13", "5"}, {"6", "15", "6"}})
-                    g_frmMDIAnalysis.MA_FTSeries.PerformClick()
-                    App.ChooseVariables(1, 2)
-                    g_frmFTSeries.cmdSet.PerformClick()
-                    g_frmFTSeries.chkTrend.Checked = True
-                    g_frmFTSeries.cmbTrend.Text = "1次関数"
-                    g_frmFTSeries.cmdTrend.PerformClick()
-                    ' y = 3 + 2t exactly.
-                    Assert.Equal({"3.0000", "2.0000", "b0+b1*t"}, {App.ResultCell(0, 0), App.ResultCell(1, 0), App.ResultCell(2, 0)})
-                End Sub)
-    End Sub
-
-    <Fact>
     Public Sub ModelViewerDrawsTheFacesOfAModelTypedAsPointsAndFaces()
         App.Run(Sub()
                     ' 4 points, 2 faces: the triangle 1-2-3 and the triangle 1-2-4.
@@ -289,7 +274,7 @@ Public Class ScienceTests
     End Sub
 
     <Fact>
-    Public Sub MeasurementAnalysisDrawsTheSignalAndItsSamplingPeriod()
+    Public Sub MeasurementAnalysisDrawsTheSignalAndReportsTheDataBetweenTheCursors()
         Dim cells(40, 2) As String
         cells(0, 1) = "t" : cells(0, 2) = "y"
         For r = 1 To 40 : cells(r, 0) = CStr(r) : cells(r, 1) = CStr((r - 1) / 2) : cells(r, 2) = CStr((r - 1) Mod 5) : Next
@@ -302,6 +287,11 @@ Public Class ScienceTests
                     ' Times 0, 0.5, ..., 19.5: a sampling period of 0.5 and all 40 samples shown.
                     Assert.Equal("標本周期：0.50000", g_frmMGraph.lblPeriod.Text.Trim())
                     Assert.Equal("40", g_frmMGraph.txtDispNo.Text)
+                    g_frmMGraph.cmdVCursor.PerformClick()
+                    g_frmMGraph.cmdInfo.PerformClick()
+                    ' Cursors at t = 5 and 15: samples 10 to 30, y = 0..4 four times and a 0: 21 points,
+                    ' mean 40/21 = 1.9048, population sd sqrt(120/21 - (40/21)^2) = 1.4444.
+                    Assert.Equal({"5", "15", "10.0000", "21", "0", "4", "1.9048", "1.4444"}, Enumerable.Range(0, 8).Select(Function(r) App.ResultCell(r, 0)).ToArray())
                 End Sub)
     End Sub
 End Class
