@@ -508,10 +508,16 @@ Public Class BasicStatsTests
                     App.ChooseVariables(1, 2, 3)
                     g_frmGraph3D.cmdSet.PerformClick()
                     g_frmGraph3D.cmdGraph.PerformClick()
+                    g_frmView3D.pctGraph.Refresh()
+                    g_frmView3D.M_E_Data.PerformClick()
                 End Sub)
         Assert.All(App.Messages, Sub(m) Assert.Equal("編集中のグリッドデータを保存しますか？", m))
         ' a bar graph (type 4) of the three columns: record 2 is (2, 4, 1)
         Assert.Equal({4.0, 2, 4, 1}, {g_3Dgraphtype, CDbl(g_3Dgraphdata(2, 1)), CDbl(g_3Dgraphdata(2, 2)), CDbl(g_3Dgraphdata(2, 3))})
+        ' 3 records x 3 variables = 9 bars of 6 faces; bars run down each column, so y of record 2
+        ' is bar 1*3+1 = 4 and its top face is face 4*6+1 = 25: corner (1+0.2, 1+0.2, 4)
+        Assert.Equal(54, g_frmResultGrid.grdData.RowCount)
+        Assert.Equal({"1.2", "1.2", "4"}, {App.ResultCell(25, 2), App.ResultCell(25, 3), App.ResultCell(25, 4)})
     End Sub
 
     <Fact>

@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Drawing
 
 ''' <summary>
-''' 3次元グラフ, MCMC 描画, 分布の検定 (K-S), and the own commands of the graphic editor, the 3D viewer
+''' MCMC 描画, 分布の検定 (K-S), and the own commands of the graphic editor, the 3D viewer
 ''' and the QDA windows, each opened from its menu item; saved files are read back and the figures
 ''' were worked by hand.
 ''' </summary>
@@ -11,24 +11,6 @@ Public Class GraphsAndEditorsTests
 
     Shared Sub New()
         Directory.CreateDirectory(Dir)
-    End Sub
-
-    <Fact>
-    Public Sub ThreeDimensionalBarGraphOfTwoVariablesShowsEachBar()
-        App.Run(Sub()
-                    App.TypeSheet(New String(,) {{"", "x", "y"}, {"1", "1", "2"}, {"2", "2", "4"}, {"3", "3", "5"}})
-                    g_frmMDIAnalysis.MASG_SGraph3D.PerformClick()
-                    App.ChooseVariables(1, 2)
-                    g_frmGraph3D.cmdSet.PerformClick()
-                    g_frmGraph3D.cmdGraph.PerformClick()
-                    g_frmView3D.pctGraph.Refresh()
-                    g_frmView3D.M_E_Data.PerformClick()
-                End Sub)
-        Assert.DoesNotContain("処理できません。", App.Messages)
-        ' 3 records x 2 variables = 6 bars of 6 faces; bars run down each column, so y of record 2
-        ' is bar 1*3+1 = 4 and its top face is face 4*6+1 = 25: corner (1+0.2, 1+0.2, 4)
-        Assert.Equal(36, g_frmResultGrid.grdData.RowCount)
-        Assert.Equal({"1.2", "1.2", "4"}, {App.ResultCell(25, 2), App.ResultCell(25, 3), App.ResultCell(25, 4)})
     End Sub
 
     <Fact>
