@@ -1982,6 +1982,8 @@ terr:
 
                 If rdbds.Checked = True Then
                     g_frmFunc.chkIntegral.Checked = True
+                    g_frmFunc.txtIMin1.Text = txtMin1.Text
+                    g_frmFunc.txtIMax1.Text = txtMax1.Text
                 Else
                     g_frmFunc.chkIntegral.Checked = False
                 End If

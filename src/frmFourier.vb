@@ -420,4 +420,10 @@ errhand:
         MsgBox(g_message, MsgBoxStyle.Exclamation)
     End Sub
 
+    Private Sub cmdCL_Click(sender As Object, e As System.EventArgs) Handles cmdCL.Click
+        ' Clears only the y axis, so its range becomes automatic.
+        txtMiny.Text = ""
+        txtMaxy.Text = ""
+        txtMesy.Text = ""
+    End Sub
 End Class

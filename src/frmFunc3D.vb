@@ -627,7 +627,7 @@ nextloop:
                 Next
             Next
             ret = igen_vector2(df3, iexp, df2, wrk_df3)
-            If ret = -1 Then
+            If ret = 0 Then
                 GoTo extvalueError
             End If
             ' Values of df2 within ±dx_ext (5E-4) count as zero and give -1. Both above give 2

@@ -367,4 +367,19 @@ ErrorHandler:
 ErrorHandler:
         MsgBox(g_message, MsgBoxStyle.Exclamation)
     End Sub
+    Private Sub cmdClear_Click(sender As Object, e As System.EventArgs) Handles cmdClear.Click
+        ' Resets both axes to -3..3 with step 1 (this graph has no automatic y axis).
+        txtMinx.Text = "-3"
+        txtMaxx.Text = "3"
+        txtMesx.Text = "1"
+        txtMiny.Text = "-3"
+        txtMaxy.Text = "3"
+        txtMesy.Text = "1"
+    End Sub
+    Private Sub cmdCL_Click(sender As Object, e As System.EventArgs) Handles cmdCL.Click
+        ' Clears only the y axis, which must then be typed in again before the next graph.
+        txtMiny.Text = ""
+        txtMaxy.Text = ""
+        txtMesy.Text = ""
+    End Sub
 End Class

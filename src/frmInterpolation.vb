@@ -144,6 +144,7 @@ Public Class frmInterpolation
     End Function
     Private Sub cmdRun_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRun.Click
         Dim ibkno, j, mode, ng, gval, xysn As Integer
+        Dim ip As Integer
         Dim xy() As xydataset
         Dim griddata(,) As Object
         Dim ptn, colnum, rowcount As Integer
@@ -264,9 +265,11 @@ Public Class frmInterpolation
                                 griddata(ptn, j) = param(ibkno, 0) + _
                                                     param(ibkno, 1) * griddata(ptn, 0)
                             ElseIf mode = 2 Then
-                                griddata(ptn, j) = param(ibkno, 0) + _
-                                                    param(ibkno, 1) * griddata(ptn, 0) + _
-                                                    param(ibkno, 2) * (griddata(ptn, 0)) ^ 2
+                                ' spline2's parabola i holds between the midpoints either side of point i.
+                                If griddata(ptn, 0) < (x1 + x2) / 2 Then ip = ibkno Else ip = ibkno + 1
+                                griddata(ptn, j) = param(ip, 0) + _
+                                                    param(ip, 1) * griddata(ptn, 0) + _
+                                                    param(ip, 2) * (griddata(ptn, 0)) ^ 2
                             Else
                                 griddata(ptn, j) = param(ibkno, 0) + _
                                                     param(ibkno, 1) * griddata(ptn, 0) + _
@@ -294,9 +297,10 @@ Public Class frmInterpolation
                                 griddata(ptn, j) = param(ibkno, 0) + _
                                                     param(ibkno, 1) * griddata(ptn, 0)
                             ElseIf mode = 2 Then
-                                griddata(ptn, j) = param(ibkno, 0) + _
-                                                    param(ibkno, 1) * griddata(ptn, 0) + _
-                                                    param(ibkno, 2) * (griddata(ptn, 0)) ^ 2
+                                If griddata(ptn, 0) < (x1 + x2) / 2 Then ip = ibkno Else ip = ibkno + 1
+                                griddata(ptn, j) = param(ip, 0) + _
+                                                    param(ip, 1) * griddata(ptn, 0) + _
+                                                    param(ip, 2) * (griddata(ptn, 0)) ^ 2
                             Else
                                 griddata(ptn, j) = param(ibkno, 0) + _
                                                     param(ibkno, 1) * griddata(ptn, 0) + _

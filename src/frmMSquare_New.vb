@@ -1493,7 +1493,7 @@ L1:
 
             For i = 0 To nrec - 1
                 g_resgriddata(i + 1, 0) = gs_recname1(i)
-                If gs_data(i, 0) <> "" And yy(i) <> "" Then
+                If gs_data(i, 0) <> "" And CStr(yy(i)) <> "" Then
                     g_resgriddata(i + 1, 1) = gs_data(i, 0)
                     g_resgriddata(i + 1, 2) = yy(i)
                     g_resgriddata(i + 1, 3) = gs_data(i, 0) - yy(i)

@@ -222,4 +222,51 @@ Public Class Mathematics2Tests
                 End Sub)
         Assert.Empty(App.Messages)
     End Sub
+    <Fact>
+    Public Sub ExtremaOfTwoVariablesFindTheMinimumAndTheSaddle()
+        App.Run(Sub()
+                    g_frmMDIAnalysis.M_A_T_G_Func3D.PerformClick()
+                    g_frmFunc3D.txtFunc.Text = "x^2+2*y^2"
+                    g_frmFunc3D.cmdExtValue.PerformClick()
+                    ' gradient (2x, 4y) = 0 only at (0, 0); the Hessian diag(2, 4) is positive: a minimum of 0
+                    Assert.Equal({"0.0000", "0.0000", "0.0000", "極小"}, {App.ResultCell(0, 0), App.ResultCell(1, 0), App.ResultCell(2, 0), App.ResultCell(3, 0)})
+                    g_frmFunc3D.txtFunc.Text = "x^2-y^2"
+                    g_frmFunc3D.cmdExtValue.PerformClick()
+                    ' Hessian diag(2, -2): eigenvalues of both signs at (0, 0)
+                    Assert.Equal({"0.0000", "0.0000", "鞍点"}, {App.ResultCell(0, 0), App.ResultCell(1, 0), App.ResultCell(3, 0)})
+                End Sub)
+        Assert.Empty(App.Messages)
+    End Sub
+    <Fact>
+    Public Sub ImplicitCurveRangeButtonsResetAndClearTheAxes()
+        App.Run(Sub()
+                    g_frmMDIAnalysis.MATG_Func2D.PerformClick()
+                    g_frmFuncI2D.txtFunc.Text = "x^2+y^2=9"
+                    g_frmFuncI2D.txtMinx.Text = "0"
+                    g_frmFuncI2D.txtMaxy.Text = "1"
+                    g_frmFuncI2D.cmdClear.PerformClick()
+                    g_frmFuncI2D.cmdGraph.PerformClick()
+                    ' ±3 puts both axes back to -3..3, step 1
+                    Assert.Equal({-3.0, 3.0, 1.0, -3.0, 3.0, 1.0}, {g_axisdata.xmin, g_axisdata.xmax, g_axisdata.xdiv, g_axisdata.ymin, g_axisdata.ymax, g_axisdata.ydiv})
+                    g_frmFuncI2D.cmdCL.PerformClick()
+                    g_frmFuncI2D.cmdGraph.PerformClick()
+                End Sub)
+        ' CL blanks the y axis, which this graph needs typed in
+        Assert.Equal({"必ずy軸の設定をして下さい。"}, App.Messages)
+    End Sub
+    <Fact>
+    Public Sub NonlinearLeastSquaresPredictsTypedRowsWithTheirTarget()
+        App.Run(Sub()
+                    App.TypeSheet(New String(,) {{"", "y", "x"}, {"1", "1", "1"}, {"2", "3", "2"}, {"3", "4", "3"}, {"4", "6", "4"}})
+                    g_frmMDIAnalysis.MAT_NLReg.PerformClick()
+                    App.ChooseVariables(1, 2)
+                    g_frmMSquare_New.cmdSet.PerformClick()
+                    g_frmMSquare_New.txtData.Text = "a*'002x'+b"
+                    g_frmMSquare_New.cmdNLinear.PerformClick()
+                    g_frmMSquare_New.chkTarget.Checked = True
+                    g_frmMSquare_New.cmdNewPredict.PerformClick()
+                    ' Sxy = 8, Sxx = 5: y = 1.6x - 0.5, so x = 1 gives 1.1 (residual -0.1) and x = 4 gives 5.9 (0.1); R^2 = 8^2/(5*13) = 0.985
+                    Assert.Equal({"1.100", "-0.100", "5.900", "0.100", "0.985"}, {App.ResultCell(0, 1), App.ResultCell(0, 2), App.ResultCell(3, 1), App.ResultCell(3, 2), App.ResultCell(0, 3)})
+                End Sub)
+    End Sub
 End Class

@@ -108,4 +108,37 @@ Public Class MathematicsTests
                 End Sub)
         Assert.Contains("積分領域を入力して下さい。", App.Messages)
     End Sub
+    <Fact>
+    Public Sub FourierSeriesGraphClearedByCLScalesYItself()
+        App.Run(Sub()
+                    g_frmMDIAnalysis.MAT_Fourier.PerformClick()
+                    g_frmFourier.txtFunc.Text = "1-x^4"
+                    g_frmFourier.txtAval.Text = "-1"
+                    g_frmFourier.txtBval.Text = "1"
+                    g_frmFourier.txtMiny.Text = "0"
+                    g_frmFourier.txtMaxy.Text = "1"
+                    g_frmFourier.txtMesy.Text = "0.5"
+                    g_frmFourier.cmdCL.PerformClick()
+                    g_frmFourier.cmdGraph.PerformClick()
+                    ' the y range is left blank, which the graph takes as automatic (the -9.99999999E+99 marker)
+                    Assert.Equal(-9.99999999E+99, CDbl(g_double(1)))
+                    Assert.True(g_frmResultGraph.Visible)
+                End Sub)
+        Assert.Empty(App.Messages)
+    End Sub
+    <Fact>
+    Public Sub DefiniteIntegralGraphShadesTheTypedRange()
+        App.Run(Sub()
+                    g_frmMDIAnalysis.MATI_Integral.PerformClick()
+                    g_frmIntegral.txtIntegrand.Text = "sin(x)"
+                    g_frmIntegral.txtMin1.Text = "0"
+                    g_frmIntegral.txtMax1.Text = "pi"
+                    g_frmIntegral.rdbds.Checked = True
+                    g_frmIntegral.cmdGraph.PerformClick()
+                    g_frmFunc.cmdGraph.PerformClick()
+                    ' the area is shaded from 0 to pi, the limits rounded to three decimals
+                    Assert.Equal({1, 0.0, 3.142}, {CDbl(g_frmResultGraph.integral), g_frmResultGraph.integmin1, g_frmResultGraph.integmax1})
+                End Sub)
+        Assert.Empty(App.Messages)
+    End Sub
 End Class

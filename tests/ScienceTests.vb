@@ -304,4 +304,48 @@ Public Class ScienceTests
                     Assert.Equal("40", g_frmMGraph.txtDispNo.Text)
                 End Sub)
     End Sub
+    <Fact>
+    Public Sub InterpolationQuadraticSplinePassesThroughEveryDataPoint()
+        App.Run(Sub()
+                    App.TypeSheet(New String(,) {{"", "t", "y"}, {"1", "0", "1"}, {"2", "1", "3"}, {"3", "2", "2"}, {"4", "4", "5"}})
+                    g_frmMDIAnalysis.MA_Interpolation.PerformClick()
+                    App.ChooseVariables(1, 2)
+                    g_frmInterpolation.cmdSet.PerformClick()
+                    g_frmInterpolation.txtDev.Text = "0.5"
+                    g_frmInterpolation.cmbMethod.Text = "2次スプライン"
+                    g_frmInterpolation.cmdRun.PerformClick()
+                    ' one parabola per point, joined at the midpoints: the last, 151/39 - 203/78 t + 75/104 t^2,
+                    ' holds from t = 3 and gives 3.5970 at t = 3.5 and the data 5 at t = 4
+                    Assert.Equal({"1.0000", "3.0000", "2.0000", "3.5970", "5.0000"}, {App.ResultCell(0, 1), App.ResultCell(2, 1), App.ResultCell(4, 1), App.ResultCell(7, 1), App.ResultCell(8, 1)})
+                End Sub)
+    End Sub
+    <Fact>
+    Public Sub FunGraphStacksTheRememberedSpinSolidIntoBars()
+        App.Run(Sub()
+                    App.TypeSheet(New String(,) {{"", "x"}, {"1", ""}})
+                    g_frmMDIAnalysis.M_A_E_D_KEdit.PerformClick()
+                    Dim k = g_frmKuru
+                    k.cmdPoint.PerformClick()
+                    Drag(k.pctGraph, 25, 40, 25, 40)
+                    Drag(k.pctGraph, 45, 80, 45, 80)
+                    k.cmdLine.PerformClick()
+                    Drag(k.pctGraph, 25, 40, 45, 80)
+                    k.cmdToGrid.PerformClick()
+                    ' the bar graph draws each bar as a stack of this くるくる solid, remembered by 読込記憶
+                    g_frmMDIAnalysis.M_A_E_D_OGraph.PerformClick()
+                    g_frmOGraph.cmdLoad.PerformClick()
+                    App.TypeSheet(New String(,) {{"", "x", "y"}, {"A", "3", "5"}, {"B", "4", "6"}, {"C", "2", "8"}, {"D", "1", "2"}})
+                    App.ChooseVariables(1, 2)
+                    g_frmOGraph.cmdSet.PerformClick()
+                    g_frmOGraph.cmbGraph.SelectedIndex = 1
+                    g_frmOGraph.cmdGraph.PerformClick()
+                    ' boxes at left 21 and 41 give rings of radius 19 and 39 (left - 2), swept in 18 quads of 20°:
+                    ' the second starts at 19 cos 20° = 17.854 and 39 cos 20° = 36.648
+                    Assert.Equal({7, 18}, {g_3Dgraphtype, g_model(0).n})
+                    Assert.Equal(17.854, g_model(0).mp(1).gp(0).x1, 3)
+                    Assert.Equal(36.648, g_model(0).mp(1).gp(1).x1, 3)
+                    Assert.Equal({"D", "2"}, {CStr(g_3Dgraphdata(4, 0)), CStr(g_3Dgraphdata(4, 2))})
+                    Assert.True(g_frmView3D.Visible)
+                End Sub)
+    End Sub
 End Class
