@@ -89,11 +89,12 @@ Partial Friend Class frmStm_Disc
         For k = 0 To gs_varnumber - 1
             sumArray = 0
             For j = 0 To gs_varnumber - 1
-                sumArray = sumArray + avecs(j, k)
+                sumArray = sumArray + avec(j, k) * (gs_mean2(0, j) - totalmean(j))
             Next j
-            ' An eigenvector's sign is arbitrary, so each column is flipped to make its
-            ' standardized weights sum to zero or more. Raw and standardized weights flip together
-            ' so they agree, and the constants below must be computed after this.
+            ' An eigenvector's sign is arbitrary, so each column is flipped to put the first
+            ' group's centroid on the positive side, where the cut point 0 assigns the first group.
+            ' Raw and standardized weights flip together so they agree, and the constants below
+            ' must be computed after this.
             If sumArray < 0 Then
                 For j = 0 To gs_varnumber - 1
                     avec(j, k) = -avec(j, k)

@@ -158,4 +158,18 @@ Public Class Multivariate2Tests
                 End Sub)
         Assert.Equal({"1.400", "0.300", "0.800", "1.600"}, {Cell("A", 0), Cell("A", 1), Cell("B", 0), Cell("B", 1)})
     End Sub
+    <Fact>
+    Public Sub CanonicalDiscriminantMisclassifiesNeitherOfTwoSeparateGroups()
+        ' Groups {(1,2),(2,1),(3,3)} and {(4,6),(5,5),(6,7)}: weights W^-1 (3,4) ~ (1, 2.5), scaled by
+        ' 1/sqrt(9.75) to unit within variance and negated so the first group scores positive.
+        Dim cells = New String(,) {{"", "g", "x1", "x2"}, {"1", "1", "1", "2"}, {"2", "1", "2", "1"}, {"3", "1", "3", "3"}, {"4", "2", "4", "6"}, {"5", "2", "5", "5"}, {"6", "2", "6", "7"}}
+        App.Run(Sub()
+                    App.TypeSheet(cells)
+                    g_frmMDIAnalysis.MAMD_Disc.PerformClick()
+                    App.ChooseVariables(1, 2, 3)
+                    App.Press(g_frmStm_Disc, "cmdSet", "cmdCDisc")
+                End Sub)
+        Assert.Equal({"0.000", "0.000"}, {Cell("誤判別確率", 0), Cell("誤判別確率", 1)})
+        Assert.Equal("-0.320", Cell("x1", 0))
+    End Sub
 End Class
