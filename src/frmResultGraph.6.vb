@@ -33,7 +33,7 @@ Partial Friend Class frmResultGraph
                 For j0 = 1 To Main.g_resgraphrow
                     ' Empty cells are skipped. Non-empty ones are compared as numbers through
                     ' Option Strict Off conversion.
-                    If g_resgraphdata(j0, 2 * j + i + 1) <> "" Then
+                    If CStr(g_resgraphdata(j0, 2 * j + i + 1)) <> "" Then
                         If grfirst(i) < g_resgraphdata(j0, 2 * j + i + 1) Then
                             grfirst(i) = g_resgraphdata(j0, 2 * j + i + 1)
                         End If
@@ -122,7 +122,7 @@ Partial Friend Class frmResultGraph
             For j = 0 To g_resgraphrow - 2
                 ' A step is drawn only if both neighbouring rows have a survival value, so a blank
                 ' cell breaks the line.
-                If g_resgraphdata(j + 1, 2 * i + 2) <> "" And g_resgraphdata(j + 2, 2 * i + 2) <> "" Then
+                If CStr(g_resgraphdata(j + 1, 2 * i + 2)) <> "" And CStr(g_resgraphdata(j + 2, 2 * i + 2)) <> "" Then
                     t1 = 100 + (g_resgraphdata(j + 1, 2 * i + 1) - gfirst(0)) / (glast(0) - gfirst(0)) * (s1 - 100)
                     y1 = 900 - (g_resgraphdata(j + 1, 2 * i + 2) - gfirst(1)) / (glast(1) - gfirst(1)) * 800
                     t2 = 100 + (g_resgraphdata(j + 2, 2 * i + 1) - gfirst(0)) / (glast(0) - gfirst(0)) * (s1 - 100)

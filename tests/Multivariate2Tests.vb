@@ -172,4 +172,19 @@ Public Class Multivariate2Tests
         Assert.Equal({"0.000", "0.000"}, {Cell("誤判別確率", 0), Cell("誤判別確率", 1)})
         Assert.Equal("-0.320", Cell("x1", 0))
     End Sub
+    <Fact>
+    Public Sub KaplanMeierGraphIsDrawnToTheLastTime()
+        ' Times 5, 8, 12, 20: survival steps down from 1 by .25 to 0 at 20; the graph data ends in an
+        ' empty row, which the paint skips.
+        Dim cells = New String(,) {{"", "t"}, {"1", "5"}, {"2", "8"}, {"3", "12"}, {"4", "20"}}
+        App.Run(Sub()
+                    App.TypeSheet(cells)
+                    g_frmMDIAnalysis.MAM_Survival.PerformClick()
+                    App.ChooseVariables(1)
+                    App.Press(g_frmSurvival, "cmdSet", "cmdKMGraph")
+                    g_frmResultGraph.Refresh()
+                End Sub, 30)
+        Assert.Empty(App.Messages)
+        Assert.Equal({"0.25", "0", ""}, {CStr(g_resgraphdata(8, 2)), CStr(g_resgraphdata(9, 2)), CStr(g_resgraphdata(10, 2))})
+    End Sub
 End Class
