@@ -11,8 +11,9 @@ Module BayesUtil
         Public init As Double      '典型散乱の時のHの初期値
         Public disc As Integer       'データの数列（１：降順　−１：昇順）
     End Structure
-    Public gb_method As Integer        'Fortran のcommon 文の再現
-    Public gb_seed As Integer
+    ' The starting values are those frmBayesEst1 sets on loading, so frmBayesEst2 used first has them.
+    Public gb_method As Integer = 1        'Fortran のcommon 文の再現
+    Public gb_seed As Integer = 1
     Public gb_auto As Boolean      '作図の有無
-    Public gb_param As MCParam     'マルコフ連鎖モンテカルロの定数
+    Public gb_param As MCParam = New MCParam With {.aband = 1000, .use = 1000, .sigma1 = 0.05, .eps = 0.05, .lmax = 10}     'マルコフ連鎖モンテカルロの定数
 End Module

@@ -320,7 +320,6 @@ L1:
 
     Private Function calc_dist1(ByVal fdist As String, ByVal gdist As String, ByVal hdist As String) As Integer
         On Error GoTo L0
-        Dim ecm As Integer
         Dim rtn As Integer
         Dim i, j As Integer
 
@@ -331,14 +330,7 @@ L1:
         Dim str2(1) As String
         Dim vl2(1) As Double
 
-        ecm = stat_mean()   '平均ルーチン
-        If ecm >= 1 Then GoTo L0
-
-
-        ndata = gs_no(0)
-        par1 = gs_mean(0)           '測定データ平均
-        par2 = gs_varp(0)           '測定データ分散
-
+        ' ndata, par1 and par2 come from the caller, from the data or as typed (集計から).
         dist = "(" & fdist & ")*(" & gdist & ")*(" & hdist & ")"
         gsdist = dist & "/av"
 

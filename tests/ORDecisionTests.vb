@@ -293,9 +293,13 @@ Public Class ORDecisionTests
     Public Sub BayesMeanEstimateWithAKnownVarianceFollowsTheNormalPosterior()
         ' n = 10, mean 5, known variance 4, prior N(0, 100): posterior mean
         ' (10 * 5 / 4) / (10 / 4 + 1 / 100) = 4.980, posterior sd 0.631 (MCMC, so roughly).
+        ' 設定 opens on the starting values. 関数描画 integrates 4^-5 e^-5 / 10 * e^-(10 (x - 5)^2 / 8
+        ' + x^2 / 200) over x and a variance width of 16: 16 * 4^-5 * e^-5 / 10 * sqrt(pi / 1.255) *
+        ' e^-0.1245 = 1.4707E-05.
         App.Run(Sub()
                     App.Menu("MAB_Est2").PerformClick()
                     g_frmBayesEst2.cmdBSet.PerformClick()
+                    Assert.Equal({"1000", "1"}, {g_frmBayesSet.txtUse.Text, g_frmBayesSet.txtSeed.Text})
                     g_frmBayesSet.txtAband.Text = "1000"
                     g_frmBayesSet.txtUse.Text = "2000"
                     g_frmBayesSet.txtStd1.Text = "0.5"
@@ -312,6 +316,9 @@ Public Class ORDecisionTests
                 End Sub)
         Assert.Equal(10, Cell(0, 0))
         Assert.InRange(Cell(4, 0), 4.85, 5.11)
+        App.Run(Sub() g_frmBayesEst2.cmdGraph.PerformClick())
+        Assert.Empty(App.Messages)
+        Assert.Contains("* 1.4707", g_frmFunc3D.txtFunc.Text)
     End Sub
 
     <Fact>
