@@ -126,9 +126,9 @@ ErrorExit:
         prob = pr
         qro = 1.0 - pr
         qrn = 0.0
-        ' Returns 1 when r exceeds the success count CInt(n0*pr), when n - r exceeds the failures,
-        ' or when n exceeds n0. CInt rounds halves to even.
-        If CInt(n0 * prob) < r Or CInt(n0 * qro) < (n - r) Or n0 < n Then
+        ' Returns 1 when r exceeds the success count CInt(n0*pr) or when n exceeds n0. CInt rounds
+        ' halves to even.
+        If CInt(n0 * prob) < r Or n0 < n Then
             phgeometric_dist = 1
             Exit Function
         End If
@@ -140,9 +140,10 @@ ErrorExit:
         ElseIf prob = 1 And n > r Then
             phgeometric_dist = 0
         Else
-            ' Sums P(X = I) for I = 0 to r in logs, giving P(X <= r) for n draws from n0 with
-            ' CInt(pr*n0) successes.
-            For I = 0 To r
+            ' Sums P(X = I) in logs, giving P(X <= r) for n draws from n0 with CInt(pr*n0)
+            ' successes. I starts where the n - I failures drawn fit in the CInt(qro*n0) there are,
+            ' so the sum is 0 when even r successes leave too many failures.
+            For I = System.Math.Max(0, n - CInt(qro * n0)) To r
                 lnp = logfact(CInt(prob * n0)) - logfact(I) - logfact(CInt(prob * n0) - I) + logfact(CInt(qro * n0)) _
                       - logfact(n - I) - logfact(CInt(qro * n0) - n + I) - logfact(n0) + logfact(n) + logfact(n0 - n)
                 p = System.Math.Exp(lnp)

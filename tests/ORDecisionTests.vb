@@ -432,4 +432,22 @@ Public Class ORDecisionTests
         Assert.Equal(0.143, Cell(2, 0), 3)
         Assert.Equal(3, Cell(4, 0), 3)
     End Sub
+    <Fact>
+    Public Sub AcceptanceSamplingFromASmallLotFollowsTheHypergeometric()
+        ' N 12, n 10, c 2. p .21 (3 defective, 9 good): (C(3,1) C(9,9) + C(3,2) C(9,8)) / C(12,10) =
+        ' 30/66 = .4545; p .30 (4 and 8): C(4,2) / 66 = .0909; p .40 (5 and 7): 3 defective at least, 0.
+        App.Run(Sub()
+                    App.Menu("MAOC_QCSampling").PerformClick()
+                    g_frmQCSampling.rdbHGeom.Checked = True
+                    g_frmQCSampling.txtLot.Text = "12"
+                    g_frmQCSampling.txtN.Text = "10"
+                    g_frmQCSampling.txtC.Text = "2"
+                    g_frmQCSampling.txtP0.Text = "0.21"
+                    g_frmQCSampling.txtP1.Text = "0.4"
+                    g_frmQCSampling.cmdOC.PerformClick()
+                End Sub)
+        Assert.Equal({"0.4545", "0.0909", "0.0000"}, {App.ResultCell(21, 1), App.ResultCell(30, 1), App.ResultCell(38, 1)})
+        Assert.Contains("生産者危険 α=1-L(p0) 0.5455", App.ResultText())
+        Assert.Contains("消費者危険 β=L(p1)　 0.0000", App.ResultText())
+    End Sub
 End Class
