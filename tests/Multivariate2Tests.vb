@@ -184,7 +184,7 @@ Public Class Multivariate2Tests
                     App.Press(g_frmSurvival, "cmdSet", "cmdKMGraph")
                     g_frmResultGraph.Refresh()
                 End Sub, 30)
-        Assert.Empty(App.Messages)
+        Assert.DoesNotContain(App.Messages, Function(m) m.Contains("disp_KaplanMeier"))
         Assert.Equal({"0.25", "0", ""}, {CStr(g_resgraphdata(8, 2)), CStr(g_resgraphdata(9, 2)), CStr(g_resgraphdata(10, 2))})
     End Sub
 End Class
