@@ -248,9 +248,13 @@ Public Class ORDecisionTests
     Public Sub BayesMeanEstimateWithAKnownVarianceFollowsTheNormalPosterior()
         ' n = 10, mean 5, known variance 4, prior N(0, 100): posterior mean
         ' (10 * 5 / 4) / (10 / 4 + 1 / 100) = 4.980, posterior sd 0.631 (MCMC, so roughly).
+        ' 設定 opens on the starting values. 関数描画 integrates 4^-5 e^-5 / 10 * e^-(10 (x - 5)^2 / 8
+        ' + x^2 / 200) over x and a variance width of 16: 16 * 4^-5 * e^-5 / 10 * sqrt(pi / 1.255) *
+        ' e^-0.1245 = 1.4707E-05.
         App.Run(Sub()
                     App.Menu("MAB_Est2").PerformClick()
                     g_frmBayesEst2.cmdBSet.PerformClick()
+                    Assert.Equal({"1000", "1"}, {g_frmBayesSet.txtUse.Text, g_frmBayesSet.txtSeed.Text})
                     g_frmBayesSet.txtAband.Text = "1000"
                     g_frmBayesSet.txtUse.Text = "2000"
                     g_frmBayesSet.txtStd1.Text = "0.5"
@@ -267,6 +271,9 @@ Public Class ORDecisionTests
                 End Sub)
         Assert.Equal(10, Cell(0, 0))
         Assert.InRange(Cell(4, 0), 4.85, 5.11)
+        App.Run(Sub() g_frmBayesEst2.cmdGraph.PerformClick())
+        Assert.Empty(App.Messages)
+        Assert.Contains("* 1.4707", g_frmFunc3D.txtFunc.Text)
     End Sub
 
     <Fact>
@@ -379,5 +386,23 @@ Public Class ORDecisionTests
         Assert.Equal(0.571, Cell(0, 0), 3)
         Assert.Equal(0.143, Cell(2, 0), 3)
         Assert.Equal(3, Cell(4, 0), 3)
+    End Sub
+    <Fact>
+    Public Sub AcceptanceSamplingFromASmallLotFollowsTheHypergeometric()
+        ' N 12, n 10, c 2. p .21 (3 defective, 9 good): (C(3,1) C(9,9) + C(3,2) C(9,8)) / C(12,10) =
+        ' 30/66 = .4545; p .30 (4 and 8): C(4,2) / 66 = .0909; p .40 (5 and 7): 3 defective at least, 0.
+        App.Run(Sub()
+                    App.Menu("MAOC_QCSampling").PerformClick()
+                    g_frmQCSampling.rdbHGeom.Checked = True
+                    g_frmQCSampling.txtLot.Text = "12"
+                    g_frmQCSampling.txtN.Text = "10"
+                    g_frmQCSampling.txtC.Text = "2"
+                    g_frmQCSampling.txtP0.Text = "0.21"
+                    g_frmQCSampling.txtP1.Text = "0.4"
+                    g_frmQCSampling.cmdOC.PerformClick()
+                End Sub)
+        Assert.Equal({"0.4545", "0.0909", "0.0000"}, {App.ResultCell(21, 1), App.ResultCell(30, 1), App.ResultCell(38, 1)})
+        Assert.Contains("生産者危険 α=1-L(p0) 0.5455", App.ResultText())
+        Assert.Contains("消費者危険 β=L(p1)　 0.0000", App.ResultText())
     End Sub
 End Class
