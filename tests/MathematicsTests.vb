@@ -41,6 +41,9 @@ Public Class MathematicsTests
         App.Run(Sub()
                     g_frmMDIAnalysis.M_A_T_Solver.PerformClick()
                     g_frmSolver.txtEquation.Text = "x^2-2=0"
+                    ' a fixed seed, so that the random starts are the same in every run
+                    g_frmSolver.chkSeed.Checked = False
+                    g_frmSolver.txtSeed.Text = "1"
                     g_frmSolver.cmdEquation.PerformClick()
                     ' x = -sqrt(2), sqrt(2), searched from random starts in -10..10, so found in either order
                     Assert.Equal({"-1.4142", "1.4142"}, {App.ResultCell(0, 0), App.ResultCell(0, 1)}.OrderBy(Function(v) Val(v)))
