@@ -190,10 +190,13 @@ Public Class frmFreeAns
             If rdbData1.Checked = True Then result_str = result_str & CR
         Next
 
-        ' Highlighting runs on a hidden RichTextBox over the whole result text, so the header line
-        ' and variable names are coloured too. Each AND term is coloured on its own, including
-        ' where the full condition did not match.
-        Dim frmRtb As New RichTextBox
+        ' Only one result window is kept. The old one is disposed before a new one is made.
+        If Not IsNothing(g_frmQDAResult) Then g_frmQDAResult.Dispose()
+        g_frmQDAResult = New frmQDAResult
+        ' Highlighting runs in the result box over the whole result text, so the header line and
+        ' variable names are coloured too. Each AND term is coloured on its own, including where
+        ' the full condition did not match.
+        Dim frmRtb As RichTextBox = g_frmQDAResult.rtbData
         frmRtb.Text = result_str
         For index = 0 To pmax - 1
             ReDim keystr2(10)
@@ -210,14 +213,8 @@ Public Class frmFreeAns
             Next
         Next
 
-        ' Only one result window is kept. The old one is disposed before a new one is made.
-        If Not IsNothing(g_frmQDAResult) Then g_frmQDAResult.Dispose()
-        g_frmQDAResult = New frmQDAResult
-        ' The RTF must be copied before frmRtb is disposed on the next lines.
-        g_frmQDAResult.rtbData.Rtf = frmRtb.Rtf
         ' Moves the caret to the start and clears the selection left by the last highlight.
         g_frmQDAResult.rtbData.Select(0, 0)
-        frmRtb.Dispose()
         Exit Sub
 cmdSearc_err:       '//////////////////////// エラー //////////////////////
         MsgBox(g_message, MsgBoxStyle.Exclamation, Nothing)

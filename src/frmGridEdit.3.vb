@@ -612,17 +612,12 @@ ErrorHandler:
 		ms(1) = PageSetting.Margins.Right
 		ms(2) = PageSetting.Margins.Top
 		ms(3) = PageSetting.Margins.Bottom
-		' Margins are held in hundredths of an inch. Times 0.254 gives millimetres, which are
-		' rounded and multiplied by 10 into tenths of a millimetre before being handed to the
-		' dialog. Example: 100 becomes Int(25.4 + 0.2) * 10 = 250.
-		PageSetting.Margins.Left = Int(PageSetting.Margins.Left * 0.254 + 0.2) * 10
-		PageSetting.Margins.Right = Int(PageSetting.Margins.Right * 0.254 + 0.2) * 10
-		PageSetting.Margins.Top = Int(PageSetting.Margins.Top * 0.254 + 0.2) * 10
-		PageSetting.Margins.Bottom = Int(PageSetting.Margins.Bottom * 0.254 + 0.2) * 10
+		' Margins are held in hundredths of an inch; the dialog shows them in millimetres and turns
+		' them back.
+		PageSetupDialog1.EnableMetric = True
 		PageSetupDialog1.PageSettings = PageSetting
 
-		' The conversion above changed PageSetting in place, so a cancelled dialog must put the
-		' saved margins back.
+		' A cancelled dialog puts the saved margins back.
 		If PageSetupDialog1.ShowDialog() <> Windows.Forms.DialogResult.OK Then
 			PageSetting.Margins.Left = ms(0)
 			PageSetting.Margins.Right = ms(1)

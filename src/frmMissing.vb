@@ -102,8 +102,8 @@ Public Class frmMissing
                                 ' Linear fill between d0 and d1, e.g. 10 and 20 with two blanks
                                 ' give 13.33 and 16.67. Filled cells are no longer blank, so later
                                 ' rows of the run are skipped.
-                                g_grid(g_currentpage, j + k, i) = d0 + (k + 1) * (d1 - d0) / (lcount + 1)
-                                g_frmGridEdit.grdData.Item(i - 1, j + k - 1).Value = d0 + (k + 1) * (d1 - d0) / (lcount + 1)
+                                g_grid(g_currentpage, j + k, i) = CStr(d0 + (k + 1) * (d1 - d0) / (lcount + 1))
+                                g_frmGridEdit.grdData.Item(i - 1, j + k - 1).Value = CStr(d0 + (k + 1) * (d1 - d0) / (lcount + 1))
                             Next
                         Else
                             If j = 1 Then

@@ -171,7 +171,11 @@ Public Class frmQDASearch
             Next j
         Next i
         ReDim Preserve totstring(ny - 1)
-        resdatar = New RichTextBox
+        ' Only one result window is kept; the old one is disposed first. The lines and their red
+        ' highlights are written straight into its box.
+        If Not IsNothing(g_frmQDAResult) Then g_frmQDAResult.Dispose()
+        g_frmQDAResult = New frmQDAResult
+        resdatar = g_frmQDAResult.rtbData
         For i = 0 To ny - 1
             ' Appending at the caret keeps the lines in order.
             resdatar.SelectedText = totstring(i) & vbLf
@@ -192,13 +196,8 @@ Public Class frmQDASearch
                 Loop
             Next nn
         Next nchar
-        ' Only one result window is kept; the old one is disposed first.
-        If Not IsNothing(g_frmQDAResult) Then g_frmQDAResult.Dispose()
-        g_frmQDAResult = New frmQDAResult
-        ' SelectedRtf carries the red highlights over, and Select(0, 0) puts the caret at the top.
-        g_frmQDAResult.rtbData.SelectedRtf = resdatar.Rtf
+        ' Select(0, 0) puts the caret at the top.
         g_frmQDAResult.rtbData.Select(0, 0)
-        resdatar.Dispose()
         Exit Sub
 
 ErrorHandler:

@@ -134,8 +134,8 @@ L1:
 	End Sub
 
 	Private Function zentohan(ByVal st As String) As String
-		' Only a cell that is entirely numeric and passes zencheck is narrowed.
-		If IsNumeric(st) = True And zencheck(st) Then st = StrConv(st, VbStrConv.Narrow)
+		' Only a cell that is numeric once narrowed is narrowed (a half-width one stays as it is).
+		If IsNumeric(StrConv(st, VbStrConv.Narrow)) = True Then st = StrConv(st, VbStrConv.Narrow)
 		zentohan = st
 	End Function
 

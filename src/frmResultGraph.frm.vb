@@ -493,6 +493,7 @@ ErrHandler:
 		yratio = (pctGraph.Height) / 1000
 		xyratio = (pctGraph.Height) / (pctGraph.Width)
 
+		paint_failed = False
 		Me.Refresh()
 
 ErrHandler: 
@@ -543,6 +544,10 @@ ErrHandler:
 		mup(e.X, e.Y)
 	End Sub
 
+	' Set when a paint has failed and shown its message: later paints draw only the white ground,
+	' so the message is not shown again by each of them. A resize (or 項目名変更, which calls it)
+	' draws the graph anew.
+	Private paint_failed As Boolean
 	Private Sub pctGraph_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pctGraph.Paint
 
 		Dim i As Integer
@@ -576,6 +581,7 @@ ErrHandler:
 		gimage.FillRectangle(mybrush, 0, 0, pctGraph.Width, pctGraph.Height)
 
 		gimage.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
+		If paint_failed Then Exit Sub
 
 
 		If (g_graphtype = 1) Then
@@ -693,6 +699,7 @@ ErrHandler:
 		Exit Sub
 
 ErrHandler: 
+		paint_failed = True
 		MsgBox(g_message, MsgBoxStyle.Exclamation)
 
 	End Sub
@@ -760,16 +767,12 @@ ErrHandler:
 		hmargin(2) = PageSetting.Margins.Top
 		hmargin(3) = PageSetting.Margins.Bottom
 
-		' Margins are in hundredths of an inch; this turns them into tenths of a millimetre, whole
-		' millimetres only, before the dialog shows them. For example, 100 (one inch) gives 25.4 +
-		' 0.2 = 25.6, truncated to 25, times 10 = 250.
-		PageSetting.Margins.Left = Int(PageSetting.Margins.Left * 0.254 + 0.2) * 10
-		PageSetting.Margins.Right = Int(PageSetting.Margins.Right * 0.254 + 0.2) * 10
-		PageSetting.Margins.Top = Int(PageSetting.Margins.Top * 0.254 + 0.2) * 10
-		PageSetting.Margins.Bottom = Int(PageSetting.Margins.Bottom * 0.254 + 0.2) * 10
+		' Margins are in hundredths of an inch; the dialog shows them in millimetres and turns them
+		' back.
+		PageSetupDialog1.EnableMetric = True
 
 		PageSetupDialog1.PageSettings = PageSetting
-		' A cancelled dialog puts back the margins saved above, so the conversion does not stick.
+		' A cancelled dialog puts back the margins saved above.
 		If PageSetupDialog1.ShowDialog <> DialogResult.OK Then
 			PageSetting.Margins.Left = hmargin(0)
 			PageSetting.Margins.Right = hmargin(1)

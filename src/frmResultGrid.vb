@@ -337,12 +337,9 @@ gerror:
         margins(1) = PageSetting.Margins.Right
         margins(2) = PageSetting.Margins.Top
         margins(3) = PageSetting.Margins.Bottom
-        ' Margins are hundredths of an inch. For example, 100 gives Int(25.4 + 0.2) × 10 = 250.
+        ' Margins are hundredths of an inch; the dialog shows them in millimetres and turns them back.
         ' The dialog edits PageSetting in place, so Cancel restores the saved values.
-        PageSetting.Margins.Left = Int(PageSetting.Margins.Left * 0.254 + 0.2) * 10
-        PageSetting.Margins.Right = Int(PageSetting.Margins.Right * 0.254 + 0.2) * 10
-        PageSetting.Margins.Top = Int(PageSetting.Margins.Top * 0.254 + 0.2) * 10
-        PageSetting.Margins.Bottom = Int(PageSetting.Margins.Bottom * 0.254 + 0.2) * 10
+        PageSetupDialog1.EnableMetric = True
         PageSetupDialog1.PageSettings = PageSetting
         If PageSetupDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
             Exit Sub

@@ -146,12 +146,9 @@ Friend Class frmResultText
         OrgMargin(1) = PageSetting.Margins.Right
         OrgMargin(2) = PageSetting.Margins.Top
         OrgMargin(3) = PageSetting.Margins.Bottom
-        ' Margins are in hundredths of an inch. Each one is converted to whole millimetres times
-        ' ten before the dialog opens, e.g. 100 → Int(25.4 + 0.2) = 25 → 250.
-        PageSetting.Margins.Left = Int(PageSetting.Margins.Left * 0.254 + 0.2) * 10
-        PageSetting.Margins.Right = Int(PageSetting.Margins.Right * 0.254 + 0.2) * 10
-        PageSetting.Margins.Top = Int(PageSetting.Margins.Top * 0.254 + 0.2) * 10
-        PageSetting.Margins.Bottom = Int(PageSetting.Margins.Bottom * 0.254 + 0.2) * 10
+        ' Margins are in hundredths of an inch; the dialog shows them in millimetres and turns them
+        ' back.
+        PageSetupDialog1.EnableMetric = True
         PageSetupDialog1.PageSettings = PageSetting
         ' On Cancel the margins go back to the values read at entry. On OK the values from the
         ' dialog are kept.

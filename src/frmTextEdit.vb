@@ -214,13 +214,9 @@ OutputError:
 		margin(1) = PageSetting.Margins.Right
 		margin(2) = PageSetting.Margins.Top
 		margin(3) = PageSetting.Margins.Bottom
-		' Margins are in hundredths of an inch. Each one is multiplied by 0.254 to get
-		' millimetres, truncated after adding 0.2, then multiplied by 10. For example, 100 gives
-		' Int(25.4 + 0.2) * 10 = 250.
-		PageSetting.Margins.Left = Int(PageSetting.Margins.Left * 0.254 + 0.2) * 10
-		PageSetting.Margins.Right = Int(PageSetting.Margins.Right * 0.254 + 0.2) * 10
-		PageSetting.Margins.Top = Int(PageSetting.Margins.Top * 0.254 + 0.2) * 10
-		PageSetting.Margins.Bottom = Int(PageSetting.Margins.Bottom * 0.254 + 0.2) * 10
+		' Margins are in hundredths of an inch; the dialog shows them in millimetres and turns them
+		' back.
+		PageSetupDialog1.EnableMetric = True
 
 		PageSetupDialog1.PageSettings = PageSetting
 		If PageSetupDialog1.ShowDialog <> Windows.Forms.DialogResult.OK Then

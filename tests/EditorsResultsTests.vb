@@ -319,5 +319,58 @@ Public Class EditorsResultsTests
         Assert.Contains("<1>", text)
         Assert.Contains("<3>", text)
         Assert.DoesNotContain("難しかった", text)
+        Assert.Contains("楽しかった", text)
+    End Sub
+
+    <Fact>
+    Public Sub PageSetupClosedWithOKKeepsTheMarginsOfTheResultWindows()
+        Dim margins As New List(Of String)
+        App.Run(Sub()
+                    App.TypeSheet(Sample)
+                    g_frmMDIAnalysis.M_A_S_Q_Q1.PerformClick()
+                    g_frmSt_Q1.txtPop.Text = "5"
+                    g_frmSt_Q1.cmdTest.PerformClick()
+                    g_frmMDIAnalysis.M_H_Color.PerformClick()
+                    g_frmMDIAnalysis.M_A_S_QBase.PerformClick()
+                    g_frmSt_QBase.cmdHist.PerformClick()
+                    For Each item In {g_frmResultText.M_F_PSetup, g_frmResultGrid.M_F_PSetup, g_frmResultGraph.M_F_PSetup}
+                        PageSetting.Margins = New Printing.Margins(100, 100, 100, 100)
+                        App.Dialogs.Enqueue(Sub(f) f.AcceptButton.PerformClick())
+                        item.PerformClick()
+                        margins.Add(PageSetting.Margins.Left & "," & PageSetting.Margins.Top)
+                    Next
+                End Sub)
+        ' 100 hundredths of an inch are shown as 25 mm, and 25 mm come back as 98.
+        Assert.Equal({"98,98", "98,98", "98,98"}, margins)
+    End Sub
+
+    <Fact>
+    Public Sub AWordAsAHistogramClassNameGivesOneMessageAndANumberDrawsAgain()
+        Dim file = Path.Combine(Dir, "h.png")
+        Dim rename = Sub(name As String)
+                         App.Dialogs.Enqueue(Sub(f)
+                                                 Dim d = DirectCast(f, frmField)
+                                                 d.grdData.Item(0, 0).Value = name
+                                                 d.cmdOK.PerformClick()
+                                             End Sub)
+                         g_frmResultGraph.M_E_Field.PerformClick()
+                     End Sub
+        App.Run(Sub()
+                    App.TypeSheet(Sample)
+                    g_frmMDIAnalysis.M_A_S_QBase.PerformClick()
+                    g_frmSt_QBase.cmdHist.PerformClick()
+                End Sub)
+        App.Run(Sub() rename("low"))
+        Assert.Equal({"ヒストグラムの描画に問題があります。(disp_histogram)"}, App.Messages)
+        App.Run(Sub()
+                    rename("0")
+                    App.PickFile(g_frmResultGraph.SaveFileDialog1, file)
+                    g_frmResultGraph.M_F_Save.PerformClick()
+                End Sub)
+        Assert.Empty(App.Messages)
+        ' the axes and bars cross the middle row of the saved picture
+        Using saved As New Bitmap(file)
+            Assert.Contains(Enumerable.Range(0, saved.Width), Function(x) saved.GetPixel(x, saved.Height \ 2).ToArgb() <> Color.White.ToArgb())
+        End Using
     End Sub
 End Class

@@ -199,6 +199,7 @@ Public Class GraphsAndEditorsTests
         ' two nodes in the file tree, the root folder (#) holding the document; one node in the code tree
         ' (the document keeps its whole path: the code splits names at "\" and Mono gives "/")
         Assert.Equal({"2", "#ファイルツリー," & doc, "0,1", "0,0", "1", "#コードツリー", "0"}, IO.File.ReadAllLines(prj))
+        Assert.StartsWith("文字列検索 <much> 結果（一致ファイルのみ表示）", found)
         ' "much" is on line 2 of the document
         Assert.Contains(doc, found)
         Assert.Contains(vbLf & "2 ", found)

@@ -700,7 +700,7 @@ Public Class GridEditorTests
                     Dim m = PageSetting.Margins
                     Dim was = {m.Left, m.Right, m.Top, m.Bottom}
                     G.M_F_PSetup.PerformClick()
-                    ' A cancelled dialog puts back the margins that were turned into tenths of a millimetre for it.
+                    ' A cancelled dialog puts back the margins.
                     margins = String.Join(",", was.Select(Function(v) CStr(v))) & "=" & String.Join(",", {m.Left, m.Right, m.Top, m.Bottom}.Select(Function(v) CStr(v)))
                 End Sub)
         Assert.Equal(1, App.Messages.Count)
@@ -761,5 +761,54 @@ Public Class GridEditorTests
                 End Sub)
         Assert.NotSame(old, G)
         Assert.True(G.Visible AndAlso G.MdiParent Is g_frmMDIAnalysis)
+    End Sub
+
+    <Fact>
+    Public Sub PageSetupClosedWithOKKeepsTheMarginsShown()
+        Dim margins = ""
+        App.Run(Sub()
+                    App.TypeSheet(Small)
+                    PageSetting.Margins = New Drawing.Printing.Margins(100, 100, 100, 100)
+                    App.Dialogs.Enqueue(Sub(f) f.AcceptButton.PerformClick())
+                    G.M_F_PSetup.PerformClick()
+                    Dim m = PageSetting.Margins
+                    margins = m.Left & "," & m.Right & "," & m.Top & "," & m.Bottom
+                End Sub)
+        ' 100 hundredths of an inch are shown as 25 mm, and 25 mm come back as 98.
+        Assert.Equal("98,98,98,98", margins)
+    End Sub
+
+    <Fact>
+    Public Sub DataCheckCountsTheCellsThatMissingValuesFilled()
+        App.Run(Sub()
+                    App.TypeSheet({{"", "x", "y"}, {"a", "1", "p"}, {"b", "", "q"}, {"c", "3", "r"}})
+                    g_frmGridEdit.MT_Missing.PerformClick()
+                    SelectCells(0, 0, 2, 0)
+                    g_frmMissing.cmdRun.PerformClick()
+                    g_frmMissing.Close()
+                    g_frmGridEdit.MT_DataCheck.PerformClick()
+                    App.ChooseVariables(1, 2)
+                    g_frmDataCheck.cmdSet.PerformClick()
+                    g_frmDataCheck.cmdOutput.PerformClick()
+                    g_frmDataCheck.Close()
+                    ' x: 1, the filled 2 and 3 are three classes and three half-width numbers, none missing.
+                    Assert.Equal("分類数,半角数字数,全角数字数,非数字数,空白数,欠損値数 / x:3,3,0,0,0,0 / y:3,0,0,3,0,0", ResultGrid())
+                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ReplaceNarrowsFullWidthNumbersOnly()
+        Dim cells = ""
+        App.Run(Sub()
+                    App.TypeSheet({{"", "x"}, {"a", "１２"}, {"b", "ａｂ"}})
+                    SelectCells(0, 0, 1, 0)
+                    g_frmGridEdit.MTS_Replace.PerformClick()
+                    g_frmReplace.optMode2.Checked = True
+                    g_frmReplace.chkZentoHan.Checked = True
+                    g_frmReplace.cmdOK.PerformClick()
+                    g_frmReplace.Close()
+                    cells = CStr(g_grid(g_currentpage, 1, 1)) & "," & CStr(g_grid(g_currentpage, 2, 1))
+                End Sub)
+        Assert.Equal("12,ａｂ", cells)
     End Sub
 End Class
