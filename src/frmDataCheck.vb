@@ -46,7 +46,7 @@ Public Class frmDataCheck
         If rc = 1 Then Exit Sub
 
         ivar = gs_varnumber
-        irow = gs_recnumber(1)
+        irow = gs_recnumber(0)
         Dim p(ivar - 1, 5) As Integer
         Dim a_array(irow - 1) As Object
         Dim selcnt As Integer

@@ -169,12 +169,9 @@ errpro:
         o_mg(2) = PageSetting.Margins.Top
         o_mg(3) = PageSetting.Margins.Bottom
 
-        ' PageSettings margins are in hundredths of an inch. Here they are rounded to whole
-        ' millimetres and then scaled by 10. Example: 100 becomes Int(25.4 + 0.2) * 10 = 250.
-        PageSetting.Margins.Left = Int(PageSetting.Margins.Left * 0.254 + 0.2) * 10
-        PageSetting.Margins.Right = Int(PageSetting.Margins.Right * 0.254 + 0.2) * 10
-        PageSetting.Margins.Top = Int(PageSetting.Margins.Top * 0.254 + 0.2) * 10
-        PageSetting.Margins.Bottom = Int(PageSetting.Margins.Bottom * 0.254 + 0.2) * 10
+        ' PageSettings margins are in hundredths of an inch; the dialog shows them in millimetres
+        ' and turns them back.
+        PageSetupDialog1.EnableMetric = True
 
         PageSetupDialog1.PageSettings = PageSetting
         If PageSetupDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then

@@ -337,7 +337,8 @@ Public Class EditorsResultsTests
                     g_frmMDIAnalysis.M_H_Color.PerformClick()
                     g_frmMDIAnalysis.M_A_S_QBase.PerformClick()
                     g_frmSt_QBase.cmdHist.PerformClick()
-                    For Each item In {g_frmResultText.M_F_PSetup, g_frmResultGrid.M_F_PSetup, g_frmResultGraph.M_F_PSetup}
+                    g_frmMDIAnalysis.M_O_Graphic.PerformClick()
+                    For Each item In {g_frmResultText.M_F_PSetup, g_frmResultGrid.M_F_PSetup, g_frmResultGraph.M_F_PSetup, g_frmGraphEdit.M_F_PSetup}
                         PageSetting.Margins = New Printing.Margins(100, 100, 100, 100)
                         App.Dialogs.Enqueue(Sub(f) f.AcceptButton.PerformClick())
                         item.PerformClick()
@@ -345,7 +346,7 @@ Public Class EditorsResultsTests
                     Next
                 End Sub)
         ' 100 hundredths of an inch are shown as 25 mm, and 25 mm come back as 98.
-        Assert.Equal({"98,98", "98,98", "98,98"}, margins)
+        Assert.Equal({"98,98", "98,98", "98,98", "98,98"}, margins)
     End Sub
 
     <Fact>

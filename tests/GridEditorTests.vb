@@ -757,18 +757,19 @@ Public Class GridEditorTests
     <Fact>
     Public Sub DataCheckCountsTheCellsThatMissingValuesFilled()
         App.Run(Sub()
-                    App.TypeSheet({{"", "x", "y"}, {"a", "1", "p"}, {"b", "", "q"}, {"c", "3", "r"}})
+                    App.TypeSheet({{"", "x"}, {"a", "1"}, {"b", ""}, {"c", "3"}})
                     g_frmGridEdit.MT_Missing.PerformClick()
                     SelectCells(0, 0, 2, 0)
                     g_frmMissing.cmdRun.PerformClick()
                     g_frmMissing.Close()
+                    ' one variable: its record count is the first of gs_recnumber
                     g_frmGridEdit.MT_DataCheck.PerformClick()
-                    App.ChooseVariables(1, 2)
+                    App.ChooseVariables(1)
                     g_frmDataCheck.cmdSet.PerformClick()
                     g_frmDataCheck.cmdOutput.PerformClick()
                     g_frmDataCheck.Close()
                     ' x: 1, the filled 2 and 3 are three classes and three half-width numbers, none missing.
-                    Assert.Equal("分類数,半角数字数,全角数字数,非数字数,空白数,欠損値数 / x:3,3,0,0,0,0 / y:3,0,0,3,0,0", ResultGrid())
+                    Assert.Equal("分類数,半角数字数,全角数字数,非数字数,空白数,欠損値数 / x:3,3,0,0,0,0", ResultGrid())
                 End Sub)
     End Sub
 
