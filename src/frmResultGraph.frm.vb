@@ -751,8 +751,9 @@ ErrHandler:
 
 		copymode = 1
 		' The picture is rendered again for each page and drawn at its own size from the top-left
-		' margin, without scaling it to fit the page.
-		Me.Refresh()
+		' margin, without scaling it to fit the page. pctGraph's own Refresh paints it at once, as
+		' in コピー.
+		pctGraph.Refresh()
 
 		e.Graphics.DrawImage(pctGraph.Image, PageSetting.Margins.Left, PageSetting.Margins.Top)
 

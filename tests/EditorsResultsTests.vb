@@ -130,6 +130,8 @@ Public Class EditorsResultsTests
                     App.TypeSheet(Sample)
                     g_frmMDIAnalysis.M_A_S_QBase.PerformClick()
                     g_frmSt_QBase.cmdHist.PerformClick()
+                    ' printed first, before anything else has drawn the picture
+                    g_frmResultGraph.M_F_Print.PerformClick()
                     App.PickFile(g_frmResultGraph.SaveFileDialog1, file)
                     g_frmResultGraph.M_F_Save.PerformClick()
                     imageSize = g_frmResultGraph.pctGraph.Image.Size
@@ -153,7 +155,6 @@ Public Class EditorsResultsTests
                     size = g_frmResultGraph.gr_size
                     pattern = g_colorname(g_currentpattern)
                     g_frmResultGraph.M_E_Copy.PerformClick()
-                    g_frmResultGraph.M_F_Print.PerformClick()
                     g_frmMDIAnalysis.M_H_InitColor.PerformClick()
                     App.Dialogs.Enqueue(Sub(f)
                                             patternAfterInit = DirectCast(f, frmGDetails).cmbPattern.Text
@@ -162,7 +163,8 @@ Public Class EditorsResultsTests
                     g_frmResultGraph.M_S_Details.PerformClick()
                     g_frmResultGraph.M_F_eXit.PerformClick()
                 End Sub)
-        Assert.Equal(New String() {"編集中のグリッドデータを保存しますか？", "Print"}, App.Messages.ToArray())
+        ' the print dialog and no error (the grid's save prompt comes first after an earlier test)
+        Assert.Equal(New String() {"Print"}, App.Messages.Where(Function(m) m <> "編集中のグリッドデータを保存しますか？").ToArray())
         ' the y axis of the histogram set to 0..10 in steps of 2
         Assert.Equal("0,10,2,1", axis)
         ' the font list starts at 7: the shown 9 and the chosen index 5 = 12
