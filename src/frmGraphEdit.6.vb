@@ -206,7 +206,7 @@ errpro:
         copymode = 1
         pimg = pctGraph.Image
         pctGraph.Image = New Bitmap(pctGraph.Width, pctGraph.Height)
-        Refresh()
+        pctGraph.Refresh()
         e.Graphics.DrawImage(pctGraph.Image, PageSetting.Margins.Left, PageSetting.Margins.Top)
         ' The old image is disposed only after it has been replaced, so the picture box never
         ' holds a disposed bitmap.
@@ -227,7 +227,7 @@ errpro:
         copymode = 1
         pimg = pctGraph.Image
         pctGraph.Image = New Bitmap(pctGraph.Width, pctGraph.Height)
-        Refresh()
+        pctGraph.Refresh()
         ' The new bitmap stays on pctGraph after the copy, and the previous one is disposed.
         Clipboard.SetDataObject(pctGraph.Image)
         If Not IsNothing(pimg) Then

@@ -381,9 +381,9 @@ gerr:
         'グラフ自体を一度再描画(copymode=1によって)
         'してから、その後そのグラフをclipboardにコピーする。
         copymode = 1
-        ' copymode is set and the form repainted at once, so pctGraph.Image holds the fresh
-        ' drawing before it is copied.
-        Me.Refresh()
+        ' copymode is set and pctGraph repainted at once (its own Refresh; the form's does not reach
+        ' it at once under Mono), so pctGraph.Image holds the fresh drawing before it is copied.
+        pctGraph.Refresh()
         Clipboard.SetDataObject(Me.pctGraph.Image)
     End Sub
     Private Sub cmdASet_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdASet.Click

@@ -861,8 +861,8 @@ Err_:
 
     Private Sub M_E_Copy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles M_E_Copy.Click
         copymode = 1
-        Me.Refresh()
-        ' Relies on the same forced repaint as Save; without copymode = 1, pctGraph.Image may be
+        pctGraph.Refresh()
+        ' Relies on pctGraph's own forced repaint; without copymode = 1, pctGraph.Image may be
         ' Nothing or an older drawing.
         System.Windows.Forms.Clipboard.SetDataObject(pctGraph.Image)
     End Sub

@@ -239,10 +239,10 @@ L0:
     End Sub
 
     Private Sub M_E_Copy_Click(sender As Object, e As EventArgs) Handles M_E_Copy.Click
-        ' Same order as Save: the forced repaint fills pctGraph.Image, and the clipboard then
+        ' The forced repaint of pctGraph itself fills pctGraph.Image, and the clipboard then
         ' receives that bitmap.
         copymode = 1
-        Me.Refresh()
+        pctGraph.Refresh()
         Clipboard.SetDataObject(pctGraph.Image)
     End Sub
 

@@ -54,7 +54,7 @@ Public Class GraphsAndEditorsTests
     <Fact>
     Public Sub GraphicEditorTakesTheGridSavesOpensAndGivesItBack()
         Dim file = Path.Combine(Dir, "g.txt"), image = Path.Combine(Dir, "g.png")
-        Dim back = "", shown As Size
+        Dim back = "", shown As Size, differs = 0
         App.Run(Sub()
                     App.TypeSheet(New String(,) {
                         {"", "A", "B", "種類", "順番", "Left", "Top", "Width", "Height", "Value"},
@@ -67,6 +67,8 @@ Public Class GraphsAndEditorsTests
                     App.PickFile(g_frmGraphEdit.SaveFileDialog1, image)
                     g_frmGraphEdit.M_F_GSave.PerformClick()
                     shown = g_frmGraphEdit.pctGraph.Image.Size
+                    g_frmGraphEdit.M_E_Copy.PerformClick()
+                    differs = PastedDiffersFrom(image)
                     g_frmGraphEdit.M_F_New.PerformClick()
                     App.PickFile(g_frmGraphEdit.OpenFileDialog1, file)
                     g_frmGraphEdit.M_F_Open.PerformClick()
@@ -82,6 +84,8 @@ Public Class GraphsAndEditorsTests
         Using saved As New Bitmap(image)
             Assert.Equal(shown, saved.Size)
         End Using
+        ' コピー gives the drawing that was saved
+        Assert.Equal(0, differs)
     End Sub
 
     <Fact>
@@ -89,16 +93,19 @@ Public Class GraphsAndEditorsTests
         Dim input = Path.Combine(Dir, "m.txt"), output = Path.Combine(Dir, "m2.txt"), image = Path.Combine(Dir, "m.png")
         Dim lines = {"1,3,6", "3,6", ",kind,color,x,y,z,r", "p1,-1,255,0,0,0,5", "p2,-1,255,100,0,0,5", "p3,-1,255,0,100,0,5", "", ""}
         IO.File.WriteAllLines(input, lines)
-        Dim shown As Size
+        Dim shown As Size, differs = 0
         App.Run(Sub()
                     g_frmMDIAnalysis.MO_3DView.PerformClick()
                     App.PickFile(g_frmView3D.OpenFileDialog1, input)
                     g_frmView3D.MF_COpen.PerformClick()
+                    ' copied before anything else has drawn the picture
+                    g_frmView3D.M_E_Copy.PerformClick()
                     App.PickFile(g_frmView3D.SaveFileDialog1, output)
                     g_frmView3D.MF_CSave.PerformClick()
                     App.PickFile(g_frmView3D.SaveFileDialog1, image)
                     g_frmView3D.M_F_Save.PerformClick()
                     shown = g_frmView3D.pctGraph.Image.Size
+                    differs = PastedDiffersFrom(image)
                     g_frmView3D.M_E_Data.PerformClick()
                 End Sub)
         Assert.Equal(New String() {}, App.Messages.ToArray())
@@ -109,6 +116,8 @@ Public Class GraphsAndEditorsTests
         Using saved As New Bitmap(image)
             Assert.Equal(shown, saved.Size)
         End Using
+        ' コピー gives the drawing that was saved
+        Assert.Equal(0, differs)
     End Sub
 
     <Fact>
@@ -220,4 +229,20 @@ Public Class GraphsAndEditorsTests
         g_frmSt_QBase.cmdHist.PerformClick()
         g_frmResultGraph.M_E_Copy.PerformClick()
     End Sub
+
+    ''' <summary>How many pixels of the picture that ３Ｄフォトメーカー's 貼付 takes differ from a saved picture (-1: other size).</summary>
+    Private Function PastedDiffersFrom(file As String) As Integer
+        g_frmMDIAnalysis.M_A_E_D_Photo3D.PerformClick()
+        g_frmPhoto3D.cmdPaste1.PerformClick()
+        Dim pasted = DirectCast(g_frmPhoto3D.pctFile1.Image, Bitmap), n = 0
+        Using saved As New Bitmap(file)
+            If pasted.Size <> saved.Size Then Return -1
+            For x = 0 To saved.Width - 1
+                For y = 0 To saved.Height - 1
+                    If pasted.GetPixel(x, y).ToArgb() <> saved.GetPixel(x, y).ToArgb() Then n += 1
+                Next
+            Next
+        End Using
+        Return n
+    End Function
 End Class

@@ -287,6 +287,11 @@ Public Class ScienceTests
                     ' Times 0, 0.5, ..., 19.5: a sampling period of 0.5 and all 40 samples shown.
                     Assert.Equal("標本周期：0.50000", g_frmMGraph.lblPeriod.Text.Trim())
                     Assert.Equal("40", g_frmMGraph.txtDispNo.Text)
+                    ' コピー hands the drawn signal to ３Ｄフォトメーカー's 貼付 at the window's size
+                    g_frmMGraph.M_E_Copy.PerformClick()
+                    g_frmMDIAnalysis.M_A_E_D_Photo3D.PerformClick()
+                    g_frmPhoto3D.cmdPaste1.PerformClick()
+                    Assert.Equal(g_frmMGraph.pctGraph.Size, g_frmPhoto3D.pctFile1.Image.Size)
                     g_frmMGraph.cmdVCursor.PerformClick()
                     g_frmMGraph.cmdInfo.PerformClick()
                     ' Cursors at t = 5 and 15: samples 10 to 30, y = 0..4 four times and a 0: 21 points,
