@@ -94,6 +94,11 @@ Public Module App
                             d.cmdOK.PerformClick()
                         End Sub)
         g_frmGridEdit.M_F_New.PerformClick()
+        TypeCells(cells)
+    End Sub
+
+    ''' <summary>Types the cells into the current sheet through the grid's current cell, as TypeSheet lays them out.</summary>
+    Public Sub TypeCells(cells As String(,))
         Dim g = g_frmGridEdit.grdData
         For r = 1 To cells.GetLength(0) - 1
             For c = 1 To cells.GetLength(1) - 1
@@ -109,6 +114,18 @@ Public Module App
         Next
         g_frmGridEdit.from_gridcontrol()
     End Sub
+
+    ''' <summary>A table given as rows of cells split by "," (or by "|" when the row holds one).</summary>
+    Public Function Table(ParamArray rows As String()) As String(,)
+        Dim cells = rows.Select(Function(r) r.Split(If(r.Contains("|"), "|"c, ","c))).ToArray()
+        Dim a(cells.Length - 1, cells(0).Length - 1) As String
+        For r = 0 To cells.Length - 1
+            For c = 0 To cells(0).Length - 1
+                a(r, c) = cells(r)(c)
+            Next
+        Next
+        Return a
+    End Function
 
     ''' <summary>Answers the next variable selection (frmSt_Set): リセット, then these grid columns (from 1), then OK.</summary>
     Public Sub ChooseVariables(ParamArray columns As Integer())
@@ -131,6 +148,16 @@ Public Module App
     Public Function ResultCell(row As Integer, col As Integer) As String
         Return CStr(g_frmResultGrid.grdData.Item(col, row).Value)
     End Function
+
+    ''' <summary>The result grid cell in the row whose header is rowName (headers excluded, column from 0).</summary>
+    Public Function ResultCell(rowName As String, col As Integer) As String
+        Dim g = g_frmResultGrid.grdData
+        For r = 0 To g.RowCount - 1
+            If CStr(g.Rows(r).HeaderCell.Value) = rowName Then Return CStr(g.Item(col, r).Value)
+        Next
+        Throw New Exception("no result row " & rowName)
+    End Function
+
     ''' <summary>A member of a form by its name, a control or menu item whatever its access.</summary>
     Public Function Member(target As Object, name As String) As Object
         Dim flags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic

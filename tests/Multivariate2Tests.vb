@@ -13,15 +13,6 @@ Public Class Multivariate2Tests
         DirectCast(App.Member(f, name), TextBox).Text = text
     End Sub
 
-    ''' <summary>The result grid cell in the row whose header is rowName (headers excluded, column from 0).</summary>
-    Private Shared Function Cell(rowName As String, col As Integer) As String
-        Dim g = g_frmResultGrid.grdData
-        For r = 0 To g.RowCount - 1
-            If CStr(g.Rows(r).HeaderCell.Value) = rowName Then Return CStr(g.Item(col, r).Value)
-        Next
-        Throw New Exception("no result row " & rowName)
-    End Function
-
     <Fact>
     Public Sub PanelDataWithFixedEffectsGivesTheWithinSlope()
         ' Two individuals over three times (records by individual, then time). Within deviations:
@@ -36,7 +27,7 @@ Public Class Multivariate2Tests
                     Check(g_frmPanelData, "chkFEffect")
                     App.Press(g_frmPanelData, "cmdReg")
                 End Sub)
-        Assert.Equal("1.1500", Cell("x", 0))
+        Assert.Equal("1.1500", App.ResultCell("x", 0))
     End Sub
 
     <Fact>
@@ -55,14 +46,14 @@ Public Class Multivariate2Tests
                     Check(g_frmFTSeries, "chkTrend")
                     App.Press(g_frmFTSeries, "cmdTrend")
                 End Sub)
-        Assert.Equal("10.0000", Cell("b0", 0))
+        Assert.Equal("10.0000", App.ResultCell("b0", 0))
         App.Run(Sub()
                     Check(g_frmFTSeries, "chkCycle")
                     SetText(g_frmFTSeries, "txtCycle", "4")
                     App.Press(g_frmFTSeries, "cmdCycle")
                 End Sub)
-        Assert.Equal("2.0000", Cell("振幅:A", 0))
-        Assert.Equal("1.5708", Cell("角振動数:ω", 0))
+        Assert.Equal("2.0000", App.ResultCell("振幅:A", 0))
+        Assert.Equal("1.5708", App.ResultCell("角振動数:ω", 0))
     End Sub
 
     <Fact>
@@ -76,8 +67,8 @@ Public Class Multivariate2Tests
                     App.Press(g_frmStm_TSeries, "cmdSet")
                     App.Press(g_frmStm_TSeries, "cmdATParam")
                 End Sub)
-        Assert.Equal("1.5000", Cell("a", 0))
-        Assert.Equal("0.7000", Cell("b", 0))
+        Assert.Equal("1.5000", App.ResultCell("a", 0))
+        Assert.Equal("0.7000", App.ResultCell("b", 0))
     End Sub
 
     <Fact>
@@ -92,8 +83,8 @@ Public Class Multivariate2Tests
                     SetText(g_frmPanelTSeries, "txtPeriod", "1")
                     App.Press(g_frmPanelTSeries, "cmdPanelReg")
                 End Sub)
-        Assert.Equal("0.9737", Cell("y_1", 0))
-        Assert.Equal("1.5000", Cell("切片", 0))
+        Assert.Equal("0.9737", App.ResultCell("y_1", 0))
+        Assert.Equal("1.5000", App.ResultCell("切片", 0))
     End Sub
 
     <Fact>
@@ -106,8 +97,8 @@ Public Class Multivariate2Tests
                     App.ChooseVariables(1, 2, 3, 4)
                     App.Press(g_frmMeta, "cmdSet", "cmdResult")
                 End Sub)
-        Assert.Equal("0.458", Cell("結合", 1))
-        Assert.Equal("0.103", Cell("結合", 4))
+        Assert.Equal("0.458", App.ResultCell("結合", 1))
+        Assert.Equal("0.103", App.ResultCell("結合", 4))
         App.Run(Sub() App.Press(g_frmMeta, "cmdHomo"))
         Assert.Contains("Ｑ値　　　　3.6316", App.ResultText())
     End Sub
@@ -123,9 +114,9 @@ Public Class Multivariate2Tests
                     App.ChooseVariables(1, 2, 3, 4)
                     App.Press(g_frmOEDesign, "cmdSet", "cmdOAnova")
                 End Sub)
-        Assert.Equal("12.250", Cell("A", 0))
-        Assert.Equal("49.000", Cell("A", 3))
-        Assert.Equal("0.250", Cell("誤差", 0))
+        Assert.Equal("12.250", App.ResultCell("A", 0))
+        Assert.Equal("49.000", App.ResultCell("A", 3))
+        Assert.Equal("0.250", App.ResultCell("誤差", 0))
     End Sub
 
     <Fact>
@@ -141,7 +132,7 @@ Public Class Multivariate2Tests
                     Check(g_frmCRText, "rdbSellect1")
                     App.Press(g_frmCRText, "cmdCR")
                 End Sub)
-        Assert.Equal(0.367, CDbl(Cell("固有値", 1)) + CDbl(Cell("固有値", 2)), 2)
+        Assert.Equal(0.367, CDbl(App.ResultCell("固有値", 1)) + CDbl(App.ResultCell("固有値", 2)), 2)
         ' More texts than words, [[10,2,3],[3,8,4]], run again in the open window: the one eigenvalue
         ' of its transpose, chi^2/n = 7.512/30
         App.Run(Sub()
@@ -149,7 +140,7 @@ Public Class Multivariate2Tests
                     App.ChooseVariables(1, 2, 3)
                     App.Press(g_frmCRText, "cmdSet", "cmdCR")
                 End Sub)
-        Assert.Equal({"0.250", "0.000"}, {Cell("固有値", 1), Cell("固有値", 2)})
+        Assert.Equal({"0.250", "0.000"}, {App.ResultCell("固有値", 1), App.ResultCell("固有値", 2)})
     End Sub
 
     <Fact>
@@ -164,7 +155,7 @@ Public Class Multivariate2Tests
                     Next
                     App.Press(g_frmIOAnalysis, "cmdLMatrix")
                 End Sub)
-        Assert.Equal({"1.400", "0.300", "0.800", "1.600"}, {Cell("A", 0), Cell("A", 1), Cell("B", 0), Cell("B", 1)})
+        Assert.Equal({"1.400", "0.300", "0.800", "1.600"}, {App.ResultCell("A", 0), App.ResultCell("A", 1), App.ResultCell("B", 0), App.ResultCell("B", 1)})
     End Sub
     <Fact>
     Public Sub CanonicalDiscriminantMisclassifiesNeitherOfTwoSeparateGroups()
@@ -177,8 +168,8 @@ Public Class Multivariate2Tests
                     App.ChooseVariables(1, 2, 3)
                     App.Press(g_frmStm_Disc, "cmdSet", "cmdCDisc")
                 End Sub)
-        Assert.Equal({"0.000", "0.000"}, {Cell("誤判別確率", 0), Cell("誤判別確率", 1)})
-        Assert.Equal("-0.320", Cell("x1", 0))
+        Assert.Equal({"0.000", "0.000"}, {App.ResultCell("誤判別確率", 0), App.ResultCell("誤判別確率", 1)})
+        Assert.Equal("-0.320", App.ResultCell("x1", 0))
     End Sub
     <Fact>
     Public Sub KaplanMeierGraphIsDrawnToTheLastTime()

@@ -16,17 +16,8 @@ Public Class MultivariateTests
                 End Sub)
     End Sub
 
-    ''' <summary>The result grid cell in the row whose header is rowName (headers excluded, column from 0).</summary>
-    Private Shared Function Cell(rowName As String, col As Integer) As String
-        Dim g = g_frmResultGrid.grdData
-        For r = 0 To g.RowCount - 1
-            If CStr(g.Rows(r).HeaderCell.Value) = rowName Then Return CStr(g.Item(col, r).Value)
-        Next
-        Throw New Exception("no result row " & rowName)
-    End Function
-
     Private Shared Function Num(rowName As String, col As Integer) As Double
-        Return CDbl(Cell(rowName, col))
+        Return CDbl(App.ResultCell(rowName, col))
     End Function
 
     ' y = 3,4,8,9,13 on x1 = 1..5, x2 = 2,1,4,3,5: the normal equations give b1 = 11/6, b2 = 5/6,
@@ -38,7 +29,7 @@ Public Class MultivariateTests
         RunJob(RegData, Function() g_frmMDIAnalysis.MAMR_Reg, Function() g_frmStm_Reg, {1, 2, 3}, "cmdReg")
         Assert.Equal("1.8333", App.ResultCell(0, 0))
         Assert.Equal("0.8333", App.ResultCell(1, 0))
-        Assert.Equal("-0.6000", Cell("切片", 0))
+        Assert.Equal("-0.6000", App.ResultCell("切片", 0))
     End Sub
 
     <Fact>
@@ -69,7 +60,7 @@ Public Class MultivariateTests
         ' sigma = 0.5604.
         cells = New String(,) {{"", "y", "x"}, {"1", "0", "1"}, {"2", "0", "2"}, {"3", "1", "3"}, {"4", "3", "4"}, {"5", "3", "5"}, {"6", "6", "6"}, {"7", "8", "7"}, {"8", "9", "8"}}
         RunJob(cells, Function() g_frmMDIAnalysis.ToolStripMenuItem1, Function() g_frmTorbitReg, {1, 2}, "cmdReg")
-        Assert.Equal("0.0094", Cell("切片", 4))
+        Assert.Equal("0.0094", App.ResultCell("切片", 4))
         App.Run(Sub() App.Press(g_frmTorbitReg, "cmdTReg"))
         Assert.Equal(1.6717, Num("x", 0), 4)
         Assert.Equal(-4.2065, Num("切片", 0), 4)
@@ -153,8 +144,8 @@ Public Class MultivariateTests
                     g_frmMultiCo.cmdSet.PerformClick()
                     g_frmMultiCo.cmdTurkey.PerformClick()
                 End Sub)
-        Assert.Equal("p<0.05", Cell("  A", 1))
-        Assert.Equal("p<0.01", Cell("  A", 2))
+        Assert.Equal("p<0.05", App.ResultCell("  A", 1))
+        Assert.Equal("p<0.01", App.ResultCell("  A", 2))
     End Sub
     <Fact>
     Public Sub MultinomialLogisticRegressionGivesTheLogOddsRatiosAgainstTheBase()
@@ -174,8 +165,8 @@ Public Class MultivariateTests
     Public Sub DiscriminantAnalysisGivesTheMahalanobisDistance()
         ' Mean difference (3,4), pooled covariance [[1,.5],[.5,1]]: D^2 = (9 - 12 + 16)/0.75 = 17.333.
         RunJob(TwoGroups, Function() g_frmMDIAnalysis.MAMD_Disc, Function() g_frmStm_Disc, {1, 2, 3}, "cmdDisc1")
-        Assert.Equal("17.333", Cell("マハラノビスの距離", 0))
-        Assert.Equal("1.000", Cell("正解率", 0))
+        Assert.Equal("17.333", App.ResultCell("マハラノビスの距離", 0))
+        Assert.Equal("1.000", App.ResultCell("正解率", 0))
     End Sub
 
     <Fact>
@@ -196,7 +187,7 @@ Public Class MultivariateTests
                     DirectCast(App.Member(g_frmStm_Can, "txtNo"), TextBox).Text = "1"
                     App.Press(g_frmStm_Can, "cmdCanCorr")
                 End Sub)
-        Assert.Equal("0.800", Cell("正準相関係数", 0))
+        Assert.Equal("0.800", App.ResultCell("正準相関係数", 0))
     End Sub
 
     <Fact>
@@ -211,7 +202,7 @@ Public Class MultivariateTests
                     App.Press(g_frmStm_Anova, "cmdVar1")
                 End Sub)
         Assert.Contains("Ｆ統計値　　27.0000", App.ResultText())
-        Assert.Equal("54.000", Cell("水準間", 0))
+        Assert.Equal("54.000", App.ResultCell("水準間", 0))
     End Sub
 
     <Fact>
@@ -228,9 +219,9 @@ Public Class MultivariateTests
         ' residuals that sum to zero in every category.
         Dim cells = New String(,) {{"", "y", "s", "t"}, {"1", "3", "a", "p"}, {"2", "4", "a", "q"}, {"3", "6", "b", "p"}, {"4", "8", "b", "q"}, {"5", "5", "a", "q"}, {"6", "7", "b", "p"}}
         RunJob(cells, Function() g_frmMDIAnalysis.MAMR_Quant1, Function() g_frmStm_Quant1, {1, 2, 3}, "cmdQuant1")
-        Assert.Equal("3.5000", Cell("s:b", 1))
-        Assert.Equal("1.5000", Cell("t:q", 1))
-        Assert.Equal("3.0000", Cell("定数項", 1))
+        Assert.Equal("3.5000", App.ResultCell("s:b", 1))
+        Assert.Equal("1.5000", App.ResultCell("t:q", 1))
+        Assert.Equal("3.0000", App.ResultCell("定数項", 1))
     End Sub
 
     <Fact>
@@ -238,7 +229,7 @@ Public Class MultivariateTests
         ' Only the row (a,q) of group 1 shares its pattern with group 2, so 6 of 7 are right.
         Dim cells = New String(,) {{"", "g", "s", "t"}, {"1", "1", "a", "p"}, {"2", "1", "a", "q"}, {"3", "1", "a", "p"}, {"4", "2", "b", "q"}, {"5", "2", "b", "q"}, {"6", "2", "a", "q"}, {"7", "1", "b", "p"}}
         RunJob(cells, Function() g_frmMDIAnalysis.MAMD_Quant2, Function() g_frmStm_Quant2_New, {1, 2, 3}, "cmdQuant2")
-        Assert.Equal("0.857", Cell("正解率", 0))
+        Assert.Equal("0.857", App.ResultCell("正解率", 0))
     End Sub
 
     <Fact>
@@ -263,8 +254,8 @@ Public Class MultivariateTests
         ' y = 1 + 2 x1 + x2 exactly, so any weighting gives b = (2, 1) and intercept 1.
         Dim cells = New String(,) {{"", "y", "x1", "x2"}, {"1", "5", "1", "2"}, {"2", "6", "2", "1"}, {"3", "11", "3", "4"}, {"4", "12", "4", "3"}, {"5", "16", "5", "5"}, {"6", "14", "6", "1"}}
         RunJob(cells, Function() g_frmMDIAnalysis.MAMR_LReg, Function() g_frmLocalReg, {1, 2, 3}, "cmdLocalReg")
-        Assert.Equal("2.0000", Cell("x1", 0))
-        Assert.Equal("1.0000", Cell("x2", 0))
+        Assert.Equal("2.0000", App.ResultCell("x1", 0))
+        Assert.Equal("1.0000", App.ResultCell("x2", 0))
     End Sub
 
     <Fact>
@@ -290,8 +281,8 @@ Public Class MultivariateTests
         ' Times 2,3,4,5,8,10, none censored: the likelihood equations give shape 2.043, scale 6.056.
         Dim cells = New String(,) {{"", "t"}, {"1", "2"}, {"2", "3"}, {"3", "4"}, {"4", "5"}, {"5", "8"}, {"6", "10"}}
         RunJob(cells, Function() g_frmMDIAnalysis.MAM_Survival, Function() g_frmSurvival, {1}, "cmdLikelihood")
-        Assert.Equal("2.043", Cell("a", 0))
-        Assert.Equal("6.056", Cell("b=exp(-β/a)", 0))
+        Assert.Equal("2.043", App.ResultCell("a", 0))
+        Assert.Equal("6.056", App.ResultCell("b=exp(-β/a)", 0))
     End Sub
     <Fact>
     Public Sub InstrumentalVariableRegressionWithOneInstrument()

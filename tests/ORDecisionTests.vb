@@ -5,14 +5,7 @@
 Public Class ORDecisionTests
     ''' <summary>Types a sheet given as rows of cells split by "," (or by "|" when the row holds one).</summary>
     Private Shared Sub Sheet(ParamArray rows As String())
-        Dim cells = rows.Select(Function(r) r.Split(If(r.Contains("|"), "|"c, ","c))).ToArray()
-        Dim a(cells.Length - 1, cells(0).Length - 1) As String
-        For r = 0 To cells.Length - 1
-            For c = 0 To cells(0).Length - 1
-                a(r, c) = cells(r)(c)
-            Next
-        Next
-        App.TypeSheet(a)
+        App.TypeSheet(App.Table(rows))
     End Sub
 
     Private Shared Function Cell(row As Integer, col As Integer) As Double

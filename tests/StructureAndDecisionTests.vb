@@ -4,25 +4,14 @@
 ''' the AHP page list: each opened from its menu item, with one figure checked by hand.
 ''' </summary>
 Public Class StructureAndDecisionTests
-    Private Shared Function Table(rows As String()) As String(,)
-        Dim cells = rows.Select(Function(r) r.Split(","c)).ToArray()
-        Dim a(cells.Length - 1, cells(0).Length - 1) As String
-        For r = 0 To cells.Length - 1
-            For c = 0 To cells(0).Length - 1
-                a(r, c) = cells(r)(c)
-            Next
-        Next
-        Return a
-    End Function
-
     ''' <summary>Types a one-sheet grid given as rows of cells split by ",".</summary>
     Private Shared Sub Sheet(ParamArray rows As String())
-        App.TypeSheet(Table(rows))
+        App.TypeSheet(App.Table(rows))
     End Sub
 
     ''' <summary>Adds a sheet (挿入 > シート追加, answering its size dialog) and types the cells into it.</summary>
     Private Shared Sub AddSheet(ParamArray rows As String())
-        Dim cells = Table(rows)
+        Dim cells = App.Table(rows)
         App.Dialogs.Enqueue(Sub(f)
                                 Dim d = DirectCast(f, frmInsSheet)
                                 d.txtRow.Text = CStr(cells.GetLength(0) - 1)
@@ -30,20 +19,7 @@ Public Class StructureAndDecisionTests
                                 d.cmdRun.PerformClick()
                             End Sub)
         g_frmGridEdit.M_I_PAdd.PerformClick()
-        Dim g = g_frmGridEdit.grdData
-        For r = 1 To cells.GetLength(0) - 1
-            For c = 1 To cells.GetLength(1) - 1
-                g.CurrentCell = g.Item(c - 1, r - 1)
-                g.CurrentCell.Value = cells(r, c)
-            Next
-        Next
-        For c = 1 To cells.GetLength(1) - 1
-            g.Columns(c - 1).HeaderCell.Value = cells(0, c)
-        Next
-        For r = 1 To cells.GetLength(0) - 1
-            g.Rows(r - 1).HeaderCell.Value = cells(r, 0)
-        Next
-        g_frmGridEdit.from_gridcontrol()
+        App.TypeCells(cells)
     End Sub
 
     ''' <summary>The messages of the last step, less the new-sheet question (保存しますか) that 新規作成 asks.</summary>
