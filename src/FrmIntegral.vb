@@ -495,7 +495,7 @@ terr:
         Exit Function
 terr:
         g_message = "積分の値に問題があります。(set_integral12)"
-        Return 0
+        Return 1
     End Function
     Private Function set_integral2div(ByVal st As String, _
                                     ByVal sx1 As String, _
@@ -1811,6 +1811,9 @@ terr:
                 ElseIf rdbds.Checked = True Then
                     lblExp.Text = "曲面の面積"
                 End If
+            Else
+                g_message = "2変数関数の被積分関数は1つだけ入力して下さい。"
+                GoTo terr
             End If
 
         ElseIf rdbFunc3.Checked = True Then
@@ -2258,6 +2261,8 @@ terr:
         txtMax1.Text = ""
         txtMin2.Text = ""
         txtMax2.Text = ""
+        txtMin3.Text = ""
+        txtMax3.Text = ""
         txtValue.Text = ""
 
     End Sub
