@@ -70,8 +70,8 @@ Module LPSimplex
         Dim i, j As Integer
         Dim x() As Double
 
-        ReDim glp_varname(pvar - 1)
-        ReDim glp_xans(pvar - 1)
+        ReDim glp_varname(glp_colnumber - 3)
+        ReDim glp_xans(glp_colnumber - 3)
         ReDim x(gvar - 1)
 
         glp_maximize = maximize
@@ -83,7 +83,7 @@ Module LPSimplex
         Next i
 
         j = 0
-        For i = 0 To pvar - 1
+        For i = 0 To glp_colnumber - 3
             glp_varname(i) = glp_table(0, i + 1)
             If SRight(glp_varname(i), 1) = "!" Then
                 ' Example: y_1 = 0 and y_2 = 3 give y = -3.
@@ -157,7 +157,7 @@ L1:
             ElseIf no = -1 Then
                 dispdata(st, mode)
                 GoTo L1
-            ElseIf no = -2 Then
+            Else
                 GoTo L1
             End If
         End If
@@ -196,7 +196,7 @@ L1:
             ElseIf no = -1 Then
                 dispdata(st, mode)
                 GoTo L1
-            ElseIf no = -2 Then
+            Else
                 GoTo L1
             End If
         End If
@@ -1532,8 +1532,8 @@ L0:
         Call resprint("      双対価格")
         For i = 0 To pcond - 1
             Call resprints(RSet(Format(rowno(i) + 1, ""), 8))
-            If i < slvar Then
-                Call resprints(RSet(Format(x(pvar + i), "0.0000"), 14))
+            If slack_col(rowno(i)) >= 0 Then
+                Call resprints(RSet(Format(x(slack_col(rowno(i))), "0.0000"), 14))
             Else
                 Call resprints(RSet("0.0000", 14))
             End If
@@ -1612,6 +1612,17 @@ L0:
 L0:
         MsgBox("処理に問題があります。", vbExclamation)
         Return (0)
+    End Function
+
+    ' Column index of the slack or surplus for original row r, or -1 for an "=" row.
+    Private Function slack_col(ByVal r As Integer) As Integer
+        Dim j, n As Integer
+        If pcomp(r) = "=" Then Return (-1)
+        n = 0
+        For j = 0 To r - 1
+            If pcomp(j) <> "=" Then n = n + 1
+        Next j
+        Return (pvar + n)
     End Function
 
     Private Function dispgridresult() As Integer
@@ -1798,8 +1809,8 @@ L0:
         g_resgriddata(3 + pvar, 2) = "双対価格"
         For i = 0 To pcond - 1
             g_resgriddata(4 + pvar + i, 0) = Format(rowno(i) + 1, "")
-            If i < slvar Then
-                g_resgriddata(4 + pvar + i, 1) = x(pvar + i)
+            If slack_col(rowno(i)) >= 0 Then
+                g_resgriddata(4 + pvar + i, 1) = x(slack_col(rowno(i)))
             Else
                 g_resgriddata(4 + pvar + i, 1) = 0
             End If

@@ -29,6 +29,18 @@ Public Class ORDecisionTests
     End Sub
 
     <Fact>
+    Public Sub LinearProgrammingShowsEachRowsOwnSlackAfterAnEqualityRow()
+        ' max 3x + 5y, x = 2, 2y <= 12, 3x + 2y <= 20: x = 2, y = 6; row 2 is tight, row 3 has slack 2.
+        App.Run(Sub()
+                    Sheet(",x,y,comp,rhs", "obj,3,5,0,MAX", "c1,1,0,=,2", "c2,0,2,<=,12", "c3,3,2,<=,20")
+                    App.Menu("M_A_O_LP").PerformClick()
+                    g_frmLinear.cmdResult.PerformClick()
+                End Sub)
+        Assert.Equal(36, Cell(0, 1), 3)
+        Assert.Equal({0.0, 0.0, 2.0}, {Cell(5, 0), Cell(6, 0), Cell(7, 0)})
+    End Sub
+
+    <Fact>
     Public Sub DEAGivesCCREfficiencies()
         ' one input, one output: y/x = 2, 1.5, 1, so the CCR efficiencies are 1, 0.75, 0.5.
         App.Run(Sub()
