@@ -1034,10 +1034,12 @@ L0:
         gridtotext = st
         Exit Function
 
-' On any error the partly built text is dropped and the function result is never assigned.
+' On any error the partly built text is dropped, g_message is set and "" is returned.
 L0:
 
         st = ""
+        g_message = "グリッドのテキスト変換に問題があります。(gridtotext)"
+        gridtotext = ""
         Exit Function
 
     End Function
@@ -2172,14 +2174,15 @@ L0:
 
     '   数値のn桁め以下を四捨五入
     Public Function round(ByVal x As Double, ByVal n As Double) As Double
-        ' Adds 10^-(n+2) and then takes Int, which floors, before scaling back. For x = 1.23456
-        ' and n = 2: (1.23456 + 0.0001) * 100 = 123.466, so the result is 1.23. A negative x moves
-        ' toward minus infinity. Any error returns the sentinel -9.99999999E+99.
+        ' Adds half a unit of the n-th decimal place and then takes Int before scaling back, so
+        ' halves round up. For x = 1.236 and n = 2: (1.236 + 0.005) * 100 = 124.1, so the result
+        ' is 1.24. Ties on a negative x go toward plus infinity. Any error returns the sentinel
+        ' -9.99999999E+99.
         Dim r As Double
 
         On Error GoTo L0
-        '   10のマイナス(n+2)乗
-        r = 10 ^ -(n + 2)
+        '   10のマイナスn乗の半分
+        r = 0.5 * 10 ^ -n
         '   四捨五入
         x = Int((x + r) * (10 ^ n))
 
