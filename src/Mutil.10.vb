@@ -110,12 +110,12 @@ Partial Module Mutil
                 If mcpop(m1) <> 0 Then Goto ERROR_
                 If mcpop(m2) <> 0 Then Goto ERROR_
                 m = mplus(m1, m2)
-                ' A result whose first element has real part G_DATAERROR is not pushed, and the
-                ' two popped operands are not put back. The following tokens therefore see a stack
-                ' two entries shorter. A genuine result equal to G_DATAERROR is treated the same
-                ' way.
+                ' A result whose first element has real part G_DATAERROR ends the evaluation with
+                ' the error result. A genuine result equal to G_DATAERROR is treated the same way.
                 If m.mat(0, 0).x <> G_DATAERROR Then
                     If mcpush(m) <> 0 Then Goto ERROR_
+                Else
+                    Goto ERROR_
                 End If
                 '----------------------------------------------------------------------------------------
                 '　減算
@@ -204,7 +204,7 @@ Partial Module Mutil
             ElseIf C_TMP = "ATAN" Then
                 If mcpop(m1) <> 0 Then Goto ERROR_
                 If m1.row = 1 And m1.col = 1 Then
-                    c1 = ctan(m1.mat(0, 0))
+                    c1 = catan(m1.mat(0, 0))
                     m = tocmatrix(c1)
                     If mcpush(m) <> 0 Then Goto ERROR_
                 Else
