@@ -68,9 +68,11 @@ Partial Module Mutil
 				If mspop(w1) <> 0 Then GoTo ERR1
 				msk = msplus(w, w1)
 				' When the matrix routine returns "error", nothing is pushed. Both operands have
-				' already been popped, and the loop goes on with the next token.
+				' already been popped, and evaluation ends with the error result.
 				If msk.smat(0, 0) <> "error" Then
 					If mspush(msk) <> 0 Then GoTo ERR1
+				Else
+					GoTo ERR1
 				End If
 			ElseIf k = "-" Then
 				If mspop(w) <> 0 Then GoTo ERR1
