@@ -559,7 +559,7 @@ L1:
                             For l = 1 To g_rownumber(g_currentpage)
                                 val1 = g_grid(g_currentpage, l, col)
                                 val2 = valexp(l, str)
-                                If CStr(g_grid(g_currentpage, l, col)) <> "" And val2 <> G_DATAERROR Then
+                                If CStr(g_grid(g_currentpage, l, col)) <> "" And val2 <> G_DATAERROR And SLeft(g_grid(g_currentpage, l, 0), 1) <> "@" Then
                                     ch = ch + 1
                                     vtmp2(j, n) = vtmp2(j, n) + ((val1 - val2) ^ 2)
                                 End If
@@ -642,6 +642,7 @@ L1:
         '------------------
         '初期値の取得
         '------------------
+        g_message = "処理に問題があります。(minsqsolver)"
         ReDim ichk(npar - 1)
         ReDim vtmp(npar - 1)
         ReDim ddya(npar - 1, npar - 1)
@@ -758,8 +759,6 @@ L1:
 
 L1:
 
-        g_message = "処理に問題があります。(minsqsolver)"
-
         Return 1
     End Function
 
@@ -833,7 +832,7 @@ L1:
             ch = 0
             dva = 0.0#
             For i = 0 To npar - 1
-                dva = dva + vtmp1(i) ^ 2
+                dva = dva + dya(i) ^ 2
             Next i
             dva = dva / npar
             If dva < looperror Then
