@@ -51,7 +51,7 @@ Partial Module Mutil
                             yexp = valexp(k, sq)
                             ' A row counts when its cell is non-empty, the model value is not
                             ' G_DATAERROR and column 0 does not start with "@". The
-                            ' second-difference pass below has no "@" test.
+                            ' second-difference pass below applies the same test.
                             If CStr(g_grid(g_currentpage, k, col)) <> "" And _
                                yexp <> G_DATAERROR And _
                                SLeft(g_grid(g_currentpage, k, 0), 1) <> "@" Then
@@ -73,7 +73,8 @@ Partial Module Mutil
                                 y = CType(g_grid(g_currentpage, k, col), Double)
                                 yexp = valexp(k, sq)
                                 If CStr(g_grid(g_currentpage, k, col)) <> "" And _
-                                   yexp <> G_DATAERROR Then
+                                   yexp <> G_DATAERROR And _
+                                   SLeft(g_grid(g_currentpage, k, 0), 1) <> "@" Then
                                     i = i + 1
                                     m(h, e) = m(h, e) + (y - yexp) ^ 2
                                 End If
