@@ -584,6 +584,7 @@ err_:
         Dim i As Integer, m As Integer, temp As Integer, a As Double, p As Double, rtn As Double
         If (n < k) Then
             PALaguerre = G_DATAERROR
+            Exit Function
         End If
         rtn = 0.0
         For m = 0 To n - k
@@ -1178,7 +1179,7 @@ err_:
         ier = stat_rank(difid, abx, rank, average)
 
         If (ier < 1) Then
-            Dim n As Integer, m As Integer, wn As Integer, wm As Integer, dbuf As Double
+            Dim n As Integer, m As Integer, wn As Double, wm As Double, dbuf As Double
             n = 0
             m = 0
             wn = 0

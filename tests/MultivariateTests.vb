@@ -133,19 +133,27 @@ Public Class MultivariateTests
 
     <Fact>
     Public Sub TukeyMultipleComparisonFromTheExperimentalDesignForm()
+        ' Types the sheet, opens 多重比較 from the design form on the given data form and runs a test.
+        Dim compare = Sub(sheet As String(,), related As Boolean, columns As Integer(), test As String)
+                          App.Run(Sub()
+                                      App.TypeSheet(sheet)
+                                      g_frmMDIAnalysis.MAMA_Anova.PerformClick()
+                                      If related Then g_frmStm_Anova.optData3.Checked = True Else g_frmStm_Anova.optData2.Checked = True
+                                      g_frmStm_Anova.cmdMultiCo.PerformClick()
+                                      App.ChooseVariables(columns)
+                                      g_frmMultiCo.cmdSet.PerformClick()
+                                      App.Press(g_frmMultiCo, test)
+                                  End Sub)
+                      End Sub
         ' Means 2, 5, 8 with pooled variance 1 on 6 df: q(A,B) = 3/sqrt(1/3) = 5.196 (p<0.05),
         ' q(A,C) = 10.39 (p<0.01).
-        App.Run(Sub()
-                    App.TypeSheet(New String(,) {{"", "A", "B", "C"}, {"1", "1", "4", "7"}, {"2", "2", "5", "8"}, {"3", "3", "6", "9"}})
-                    g_frmMDIAnalysis.MAMA_Anova.PerformClick()
-                    g_frmStm_Anova.optData2.Checked = True
-                    g_frmStm_Anova.cmdMultiCo.PerformClick()
-                    App.ChooseVariables(1, 2, 3)
-                    g_frmMultiCo.cmdSet.PerformClick()
-                    g_frmMultiCo.cmdTurkey.PerformClick()
-                End Sub)
+        compare(New String(,) {{"", "A", "B", "C"}, {"1", "1", "4", "7"}, {"2", "2", "5", "8"}, {"3", "3", "6", "9"}}, False, {1, 2, 3}, "cmdTurkey")
         Assert.Equal("p<0.05", App.ResultCell("  A", 1))
         Assert.Equal("p<0.01", App.ResultCell("  A", 2))
+        ' Wilcoxon signed rank with ties: A - B = 1, -1, 2, 3, 4: ranks 1.5, 1.5, 3, 4, 5, so
+        ' W- = 1.5 and P(W <= 1) = 2/32; two-sided 0.125.
+        compare(New String(,) {{"", "A", "B"}, {"1", "2", "1"}, {"2", "2", "3"}, {"3", "3", "1"}, {"4", "4", "1"}, {"5", "5", "1"}}, True, {1, 2}, "cmdBonf2")
+        Assert.Equal(0.125, CDbl(App.ResultCell("  A", 1)), 3)
     End Sub
     <Fact>
     Public Sub MultinomialLogisticRegressionGivesTheLogOddsRatiosAgainstTheBase()
