@@ -80,6 +80,7 @@ Partial Module Mutil
                 x1 = 0.5
             End If
             ' Start search steps by 1 from x1 and takes the first point with density above 1e-20.
+            sname(0) = "X1"
             For i = x1 To 1000
                 sparam(0) = i
                 par = set_param(sdist, 1, sname, sparam)
@@ -420,7 +421,7 @@ L1:
     Public Function set_MHrandn(ByVal sdist As String, ByVal nd As Integer, ByVal nc As Integer, ByVal npar As Integer,
                                 ByRef data(,) As Double, ByVal par() As Double, ByVal sigma() As Double) As Double
         On Error GoTo L4
-        Dim sstr As String = " " + sdist
+        Dim sstr As String = " " + sdist + " "
         Dim i1(), j1, j2 As Integer
         Dim i, j As Integer
         Dim ni, countn As Double
@@ -435,7 +436,7 @@ L1:
         ReDim i1(npar - 1)
         For i = 0 To npar - 1
             ' A name counts only with a space on both sides, which keeps X1 apart from X10; the
-            ' space prepended to sstr covers a name at the very start.
+            ' spaces added around sstr cover a name at the very start or end.
             j1 = InStr(1, sstr, " X" + Format(i + 1, "") + " ", CompareMethod.Text)
             If (j1 > 0) Then
                 i1(i) = 1
@@ -694,6 +695,7 @@ set_exprB_c:
         Dim T13 As Integer
         T11 = a
         sp = 0
+        bsp = 0
         T13 = InStr(1, T11, ";")
         Do While T13 > 0
             T12 = SLeft(T11, T13 - 1)
