@@ -892,8 +892,8 @@ ErrorHandler:
             comb = -1
         Else
             tmp = 1
-            For i = 1 To n
-                tmp = tmp * i
+            For i = 1 To r
+                tmp = tmp * (n - r + i) / i
             Next i
 
             tmp1 = 1
@@ -906,7 +906,7 @@ ErrorHandler:
             For i = 1 To n_r
                 tmp1 = tmp1 * i
             Next i
-            comb = tmp / tmp1 / tmp2
+            comb = tmp
         End If
         Exit Function
 
