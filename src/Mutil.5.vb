@@ -88,6 +88,13 @@ Partial Module Mutil
 		' is an exponent sign, not an operator, so "1.5E-3*X" yields "1.5E-3" first.
 		For k = 0 To op_number - 1
 			behind = InStr(1, a, op(k), CompareMethod.Text)
+			Do While (op(k) = "-" Or op(k) = "+") And behind > 2 And behind < firstplace
+				If Mid(a, behind - 1, 1) = "E" And IsNumeric(SLeft(a, behind - 2)) Then
+					behind = InStr(behind + 1, a, op(k), CompareMethod.Text)
+				Else
+					Exit Do
+				End If
+			Loop
 			If behind = 1 Then
 				firstplace = behind
 				op_length = Len(op(k))

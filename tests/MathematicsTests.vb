@@ -37,6 +37,17 @@ Public Class MathematicsTests
     End Sub
 
     <Fact>
+    Public Sub SimpleCalculationSubtractsAfterANumberInENotation()
+        App.Run(Sub()
+                    g_frmMDIAnalysis.M_A_T_ECalc.PerformClick()
+                    g_frmECalc.txtCalc.Text = "(1.5E-3-1)*1000"
+                    g_frmECalc.cmdCalc.PerformClick()
+                    ' (0.0015 - 1) * 1000
+                    Assert.Equal(-998.5, Val(g_frmECalc.txtResult.Text))
+                End Sub)
+    End Sub
+
+    <Fact>
     Public Sub EquationSolverFindsBothRealRoots()
         App.Run(Sub()
                     g_frmMDIAnalysis.M_A_T_Solver.PerformClick()
