@@ -211,6 +211,7 @@ Partial Module Mutil
             j = InStr(1, b, " ")
         Loop
         f = pop(c)
+        If f <> 0 Then GoTo ERROR_VALEXP
         ' NaN or infinity falls through to the error label, as does any runtime error trapped by
         ' On Error.
         If (Double.IsNaN(c)) Or (Double.IsInfinity(c)) Then
