@@ -79,6 +79,8 @@ Partial Module Mutil
                 'UPGRADE_WARNING: オブジェクト sc.mat の既定プロパティを解決できませんでした。 詳細については、'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm をクリックしてください。
                 If sc.mat(0, 0) <> G_DATAERROR Then
                     If mpush(sc) Then GoTo gensyo
+                Else
+                    GoTo gensyo
                 End If
             ElseIf st = "-" Then
                 If mpop(sa) Then GoTo gensyo
