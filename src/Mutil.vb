@@ -196,7 +196,7 @@ Partial Module Mutil
 
         dx = (maxu - minu) / 2 : val2(0) = 0 : u = minu + dx : x = Math.Log(u / (1 - u))
         st_spec = change_string(st, " X ", " " & Format(x, "") & " ")
-        val2(1) = valexp(0, st_spec) / (1 - u) / u : val2(1) = 1
+        val2(1) = valexp(0, st_spec) / (1 - u) / u
 
         j = 1 : eval(j) = (val2(0) + 4 * val2(1) + val2(2)) * dx / 3 : ex = 1
         Do While ex > err And j < maxstep
@@ -382,6 +382,7 @@ L0:
         n1 = n - 1
         For i = 0 To n1 - 1
             x1 = xydata(i).x : y1 = xydata(i).y : x2 = xydata(i + 1).x : y2 = xydata(i + 1).y
+            If x2 = x1 Then GoTo L0
             param(i, 0) = (x2 * y1 - x1 * y2) / (x2 - x1) : param(i, 1) = (y2 - y1) / (x2 - x1)
         Next
         spline1 = 0
