@@ -1366,8 +1366,9 @@ catcherror:
         d1 = g_rownumber(g_currentpage)
         ReDim gs_catname1(gs_category - 1)
         For rg = 0 To gs_category - 1
-            m1 = g_grid(g_currentpage, 0, rg * v_num + 1)
-            m2 = g_grid(g_currentpage, 0, rg * v_num + 2)
+            m1 = g_grid(g_currentpage, 0, gs_vardata(rg * v_num))
+            m2 = m1
+            If v_num > 1 Then m2 = g_grid(g_currentpage, 0, gs_vardata(rg * v_num + 1))
             ' Group names come from headers of the form "a-b". The name is the part before "-" if
             ' the set's first two columns share it, otherwise a shared part after "-", otherwise
             ' the 1-based set number. "pre-score" and "pre-time" give "pre".
@@ -3755,7 +3756,7 @@ catcherror:
             End If
             ' A trial that does not lower the objective is discarded and only al changes, so par
             ' never moves uphill.
-            If fphid >= fphi1 Then
+            If fphid >= fphi1 Or fphid = -1 Then
                 al *= 10
             Else
                 al /= 10
