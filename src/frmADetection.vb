@@ -1628,9 +1628,14 @@ err_Renamed:
         mcorrel = ect / (cp2 * gvarp(0, 0)) ^ 0.5
 
         '異常度
+        ReDim predict(gs_recnumber(0) - 1)
         ReDim anormal(gs_recnumber(0) - 1)
         For i = 0 To gs_recnumber(0) - 1
-            anormal(i) = (gdata(i, 0) - predict(i)) ^ 2 / sigma2
+            predict(i) = beta(0)
+            For j = 1 To gs_varnumber - 1
+                predict(i) = predict(i) + beta(j) * gs_data(i, j)
+            Next j
+            anormal(i) = (gs_data(i, 0) - predict(i)) ^ 2 / sigma2
         Next i
 
         '閾値の設定
@@ -1948,7 +1953,7 @@ err_Renamed:
         Next j
 
         'predict(),sigma2　anormal()
-        ReDim predict(gs_recnumber(0) - 1)
+        ReDim predict(gnrec - 1)
         sigma2 = 0
         For i = 0 To gnrec - 1
             ft = beta(0)
@@ -1973,6 +1978,7 @@ err_Renamed:
         mcorrel = ect / (cp2 * gvarp(0, 0)) ^ 0.5
         ' predict first holds the reference fit, used for sigma2 and mcorrel. It is then
         ' overwritten with predictions for gs_data, which is what the result grid shows.
+        ReDim predict(gs_recnumber(0) - 1)
         ReDim anormal(gs_recnumber(0) - 1)
         For i = 0 To gs_recnumber(0) - 1
             predict(i) = beta(0)

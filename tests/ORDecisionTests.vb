@@ -157,6 +157,22 @@ Public Class ORDecisionTests
     End Sub
 
     <Fact>
+    Public Sub AnomalyDetectionRidgeScoresARowThatTheReferenceLacks()
+        ' y = 2x + 1 exactly; the 4th row has no w, so the reference (complete rows of the page) holds
+        ' 5 rows while the selection of y and x holds 6. Ridge with the smallest eta predicts x = 4 as 9.
+        App.Run(Sub()
+                    Sheet(",y,x,w", "1,3,1,0", "2,5,2,1", "3,7,3,0", "4,9,4,", "5,11,5,1", "6,13,6,0")
+                    App.Menu("MAOC_ADetection").PerformClick()
+                    App.ChooseVariables(1, 2)
+                    g_frmADetection.cmdSet.PerformClick()
+                    g_frmADetection.cmdRidge.PerformClick()
+                End Sub)
+        Assert.Empty(App.Messages.Where(Function(m) Not m.Contains("保存しますか")))
+        Assert.Equal(9, Cell(3, 0), 3)
+        Assert.Equal(9, Cell(3, 1), 3)
+    End Sub
+
+    <Fact>
     Public Sub ISMBuildsReachabilityAndStructure()
         ' A->B, B->C, C->B, C->D: B and C reach each other; the longest path A-B-C-D has 3 links;
         ' the structure keeps A->{B,C}->D and drops A->D.
