@@ -241,8 +241,8 @@ L2:
 				Next 
 			Next 
 			l = set_hierarchy(_jrow0, hmat, index)
-			' A return of 1 leaves grid0 and its sizes as they were after the previous call.
-			If l = 1 Then Exit Sub
+			' A return of 1 ends at L0, which clears grid0.
+			If l = 1 Then GoTo L0
 			For ro = 0 To _jrow0 - 1
 				vlgrid(ro + 1, 0) = CStr(Main.g_grid(0, index(ro) + 1, 0))
 				vlgrid(0, ro + 1) = CStr(Main.g_grid(0, 0, index(ro) + 1))
@@ -317,7 +317,7 @@ L2:
 				Next 
 			Next 
 			l = set_hierarchy(_jrow0, hmat, index)
-			If l = 1 Then Exit Sub
+			If l = 1 Then GoTo L0
 			For ro = 0 To _jrow0 - 1
 				vlgrid(ro + 1, 0) = gridall(index(ro) + 1, 0)
 				vlgrid(0, ro + 1) = gridall(0, index(ro) + 1)
@@ -406,8 +406,10 @@ L2:
 				grid0(1, co) = sting(co)
 			Next 
 		End If
-' Errors end here without a message, and callers carry on with whatever grid0 holds.
+		Exit Sub
+' Errors end here without a message; grid0 is cleared so that callers stop when they read it.
 L0: 
+		Erase grid0
 	End Sub
 
 	''' <summary>
@@ -699,6 +701,7 @@ L0:
 			Next 
 			If sm = 0 Then
 				g_frmGridEdit.c_delete(j - 1, 1)
+				colmax = colmax - 1
 			Else
 				j = j + 1
 			End If
@@ -853,12 +856,14 @@ L0:
 			Next 
 			' The parent's page is found by title, and each child is then matched to that page's
 			' row captions so it picks up its own entry of wv.
+			m = -1
 			For j = 1 To g_pagenumber - 1
 				If temgrid(0, num(i) + 1) = g_grid(j, 0, 0) Then
 					m = j
 					Exit For
 				End If
 			Next 
+			If m = -1 Then GoTo L1
 			saiji = 0
 			j = set_signif(saiji, m)
 			If j = 1 Then GoTo L1
@@ -1043,19 +1048,19 @@ L0:
 			Next 
 			g_resgridcaption = "感度分析(" & rowcap & "/" & colcap & ")"
 			g_resgridrow = drow
-			' The columns are C.I. plus the nodes after the first g_rownumber(0) in hierarchy
+			' The columns are C.I. plus the nodes after the first rownumber0 in hierarchy
 			' order.
-			g_resgridcol = cmax - g_rownumber(0) + 1
+			g_resgridcol = cmax - rownumber0 + 1
 			ReDim g_resgriddata(g_resgridrow, g_resgridcol)
 			g_resgriddata(0, 1) = "C.I."
 			For co = 1 To g_resgridcol - 1
-				g_resgriddata(0, co + 1) = cgrid(0, order(g_rownumber(0) + co - 1) + 1)
+				g_resgriddata(0, co + 1) = cgrid(0, order(rownumber0 + co - 1) + 1)
 			Next 
 			For ro = 1 To drow
 				g_resgriddata(ro, 0) = senini + sendx * (ro - 1)
 				g_resgriddata(ro, 1) = cdata(ro - 1, 0)
 				For co = 1 To g_resgridcol - 1
-					g_resgriddata(ro, co + 1) = sng(ro - 1, order(g_rownumber(0) + co - 1))
+					g_resgriddata(ro, co + 1) = sng(ro - 1, order(rownumber0 + co - 1))
 				Next 
 			Next 
 			If Not IsNothing(g_frmResultGrid) Then
