@@ -197,16 +197,14 @@ Public Class frmAReplace
                 g_message = "出力範囲を指定して下さい。"
                 GoTo 1
             End If
-            ' The cleared rectangle is spanned only by the first and last entries of
-            ' SelectedCells.
+            ' Every selected cell is cleared. The first and last entries of SelectedCells
+            ' choose the cell that becomes current afterwards.
             sc = smaller(grdData.SelectedCells(0).ColumnIndex, grdData.SelectedCells(k - 1).ColumnIndex)
             ec = larger(grdData.SelectedCells(0).ColumnIndex, grdData.SelectedCells(k - 1).ColumnIndex)
             sr = smaller(grdData.SelectedCells(0).RowIndex, grdData.SelectedCells(k - 1).RowIndex)
             er = larger(grdData.SelectedCells(0).RowIndex, grdData.SelectedCells(k - 1).RowIndex)
-            For i = sr To er
-                For j = sc To ec
-                    grdData(j, i).Value = ""
-                Next j
+            For i = 0 To k - 1
+                grdData.SelectedCells(i).Value = ""
             Next i
             grdData.CurrentCell = grdData(sc, sr)
         End If
