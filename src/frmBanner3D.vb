@@ -261,7 +261,11 @@ Public Class frmBanner3D
             Next y
         Next x
 
-        ' Only the two working layers are disposed here; g_bmp is kept.
+        ' The working layers, their Graphics, the brush and the clipboard image are disposed here; g_bmp is kept.
+        g.Dispose()
+        gh.Dispose()
+        br.Dispose()
+        clipimg.Dispose()
         pic_f.Dispose()
         pic_h.Dispose()
 
@@ -272,6 +276,12 @@ Public Class frmBanner3D
 
         Exit Sub
 Leave:
+        If Not IsNothing(g) Then g.Dispose()
+        If Not IsNothing(gh) Then gh.Dispose()
+        If Not IsNothing(br) Then br.Dispose()
+        If Not IsNothing(clipimg) Then clipimg.Dispose()
+        If Not IsNothing(pic_f) Then pic_f.Dispose()
+        If Not IsNothing(pic_h) Then pic_h.Dispose()
         MsgBox(g_message, MsgBoxStyle.Exclamation)
     End Sub
 
@@ -432,6 +442,7 @@ Leave:
             npixel = npos
             ReDim Preserve fdata(npixel - 1)
         End If
+        clipimg.Dispose()
         g_3Dgraphcaption = "３次元モデル"
         g_3Dgraphtype = 3
         g_3Dgraphcol = 14
@@ -483,9 +494,11 @@ Leave:
 
         Exit Sub
 Leave:
+        If Not IsNothing(clipimg) Then clipimg.Dispose()
         MsgBox("要素数が多すぎます。", MsgBoxStyle.Exclamation)
         Exit Sub
 Leave1:
+        If Not IsNothing(clipimg) Then clipimg.Dispose()
         MsgBox(g_message, MsgBoxStyle.Exclamation)
     End Sub
 
