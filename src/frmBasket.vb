@@ -103,6 +103,7 @@ End Sub
 
       '------- データセット
       g_resgridrow = ip + 1
+      If varnumber > 0 And varnumber < g_resgridrow Then g_resgridrow = varnumber
       g_resgridcol = 2
 
       ReDim g_resgriddata(g_resgridrow, g_resgridcol)
@@ -110,7 +111,7 @@ End Sub
       g_resgriddata(0, 1) = Stat.gs_varname(0)
       g_resgriddata(0, 2) = Stat.gs_varname(1)
 
-      For i = 0 To ip
+      For i = 0 To g_resgridrow - 1
          g_resgriddata(i + 1, 0) = Format(i + 1)
          ' Totals come out ascending, so reading from the end lists the highest first; with ip =
          ' 2, row 1 takes index 2.
