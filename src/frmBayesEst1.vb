@@ -113,11 +113,10 @@ Public Class frmBayesEst1
         nother = 0
         ' Categories whose name matches the selected name give the success count; all others are
         ' pooled as failures. Option Compare Text makes the match ignore case. If nothing matches,
-        ' nr stays 0. If several match, only the last count is kept and the earlier ones are
-        ' counted in neither total.
+        ' nr stays 0. If several match, their counts are added together.
         For ii = 0 To gs_cat(0) - 1
             If gs_catname(0, ii) = DelSpace(txtSelCat.Text) Then
-                nr = gs_catdata(ii, 0)
+                nr = nr + gs_catdata(ii, 0)
             Else
                 nother = nother + gs_catdata(ii, 0)
             End If
@@ -197,7 +196,7 @@ ErrorHandler:
         nother = 0
         For ii = 0 To gs_cat(0) - 1
             If gs_catname(0, ii) = DelSpace(txtSelCat.Text) Then
-                nr = gs_catdata(ii, 0)
+                nr = nr + gs_catdata(ii, 0)
             Else
                 nother = nother + gs_catdata(ii, 0)
             End If
@@ -269,7 +268,7 @@ ErrorHandler:
         nother = 0
         For ii = 0 To gs_cat(0) - 1
             If gs_catname(0, ii) = DelSpace(txtSelCat.Text) Then
-                nr = gs_catdata(ii, 0)
+                nr = nr + gs_catdata(ii, 0)
             Else
                 nother = nother + gs_catdata(ii, 0)
             End If
@@ -407,6 +406,8 @@ ErrorHandler:
 
         ElseIf gb_method = 2 Then
 
+            g_message = "離散の場合、HM法は使えません。"
+            GoTo ErrorHandler
 
         ElseIf gb_method = 3 Then
 
@@ -499,7 +500,7 @@ ErrorHandler:
         nother = 0
         For ii = 0 To gs_cat(0) - 1
             If gs_catname(0, ii) = DelSpace(txtSelCat.Text) Then
-                nr = gs_catdata(ii, 0)
+                nr = nr + gs_catdata(ii, 0)
             Else
                 nother = nother + gs_catdata(ii, 0)
 
@@ -808,9 +809,9 @@ ErrorHandler:
             fdiv(1) = 1
             fdx(0) = (x3(0) - x4(0)) / fdiv(0)
 
-            ' An entered start and width replace the automatic scale. With no end entered, the
-            ' data maximum sets the last bin.
-            If txtXInit.Text <> "" And txtXDiv.Text <> "" Then
+            ' An entered start and positive width replace the automatic scale. With no end entered,
+            ' the data maximum sets the last bin.
+            If txtXInit.Text <> "" And txtXDiv.Text <> "" And Val(txtXDiv.Text) > 0 Then
                 x4(0) = Val(txtXInit.Text)
                 fdx(0) = Val(txtXDiv.Text)
 
@@ -1048,13 +1049,19 @@ ErrorHandler:
 
         'カテゴリー名を入れる
 
-        ReDim gs_catname(0, gnumber - 1)
+        ReDim gs_catname(0, gs_cat(0) - 1)
 
         'データ数だけ繰り返し
-        For ii = 0 To gnumber - 1
-            ' Row labels from column 0 become category names. An empty label falls back to the
-            ' 1-based row number.
-            If CStr(g_grid(g_currentpage, ii + 1, 0)) <> "" Then
+        For ii = 0 To gs_cat(0) - 1
+            ' Row labels from column 0 become category names, or column labels from row 0 when
+            ' the table is read across row 1. An empty label falls back to the 1-based number.
+            If gnumber < vnumber Then
+                If CStr(g_grid(g_currentpage, 0, ii + 1)) <> "" Then
+                    gs_catname(0, ii) = g_grid(g_currentpage, 0, ii + 1)
+                Else
+                    gs_catname(0, ii) = Format(ii + 1, "")
+                End If
+            ElseIf CStr(g_grid(g_currentpage, ii + 1, 0)) <> "" Then
                 gs_catname(0, ii) = g_grid(g_currentpage, ii + 1, 0)
             Else
                 gs_catname(0, ii) = Format(ii + 1, "")
@@ -1276,11 +1283,11 @@ ErrorHandler:
         End If
 
         ' The entered value is a two-sided percentage: 5 gives 0.025 in each tail. With use = 1000
-        ' the bounds are the sorted draws near index 25 and 976. An entry of 0 pushes the upper
-        ' index past the array and ends in the error message.
+        ' the bounds are the sorted draws at index 25 and 974. An entry of 0 gives the smallest
+        ' and largest draws.
         par = Val(txtProb.Text) / 200
         devh1mh2 = pdata2(Int(gb_param.use * par))
-        isevar1 = pdata2(Int(gb_param.use * (1 - par) + 1))
+        isevar1 = pdata2(gb_param.use - 1 - Int(gb_param.use * par))
 
         '出力
 
