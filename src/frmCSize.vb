@@ -50,6 +50,7 @@ Public Class frmCSize
         Dim fmly As String = "ＭＳ ゴシック"
         ' Val reads only the leading number, so "9pt" gives 9.
         Dim ems As Single = CSng(Val(cmbSize.Text))
+        If ems <= 0 Then ems = g_frmResultGraph.vdata(i).font.Size
         Dim fst As FontStyle = FontStyle.Regular
         g_frmResultGraph.vdata(i).font = New Font(fmly, ems, fst)
         g_frmResultGraph.vdata(i).cno = cmbColor.SelectedIndex
