@@ -230,7 +230,9 @@ Friend Class frmCalc
             Next j
             g_resgriddata(0, 1) = ""
             For j = 0 To g_resgridrow - 1
-                If cal_value_arr(j) = -9.99999999E+99 Then
+                If rdbComplex.Checked Then
+                    g_resgriddata(j + 1, 1) = cal_value_arr(j)
+                ElseIf cal_value_arr(j) = -9.99999999E+99 Then
                     g_resgriddata(j + 1, 1) = ""
                 Else
                     If chkDispFrac.Checked Then

@@ -447,6 +447,19 @@ Public Class GridEditorTests
     End Sub
 
     <Fact>
+    Public Sub ComplexCalculationWritesATable()
+        App.Run(Sub()
+                    App.TypeSheet({{"", "x"}, {"a", "1"}, {"b", "4"}})
+                    g_frmGridEdit.M_T_Calc.PerformClick()
+                    g_frmCalc.rdbComplex.Checked = True
+                    g_frmCalc.txtCalc.Text = "'var1'+i"
+                    g_frmCalc.cmdOutput.PerformClick()
+                    g_frmCalc.Close()
+                    Assert.Equal(" / a:1.000+1.000i / b:4.000+1.000i", ResultGrid())
+                End Sub)
+    End Sub
+
+    <Fact>
     Public Sub RowsColumnsAndSheetsAreSorted()
         App.Run(Sub()
                     App.TypeSheet({{"", "x", "y", "name"}, {"a", "4", "5", "p"}, {"b", "1", "", "q"}, {"c", "7", "8", "r"}, {"d", "2", "9", "s"}})
