@@ -589,6 +589,7 @@ L0:
         End If
 
         g_bmp = New Bitmap(gsize, gsize)
+        If Not IsNothing(gimage) Then gimage.Dispose()
         gimage = Graphics.FromImage(g_bmp)
 
         mybrush.Color = Color.White
@@ -885,6 +886,7 @@ L1:
         If Not IsNothing(g_frmView3D) Then
             g_frmView3D.Dispose()
         End If
+        animationmode = 0
         g_frmView3D = New frmView3D()
 
         g_frmView3D.graph_dispaxis3d = 1
