@@ -45,6 +45,8 @@ Public Class frmColorSet
         Next
         ' g_currentselcolor must be a row from 0 to 15.
         grdData.Item(0, g_currentselcolor).Selected = True
+        pattern = g_currentpattern
+        selcolor = g_currentselcolor
 
     End Sub
 
@@ -84,6 +86,8 @@ Public Class frmColorSet
         g_currentpattern = 0
         g_currentselcolor = 9
         cmbPattern.Text = g_colorname(g_currentpattern)
+        pattern = g_currentpattern
+        selcolor = g_currentselcolor
         For i = 0 To 15
             grdData.Rows(i).HeaderCell.Value = Format(i, "")
             grdData.Item(0, i).Style.BackColor = g_selcolor(i, g_currentpattern)
