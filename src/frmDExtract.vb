@@ -63,6 +63,9 @@ Public Class frmDExtract
 
         ' Appends the chosen column as a quoted token with the dash dropped, e.g. "003-年収" gives
         ' '003年収'. This is the numbered-name form that set_data matches through vnb.
+        If cmbVarName.SelectedIndex < 0 Then
+            Exit Sub
+        End If
         txtCondition.Text = txtCondition.Text & "'" & SLeft(cmbVarName.Text, 3) & SRight(cmbVarName.Text, Len(cmbVarName.Text) - 4) & "'"
 
     End Sub
