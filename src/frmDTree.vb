@@ -167,7 +167,9 @@ ERR_HANDLER:
                     ' 2.5; with no ";" the whole cell is read.
                     sval1 = Val(SRight(sg, Len(sg) - ssp))
                     ' Option value is edge value plus child value, e.g. 5 + 10 = 15.
-                    sval2 = sval1 + set_value(j)
+                    sval2 = set_value(j)
+                    If sval2 = 0.000000000001 Then GoTo ERR_HANDLER
+                    sval2 = sval1 + sval2
                     If sval3 < sval2 Then sval3 = sval2 : k = j '候補の中から最大値
                 End If
             Next j
@@ -191,7 +193,9 @@ ERR_HANDLER:
                     ssp = InStrRev(sg, ";")
                     sval1 = Val(SRight(sg, Len(sg) - ssp))
                     ' Weighted sum, e.g. 0.3*100 + 0.7*50 = 65.
-                    sval3 = sval3 + sval1 * set_value(j) '足し算
+                    sval2 = set_value(j)
+                    If sval2 = 0.000000000001 Then GoTo ERR_HANDLER
+                    sval3 = sval3 + sval1 * sval2 '足し算
                 End If
             Next j
             gr_data(row + 1, gr_rownumber + 7) = Format(sval3, "0.000") ' 右計算に値
@@ -210,7 +214,7 @@ ERR_HANDLER:
 
     ''' <summary>
     ''' Prints the reasoning for every option node. Child values are read from column
-    ''' gr_rownumber+7, so set_value must run first. Any error stops printing without a message.
+    ''' gr_rownumber+7, so set_value must run first. Any error stops printing and is passed to the caller.
     ''' </summary>
     Private Sub disp_value()
         On Error GoTo ERR_HANDLER
@@ -265,6 +269,8 @@ ERR_HANDLER:
         Next i
         Exit Sub
 ERR_HANDLER:
+        g_message = "結果の表示ができません。"
+        Err.Raise(Err.Number)
     End Sub
 
     Private Sub cmdRun_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRun.Click

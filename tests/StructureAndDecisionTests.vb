@@ -78,6 +78,23 @@ Public Class StructureAndDecisionTests
     End Sub
 
     <Fact>
+    Public Sub DecisionTreeReportsAChildThatCannotBeEvaluated()
+        ' E's only option leads to the row 30, whose flag cell is empty, so E cannot be evaluated:
+        ' the run stops with a message instead of taking E as worth 0 and choosing 20 for D.
+        App.Run(Sub()
+                    Sheet(",D,E,K1,K2,flag,c6,c7,c8,c9,c10,value",
+                          "D,,a;0,b;0,,6,,,,,,",
+                          "E,,,,c;50,6,,,,,,",
+                          "20,,,,,9,,,,,,",
+                          "30,,,,,,,,,,,")
+                    App.Menu("M_A_E_DTree").PerformClick()
+                    g_frmDTree.rdbGrid.Checked = True
+                    g_frmDTree.cmdRun.PerformClick()
+                End Sub)
+        Assert.Contains("値の設定ができません。", Problems())
+    End Sub
+
+    <Fact>
     Public Sub OnlineQualityEngineeringGivesTheOptimalInterval()
         ' Δ = 10, A = 80, B = 150, C = 1200, D0 = 5, U0 = 1200: optimal measuring interval
         ' sqrt(2*1200*150/80) * 10/5 = 134.164, optimal adjustment limit (3*1200/80 * 25/1200 * 100)^0.25 = 3.112.
