@@ -675,6 +675,7 @@ L0:
             xk4(i) = valexp(0, set_expr(txtInit.Text))
         Next
 
+        ReDim sq(neq - 1)
         dispno = 1
         For j = 0 To tdiv - 1
             'D1(y,x) d1(y,x) が独立変数の時

@@ -126,6 +126,20 @@ Public Class Mathematics2Tests
     End Sub
 
     <Fact>
+    Public Sub DifferentialEquationWithoutAStartConditionStartsAtZero()
+        App.Run(Sub()
+                    g_frmMDIAnalysis.M_A_T_DiffEq.PerformClick()
+                    g_frmDiffEq.txtEquation.Text = "dif1(y,x)-1=0"
+                    g_frmDiffEq.cmdLoad.PerformClick()
+                    g_frmDiffEq.cmdISolve.PerformClick()
+                    g_frmDiffEq.cmdIDisp.PerformClick()
+                    ' no @ line: y starts at 0, and y' = 1 gives y(1) = 1 (sample 101 of 0..10)
+                    Assert.Equal(1.0, CDbl(g_resgraphdata(101, 2)), 6)
+                End Sub)
+        Assert.Empty(App.Messages)
+    End Sub
+
+    <Fact>
     Public Sub PlaneParametricIntegralGivesTheDiscAreaAndTheCircumference()
         App.Run(Sub()
                     g_frmMDIAnalysis.MATI_IntegralR.PerformClick()
