@@ -688,8 +688,13 @@ err_:
             dmax(0) = Val(txtMaxx.Text)  ' 6.3
             xdiv(0) = Val(txtDivx.Text)  ' 6.3
             ' All three boxes are filled here, so the counts use the typed values as they are. The
-            ' discrete width of 1 set in the other branch is not applied.
-            ndiv(0) = Int((dmax(0) - dmin(0) - 0.001) / xdiv(0)) + 1
+            ' discrete width of 1 set in the other branch is not applied. In discrete mode the
+            ' maximum itself gets a bin.
+            If chkDisc.Checked = True Then
+                ndiv(0) = Int((dmax(0) - dmin(0) + 0.001) / xdiv(0)) + 1
+            Else
+                ndiv(0) = Int((dmax(0) - dmin(0) - 0.001) / xdiv(0)) + 1
+            End If
             ndiv(1) = 1
         End If
 
@@ -1118,7 +1123,7 @@ err_:
                 If ps = g_undefined Then
                     odata(nd, 3) = 1 - (y - odata(nd, 3))
                     odata(nd, 2) = ndata * odata(nd, 3)
-                    odata(nd, 4) = odata(nd - 1, 4) + y = 0
+                    odata(nd, 4) = 0
                     y = 0
                     For i = 0 To nx - 1
                         y = y + odata(i, 3)
@@ -2185,7 +2190,7 @@ err_:
                 GoTo err_
             End If
             txtParam1.Text = Format(param(0), g_dec)  ' 6.8
-            txtParam2.Text = Format(param(1) ^ 0.5, g_dec) ' 6.8
+            txtParam2.Text = Format(param(1), g_dec) ' 6.8
 
         ElseIf cmbSample.Text = "χ2分布" Then
 

@@ -550,6 +550,21 @@ Public Class BasicStatsTests
     End Sub
 
     <Fact>
+    Public Sub DistributionFitEstimatesTheLogNormalSigma()
+        App.Run(Sub()
+                    App.TypeSheet(Column("x", "1", "10", "100"))
+                    g_frmMDIAnalysis.MASU_DistFit.PerformClick()
+                    App.ChooseVariables(1)
+                    g_frmDistFit.cmdSet.PerformClick()
+                    g_frmDistFit.cmbSample.Text = "対数正規分布"
+                    g_frmDistFit.BtnLHE.PerformClick()
+                End Sub)
+        ' ln x = 0, 2.3026, 4.6052: m = 2.3026, s = sqrt(2 * 2.3026^2 / 3) = 1.8800
+        Assert.Equal(2.3026, Double.Parse(g_frmDistFit.txtParam1.Text), 3)
+        Assert.Equal(1.88, Double.Parse(g_frmDistFit.txtParam2.Text), 3)
+    End Sub
+
+    <Fact>
     Public Sub LogLikelihoodEstimates()
         App.Run(Sub()
                     App.TypeSheet(Column("x", "4", "6", "5", "7", "8"))
