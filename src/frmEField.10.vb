@@ -15,8 +15,8 @@ Partial Public Class frmEField
         Dim r1, r2 As Double
         Dim jx As Double
 
-        ' Room for div^3+1 segments. A row index beyond that raises and ends in errhandler, which
-        ' returns 1.
+        ' Initial room for div^3+1 segments. The lists grow before a triangle could write past
+        ' their end.
         ReDim xans(div * div * div, 5)
         ReDim cans(div * div * div)
 
@@ -86,6 +86,7 @@ Partial Public Class frmEField
                         ' m = 0 takes corner (j+1, l) as the third vertex and m = 1 takes (j,
                         ' l+1), covering both triangles of the square.
                         For m = 0 To 1
+                            grow_dispdata(mans + 2)
                             If m = 0 Then
                                 ans1(2) = r1 + dy
                                 ans2(2) = r2
@@ -177,6 +178,7 @@ Partial Public Class frmEField
                         ans3(1) = v(k1 + 1, j, l + 1)
 
                         For m = 0 To 1
+                            grow_dispdata(mans + 2)
                             If m = 0 Then
                                 ans2(2) = r2 + dz
                                 ans(2) = jx
@@ -253,6 +255,19 @@ errhandler:
         set_dispdata = 1
         g_message = "描画データの設定に問題があります。(set_dispdata)"
     End Function
+
+    ''' <summary>
+    ''' Enlarges xans and cans so that row index need exists, keeping the rows already stored.
+    ''' </summary>
+    Private Sub grow_dispdata(ByVal need As Integer)
+        Dim n As Integer = UBound(cans)
+        If need <= n Then Exit Sub
+        Dim newn As Integer = Math.Max(n * 2 + 1, need)
+        Dim oldx As Array = xans
+        ReDim xans(newn, 5)
+        Array.Copy(oldx, xans, oldx.Length)
+        ReDim Preserve cans(newn)
+    End Sub
 
     ''' <summary>
     ''' Direct summation. Fills vdata, then either shows the values or draws equipotential lines.
