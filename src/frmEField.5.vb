@@ -499,7 +499,7 @@ Err_Renamed:
                 cellno(s) = l1 * cml ^ 2 + m1 * cml + n1
                 cell2(l1, m1, n1).np = cell2(l1, m1, n1).np + 1
             Else
-                cellno(s) = cml ^ 2
+                cellno(s) = cml ^ 3
                 cell0.np = cell0.np + 1
             End If
         Next s
