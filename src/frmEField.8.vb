@@ -337,10 +337,10 @@ badend:
             For is1 = 0 To 2
 
                 ' Three polar rings at pi/6, pi/2 and 5pi/6; the outer two rings get ncell1 lines,
-                ' the equator and the lower ring twice that. With nline = 8 and charge 1, ncell1 =
-                ' 2 and the rings hold 2, 4 and 4 lines.
+                ' the equator twice that. With nline = 8 and charge 1, ncell1 =
+                ' 2 and the rings hold 2, 4 and 2 lines.
                 nx1 = pi1 / 6.0 + pi1 * is1 / 3.0
-                If is1 = 0 Then
+                If is1 = 0 Or is1 = 2 Then
                     ncell2 = ncell1
                 Else
                     ncell2 = ncell1 * 2
