@@ -1048,11 +1048,12 @@ L1:
             z = q(i).z
             Dim v As Double
             v = mpexpc1(x, y, z)
-            ' A failed charge is skipped and keeps the 0 that ReDim put there, and the function
-            ' still returns 0. No eps factor is applied here, because get_v*, get_v*l and get_vex*
-            ' already multiply by eps.
+            ' A failed charge ends the pass, and the function returns 1. No eps factor is applied
+            ' here, because get_v*, get_v*l and get_vex* already multiply by eps.
             If v <> -9.99999999E+99 Then
                 vqdata(i) = v
+            Else
+                GoTo L0
             End If
 
             ''*** プログレスバーの更新
@@ -1147,10 +1148,11 @@ L1:
             z = q(i).z
             Dim v As Double
             v = mpexpc2(x, y, z)
-            ' As in set_vqdata3, a failed charge is left at 0 and does not change the return
-            ' value.
+            ' As in set_vqdata3, a failed charge ends the pass, and the function returns 1.
             If v <> -9.99999999E+99 Then
                 vqdata(i) = v
+            Else
+                GoTo L0
             End If
 
             ''*** プログレスバーの更新
