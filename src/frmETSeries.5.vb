@@ -19,6 +19,7 @@ Partial Public Class frmETSeries
         Dim ystd2 As Double
         Dim error_stand2() As Double
         Dim yreg2() As Double
+        Dim phisum As Double
         '--------------------------------------------------------------------------------
         On Error GoTo mat_error
         If txtGLS.Text = "" Then
@@ -153,13 +154,22 @@ Partial Public Class frmETSeries
                     ts_bsparam(i) = ts_bparam(i) * xxstd(i) / xxstd(0)
                 Next
                 ts_ev = 0.0#
+                phisum = 1.0#
+                For ii = 0 To gl_lag - 1
+                    phisum = phisum - gl_phi(ii)
+                Next
                 For j = gl_lag To ts_recnumber - 1
                     ts_yreg(j) = 0.0#
                     For i = 0 To ts_varnumber - 1
                         ts_yreg(j) = ts_yreg(j) + ts_bparam(i) * xxx(j, i)
                     Next
-                    error_stand(j) = yyy(j) - ts_yreg(j)
-                    ts_ev = ts_ev + error_stand(j) ^ 2
+                    ts_ev = ts_ev + (yyy(j) - ts_yreg(j)) ^ 2
+                    ' Residuals of the untransformed model; the constant of the transformed fit
+                    ' is scaled back to the original level.
+                    error_stand(j) = ts_data(j, 0) - ts_bparam(0) / phisum
+                    For i = 1 To ts_varnumber - 1
+                        error_stand(j) = error_stand(j) - ts_bparam(i) * ts_data(j, i)
+                    Next
                 Next
                 '--------------------------------------------------------------------------------
                 'Autoregressive2

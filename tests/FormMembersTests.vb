@@ -87,18 +87,23 @@ Public Class FormMembersTests
         Dim cells(12, 1) As String
         cells(0, 1) = "y"
         For r = 1 To 12 : cells(r, 0) = CStr(r) : cells(r, 1) = y(r - 1) : Next
+        ' Types the sheet (opening the window the first time), chooses the columns, sets the lag and
+        ' resets the terms to all of them.
+        Dim prepare = Sub(sheet As String(,), open As Boolean, columns As Integer(), lag As String)
+                          App.TypeSheet(sheet)
+                          If open Then g_frmMDIAnalysis.MAME_ETSeries.PerformClick()
+                          App.ChooseVariables(columns)
+                          g_frmETSeries.cmdSet.PerformClick()
+                          g_frmETSeries.txtMaxLag.Text = lag
+                          App.Dialogs.Enqueue(Sub(f)
+                                                  Dim s = DirectCast(f, frmStReset)
+                                                  s.cmdAll.PerformClick()
+                                                  s.cmdOK.PerformClick()
+                                              End Sub)
+                          g_frmETSeries.cmdReset.PerformClick()
+                      End Sub
         App.Run(Sub()
-                    App.TypeSheet(cells)
-                    g_frmMDIAnalysis.MAME_ETSeries.PerformClick()
-                    App.ChooseVariables(1)
-                    g_frmETSeries.cmdSet.PerformClick()
-                    g_frmETSeries.txtMaxLag.Text = "1"
-                    App.Dialogs.Enqueue(Sub(f)
-                                            Dim s = DirectCast(f, frmStReset)
-                                            s.cmdAll.PerformClick()
-                                            s.cmdOK.PerformClick()
-                                        End Sub)
-                    g_frmETSeries.cmdReset.PerformClick()
+                    prepare(cells, True, {1}, "1")
                     g_frmETSeries.cmdAReg.PerformClick()
                     Assert.Equal("偏回帰係数と検定", g_frmResultGrid.Text)
                     Dim g = g_frmResultGrid.grdData
@@ -107,6 +112,20 @@ Public Class FormMembersTests
                     ' y_t on y_(t-1), 11 pairs: b = Sxy/Sxx = 0.5267, SE 0.0680, t 7.7480, a = 1.9596.
                     Assert.Equal({"0.5267", "0.0680", "7.7480"}, {0, 2, 3}.Select(Function(c) App.ResultCell(lag, c)).ToArray())
                     Assert.Equal("1.9596", App.ResultCell(icept, 0))
+                End Sub)
+        ' GLS with lag 1 on y over x = 1..20 (Cochrane-Orcutt, worked out aside): phi is fitted to
+        ' the residuals of the untransformed model, and the passes settle at b = 0.3001, phi = 0.4933.
+        Dim y2 = {"7.8", "7.1", "7.8", "8.1", "9.2", "8", "8.1", "7.9", "7.5", "7.6", "8.1", "8.8", "8.8", "10.2", "10.6", "8.3", "10.9", "11.5", "11.8", "13.2"}
+        Dim cells2(20, 2) As String
+        cells2(0, 1) = "y" : cells2(0, 2) = "x"
+        For r = 1 To 20 : cells2(r, 0) = CStr(r) : cells2(r, 1) = y2(r - 1) : cells2(r, 2) = CStr(r) : Next
+        App.Run(Sub()
+                    prepare(cells2, False, {1, 2}, "0")
+                    g_frmETSeries.txtGLS.Text = "1"
+                    g_frmETSeries.cmdGLS.PerformClick()
+                    Assert.StartsWith("収束", CStr(g_frmResultGrid.grdData.Rows(3).HeaderCell.Value))
+                    Assert.Equal(0.3001, CDbl(App.ResultCell("x", 0)), 4)
+                    Assert.Equal(0.4933, CDbl(App.ResultCell("Φ1", 0)), 4)
                 End Sub)
     End Sub
 End Class
