@@ -385,10 +385,10 @@ ErrorHandler:
 
             For j = 1 To g_resgraphrow
 
-                ' And does not short-circuit, so the Mod runs for every row. A blank or zero
-                ' txtMDev makes is_mdev 0, and the division error goes to ErrorHandler. With first
+                ' AndAlso short-circuits, so the Mod runs only when is_mdev is not 0. A blank or
+                ' zero txtMDev makes is_mdev 0, and no row gets a label. With first
                 ' 1 and step 4, rows 1, 5, 9, ... get labels.
-                If j - is_mfirst >= 0 And (j - is_mfirst) Mod is_mdev = 0 Then
+                If is_mdev <> 0 AndAlso j - is_mfirst >= 0 AndAlso (j - is_mfirst) Mod is_mdev = 0 Then
                     g_resgraphdata(j, 0) = ts_recname(j - 1)
                 End If
 
