@@ -140,8 +140,8 @@ L2:
 
         setstatic(0)
 
-        ' A stored count of 0 or less is shown as 4.
-        If pointcol <= 0 Then
+        ' A negative stored count is shown as 4.
+        If pointcol < 0 Then
             pointcol = 4
         End If
         Me.txtPointCol.Text = Format((pointcol), "")
