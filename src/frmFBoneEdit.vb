@@ -280,7 +280,7 @@ L0:
         For i = 0 To maxvar - 1
             For j = 0 To maxvar - 1
                 For k = 0 To maxvar - 1
-                    If adata(k).start = i And adata(k).dest = j Then
+                    If adata(k).start = i And adata(k).dest = j And Val(adata(k).value) >= 0 Then
                         If adata(k).mode >= 21 Or adata(k).mode <= 39 Then
                             ' The cell format is "name;mode;arrow number;start;dest;value", and
                             ' set_pgdata parses it field by field in this order. Any change here
@@ -317,6 +317,10 @@ L0:
         Dim wstr As String
         Dim warrow As ArrowData
         Dim wno As Integer
+        For i = 0 To 99
+            adata(i).value = Format(-1)
+        Next
+        maxarrow = 0
         maxvar = gr_rownumber
         For i = 0 To gr_rownumber - 1
             ' Each row goes back to the box index stored in its 順番 column, not to its row
@@ -568,6 +572,8 @@ L0:
                 resetselect()
                 Me.Refresh()
                 selmode = 1
+            ElseIf gselect = 45 Then
+                citem = -1
             End If
 
         End If
@@ -734,6 +740,23 @@ L0:
     End Function
 
     ''' <summary>
+    ''' True when bone no is bone top or hangs, directly or further down, from bone top.
+    ''' </summary>
+    Private Function hangsbelow(ByVal no As Integer, ByVal top As Integer) As Boolean
+        Dim i As Integer
+        For i = 0 To maxvar
+            If no = 0 Then
+                Return False
+            End If
+            If no = top Then
+                Return True
+            End If
+            no = adata(no).dest
+        Next
+        Return False
+    End Function
+
+    ''' <summary>
     ''' Commits the action of the current tool. New boxes are placed only when movemode is 0, so
     ''' pressing on an existing box drags it instead of adding one.
     ''' </summary>
@@ -791,7 +814,7 @@ L0:
                 vdata(maxvar).height = myfont.Height + 6
                 vdata(maxvar).left = x - vdata(maxvar).width / 2
                 vdata(maxvar).top = y - vdata(maxvar).height / 2
-                vdata(0).value = Format(0)
+                vdata(maxvar).value = Format(0)
                 maxvar = maxvar + 1
                 maxarrow = maxvar
             End If
@@ -810,8 +833,9 @@ L0:
         ElseIf gselect = 45 Then
             Dim index As Integer
             index = chkarrow2(x, y)
-            ' The start box is citem, taken at mouse-down. A box cannot link to its own bone.
-            If index >= 0 And index <> citem Then
+            ' The start box is citem, taken at mouse-down. A box cannot link to its own bone or
+            ' to a bone hanging below it.
+            If index >= 0 AndAlso citem >= 0 AndAlso index <> citem AndAlso Not hangsbelow(index, citem) Then
                 adata(citem).mode = 45
                 adata(citem).start = citem
                 adata(citem).dest = index
@@ -886,6 +910,9 @@ L0:
         vary = y
         chkarrow2 = -1
         For i = 0 To maxvar - 1
+            If Val(adata(i).value) < 0 Then
+                Continue For
+            End If
             chkposition(i, varx1, vary1, varx2, vary2)
             ' This is the squared perpendicular distance from the point to the infinite line
             ' through the bone's two ends. The bounding-box test on the next line, widened by 5
@@ -964,6 +991,11 @@ L0:
         End If
         delarrow2(no)
         Dim i As Integer
+        For i = 1 To no - 1
+            If Val(adata(i).value) >= 1 And adata(i).dest > no Then
+                adata(i).dest = adata(i).dest - 1
+            End If
+        Next
         ' vdata, vselect and adata share one index, so all three shift down together. Live arrows
         ' that referred to boxes above the gap are then renumbered to match.
         For i = no To maxvar - 2
@@ -1112,6 +1144,7 @@ L0:
     Private Sub pctGraph_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pctGraph.Paint
         On Error GoTo L0
         Dim i As Integer
+        Dim bgraph As Graphics = Nothing
         gimage = e.Graphics
 
         gimage.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
@@ -1119,9 +1152,14 @@ L0:
         ' the screen. copymode resets so only one paint is redirected.
         If copymode = 1 Then
             Dim bbmp As New Bitmap(pctGraph.Width, pctGraph.Height)
+            Dim oldimage As Image = pctGraph.Image
             pctGraph.Image = bbmp
+            If oldimage IsNot Nothing Then
+                oldimage.Dispose()
+            End If
 
             gimage = Graphics.FromImage(pctGraph.Image)
+            bgraph = gimage
             gimage.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
             copymode = 0
         End If
@@ -1129,6 +1167,7 @@ L0:
         Dim myb As Brush
         myb = New SolidBrush(Color.White)
         gimage.FillRectangle(myb, 0, 0, pctGraph.Width, pctGraph.Height)
+        myb.Dispose()
         For i = 0 To maxarrow - 1
             drawarrow2(i)
         Next
@@ -1137,6 +1176,9 @@ L0:
         Next
         drawselect()
 L0:
+        If bgraph IsNot Nothing Then
+            bgraph.Dispose()
+        End If
     End Sub
 
 #Region "Touroku"
@@ -1304,7 +1346,7 @@ L0:
         Call set_gdata()
 
         g_resgridrow = maxvar
-        g_resgridcol = maxvar + 6
+        g_resgridcol = maxvar + 7
         ReDim g_resgriddata(g_resgridrow, g_resgridcol)
 
         For i = 0 To g_resgridrow
@@ -1398,7 +1440,10 @@ L0:
             End If
 
             FileClose(1)
-            Call set_pgdata()
+            If set_pgdata() = 1 Then
+                MsgBox(g_message, MsgBoxStyle.Exclamation)
+                Exit Sub
+            End If
             If gr_selfilename = "" Then
                 Me.Text = "グラフィック編集 New Data"
             Else
@@ -1499,8 +1544,13 @@ L0:
     End Sub
 
     Private Sub M_F_New_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles M_F_New.Click
+        Dim i As Integer
         maxvar = 0
         maxarrow = 0
+        For i = 0 To 99
+            adata(i).value = Format(-1)
+        Next
+        cmdSel1.Enabled = True
         Me.Refresh()
     End Sub
 
@@ -1670,6 +1720,7 @@ L1:
             vdata(changeno).top = cy - vdata(changeno).height / 2
             txtInput.Enabled = False
             txtInput.Visible = False
+            seditmode = 0
             Me.Refresh()
         End If
 L0:
