@@ -623,6 +623,9 @@ LbErr:
             var = 2
             g_resgridrow = 3
             szvar = "b0*exp(b1*t)"
+        Else
+            g_message = "振幅変動は設定していません。"
+            GoTo LbErr
         End If
         g_resgridcol = 1
         ReDim g_resgriddata(g_resgridrow, g_resgridcol)
