@@ -38,7 +38,7 @@ Public Class frmFourier
             nmax = -1
             nd = 0
         Else
-            If (SLeft(st, 1) <> ",") Then
+            If (SRight(st, 1) <> ",") Then
                 st = st & ","
             End If
             nd = 0
@@ -197,6 +197,7 @@ errhand:
         Dim b As Double = valexp(0, st)
 
         Dim L As Double = (b - a) / 2
+        If L <= 0 Then GoTo errhand
 
         Dim rtn As Integer
         rtn = getnv(txtNMax.Text)
@@ -313,11 +314,11 @@ errhand:
             g_double(3) = -9.99999999 * 10 ^ 99
             g_double(5) = -9.99999999 * 10 ^ 99
         Else
-            ymin = Val(txtMiny.Text)
-            ymax = Val(txtMaxy.Text)
+            ymin = valexp(0, set_expr(txtMiny.Text))
+            ymax = valexp(0, set_expr(txtMaxy.Text))
             g_double(1) = ymin
             g_double(3) = ymax
-            g_double(5) = Val(txtMesy.Text)
+            g_double(5) = valexp(0, set_expr(txtMesy.Text))
         End If
 
         ' The plot has div + 1 points from xmin to xmax. For example, -2..2 with 1000 gives a step
@@ -367,7 +368,7 @@ errhand:
             ' X is replaced only where it stands between spaces.
             st = change_string(strf, " X ", " " & Format(x) & " ")
             y(row, 0) = valexp(0, st)
-            For col = 0 To colmax - 1
+            For col = 0 To colmax - 2
                 y(row, col + 1) = an(0) / 2
                 ' Each partial sum stops at its own listed order nv(col), using coefficients
                 ' computed up to nmax.
