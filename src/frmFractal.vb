@@ -113,7 +113,7 @@ Public Class frmFractal
         ' Grid row 1 holds the start point in columns 2-4. Each function takes three rows from row
         ' 2: the weight in column 1 of its first row, the 3x3 matrix in columns 2-4, and the
         ' offset in column 5. Example: 10 rows give 3 functions.
-        nfunc = (g_rownumber(g_currentpage) - 1) / 3
+        nfunc = (g_rownumber(g_currentpage) - 1) \ 3
         ReDim ps(nfunc - 1)
         ReDim a(nfunc - 1, 2, 2)
         ReDim b(nfunc - 1, 2)
@@ -344,7 +344,9 @@ errproc:
                 gp(nc, 0).c = color_to_int(mycolor((no - 1) Mod 16))
                 gp(nc, 1).c = color_to_int(mycolor((no - 1) Mod 16))
                 nc = nc + 1
+                If nc >= maxelement Then GoTo overproc
                 nr = koch(no + 1, pt(q), pt(q + 1), ndn)
+                If nr = 1 Then GoTo overproc
             ElseIf faction(q) = "FRACC" Then
                 ' The end point is p2 itself, not a ratio step, so this piece always closes on the
                 ' parent's end point whatever the earlier moves did.
@@ -384,6 +386,7 @@ errproc:
                     End If
                 End If
             ElseIf faction(q) = "NOTHING" Then
+                pt(q + 1) = pt(q)
             ElseIf faction(q) = "GO" Or faction(q) = "GOT" Then
                 pt(q + 1).x1 = pt(q).x1 + (v(q) * ndp.x1)
                 pt(q + 1).x2 = pt(q).x2 + (v(q) * ndp.x2)
@@ -850,6 +853,7 @@ errproc:
                 Exit Sub
             End If
         Else
+            If Not IsNothing(g_frmTextEdit) Then g_frmTextEdit.Dispose()
             g_frmTextEdit = New frmTextEdit()
         End If
     End Sub
