@@ -265,6 +265,7 @@ ErrorHandler:
         End If
         dsize = gsize - 2 * edsize
         g_bmp = New Bitmap(gsize, gsize)
+        If Not IsNothing(gimage) Then gimage.Dispose()
         gimage = Graphics.FromImage(g_bmp)
 
         Dim xamax As Double = 2
@@ -437,6 +438,7 @@ ErrorHandler:
             starthier = starthier + 1
         End If
         j = endhier Mod maxhier
+        If Not IsNothing(pbmp(j)) Then pbmp(j).Dispose()
         pbmp(j) = New Bitmap(g_bmp)
         rdata(j).xmin = xmin
         rdata(j).xmax = xmax
@@ -631,6 +633,7 @@ ErrorHandler:
                         Return i + 1
                     End If
                 Next i
+                If nz1 > 15 Then Return 17
                 zd1(nz1) = z2
                 Dim a2 As Integer = nz1 + 1
                 nz1 = nz1 + 1
@@ -795,6 +798,7 @@ ErrorHandler:
                         Return i + 1
                     End If
                 Next i
+                If nz1 > 15 Then Return 17
                 zd1(nz1) = z2
                 Dim a2 As Integer = nz1 + 1
 
@@ -1201,6 +1205,7 @@ ErrorHandler:
                 Exit Sub
             End If
         Else
+            If Not IsNothing(g_frmTextEdit) Then g_frmTextEdit.Dispose()
             g_frmTextEdit = New frmTextEdit
         End If
     End Sub
@@ -1371,6 +1376,7 @@ ErrorHandler:
         End If
         g_bmp = New Bitmap(gsize, gsize)
 
+        If Not IsNothing(gimage) Then gimage.Dispose()
         gimage = Graphics.FromImage(g_bmp)
         If chkBack.Checked Then
             mybrush.Color = Color.Black
@@ -1734,6 +1740,7 @@ ErrorHandler:
                 End If
             ElseIf faction(i) = "NOTHING" Then
                 a = 0 'DoNothing
+                ds(i + 1) = ds(i)
             ElseIf (faction(i) = "GO") Or (faction(i) = "GOT") Then
                 ds(i + 1).x1 = ds(i).x1 + dr(i) * a2.x1
                 ds(i + 1).x2 = ds(i).x2 + dr(i) * a2.x2
