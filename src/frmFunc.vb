@@ -134,11 +134,11 @@ Friend Class frmFunc
             g_double(3) = -9.99999999E+99
             g_double(5) = -9.99999999E+99
         Else
-            ymin = Val(txtMiny.Text)
-            ymax = Val(txtMaxy.Text)
+            ymin = valexp(0, set_expr(txtMiny.Text))
+            ymax = valexp(0, set_expr(txtMaxy.Text))
             g_double(1) = ymin
             g_double(3) = ymax
-            g_double(5) = Val(txtMesy.Text)
+            g_double(5) = valexp(0, set_expr(txtMesy.Text))
         End If
 
         ' Blank lines are dropped below, so the final count is the non-empty lines.
@@ -174,12 +174,12 @@ Friend Class frmFunc
         ReDim sfunc2(k1, irow)
 
         If txtMaxy.Text <> "" Then
-            yymax = Val(txtMaxy.Text)
+            yymax = valexp(0, set_expr(txtMaxy.Text))
         Else
             yymax = 9.99999999E+99
         End If
         If txtMiny.Text <> "" Then
-            yymin = Val(txtMiny.Text)
+            yymin = valexp(0, set_expr(txtMiny.Text))
         Else
             yymin = -9.99999999E+99
         End If
