@@ -106,7 +106,7 @@ Public Class frmFunc3D
                     posno = posno + 1
                 End If
                 ch = UCase(txtMaxy.Text)
-                If InStr(1, ch, "PI", CompareMethod.Text) > 0 Then
+                If InStr(1, ch, "PI", CompareMethod.Text) > 0 Or ch = "0" Then
                     posno = posno + 1
                 End If
                 If posno = 2 Then
@@ -222,13 +222,13 @@ nextline:
                 ' Here zmin holds the upper limit from txtMaxz and zmax the lower limit from
                 ' txtMinz. A blank box gives ±9.99999999E+99, so no sample is cut on that side.
                 If txtMaxz.Text <> "" Then
-                    zmin = Val(txtMaxz.Text)
+                    zmin = valexp(0, set_expr(txtMaxz.Text))
                 Else
                     zmin = 9.99999999 * (10 ^ +99)
                 End If
 
                 If txtMinz.Text <> "" Then
-                    zmax = Val(txtMinz.Text)
+                    zmax = valexp(0, set_expr(txtMinz.Text))
                 Else
                     zmax = -9.99999999 * (10 ^ +99)
                 End If
@@ -278,8 +278,8 @@ nextline:
                 Else
                     ' With a fixed range the limits are read again from the boxes, so zmin and
                     ' zmax now match their names.
-                    zmin = Val(txtMinz.Text)
-                    zmax = Val(txtMaxz.Text)
+                    zmin = valexp(0, set_expr(txtMinz.Text))
+                    zmax = valexp(0, set_expr(txtMaxz.Text))
                     g_axisdata.zmin = zmin
                     g_axisdata.zmax = zmax
                     If txtZnd.Text = "" Then
