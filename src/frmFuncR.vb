@@ -129,7 +129,7 @@ Public Class frmFuncR
                 g_axisdata.xpimode = 0
             End If
         End If
-        If txtMiny.Text = "" And txtMaxy.Text = "" Or txtMesy.Text = "" Then
+        If txtMiny.Text = "" And txtMaxy.Text = "" And txtMesy.Text = "" Then
             g_axisdata.ymin = -9.99999999E+99
             g_axisdata.ymax = 9.99999999E+99
             miny = -9.99999999E+99
@@ -714,7 +714,7 @@ L0:
                 g_axisdata.xpimode = 0
             End If
         End If
-        If txtMiny.Text = "" And txtMaxy.Text = "" Or txtMesy.Text = "" Then
+        If txtMiny.Text = "" And txtMaxy.Text = "" And txtMesy.Text = "" Then
             g_axisdata.ymin = -9.99999999E+99
             g_axisdata.ymax = 9.99999999E+99
             miny = -9.99999999E+99
@@ -906,14 +906,22 @@ L0:
 
     ''' <summary>
     ''' The frame is drawn first and tim advanced afterwards, so the first frame is always tim=0.
-    ''' Once tim passes 10 it returns to 0 and the trace repeats.
+    ''' tim stops at 10, so the last frame shows the whole trace; after it tim returns to 0 and the
+    ''' trace repeats.
     ''' </summary>
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
-        disp_anim()
-        If tim > 10 Then
+        Dim ret As Integer = disp_anim()
+        If tim >= 10 Then
             tim = 0
         Else
             tim += 0.1 * speed
+            If tim > 10 Then tim = 10
+        End If
+        If ret <> 0 Then
+            graphdisp = 0
+            Me.Timer1.Stop()
+            Me.Timer1.Enabled = False
+            MsgBox(g_message, MsgBoxStyle.Exclamation)
         End If
         If IsNothing(g_frmResultGraph) Then  '描画されていない時
             graphdisp = 0
