@@ -1842,14 +1842,13 @@ L1:
     End Sub
 
     ''' <summary>
-    ''' Draws first, then advances. tim wraps to 0 only once it has passed 10.
+    ''' Draws first, then advances. tim wraps to 0 once it reaches 10.
     ''' </summary>
     Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
         disp_anim()
-        If tim > 10 Then
+        tim = tim + 0.1 * speed
+        If tim >= 10 Then
             tim = 0
-        Else
-            tim = tim + 0.1 * speed
         End If
         ' The timer stops itself once the global view reference is Nothing.
         If IsNothing(g_frmView3D) Then
@@ -1913,9 +1912,9 @@ L1:
         Dim td, te As Double
 
         Dim pData() As surfdata
-        Dim tq(8, 2) As Double
-        Dim qq(8, 2) As Double
-        Dim tn(8) As Integer
+        Dim tq(19, 2) As Double
+        Dim qq(19, 2) As Double
+        Dim tn(19) As Integer
 
         ' There is one slot per cube. integ up to 31 fits, since 31^3 = 29791 is at most 30001.
         ReDim pData(30000)
@@ -2092,7 +2091,7 @@ L1:
                     If fl >= 3 Then
                         pData(sl2).no = fl
                         ReDim pData(sl2).x(3 * fl - 1)
-                        For m = 0 To 8
+                        For m = 0 To 19
                             tn(m) = 0
                         Next m
 
