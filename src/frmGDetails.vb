@@ -64,6 +64,7 @@ Public Class frmGDetails
             grdData.Item(0, i).Selected = False
         Next
         grdData.Item(0, g_currentselcolor).Selected = True
+        selcolor = g_currentselcolor
     End Sub
 
     Private Sub cmdUp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdUp.Click
