@@ -124,7 +124,7 @@ ERR:
         spar(0) = "TIME"
         vpar(0) = tim
         For i = 0 To ngrd - 1
-            str = set_param(func(i).dispmode, 1, spar, vpar)
+            str = set_param(grd(i).dispmode, 1, spar, vpar)
             f1 = CInt(valexp(0, str))
             If (tim >= grd(i).starttime And tim < grd(i).stoptime And f1 >= 0) Then
                 ' Assigning to an Integer rounds (to even on .5), e.g. range 10 and width 3 give
@@ -244,12 +244,14 @@ ERR:
                     If (func(i).min = "") Then
                         min = miny
                     Else
-                        min = func(i).min
+                        str = set_param(func(i).min, 1, spar, vpar)
+                        min = valexp(0, str)
                     End If
                     If (func(i).max = "") Then
                         max = maxy
                     Else
-                        max = func(i).max
+                        str = set_param(func(i).max, 1, spar, vpar)
+                        max = valexp(0, str)
                     End If
                     ndiv = func(i).div
                     dy = (max - min) / ndiv
@@ -672,7 +674,11 @@ ERR:
                 End If
             Next i
             txtProg.Text = str
+            ' Timer2 waits while cmdRep_Click runs, so no tick reloads the page under its message
+            ' box; a bad page leaves Timer1 stopped and ends page cycling, as set_data does.
+            Timer2.Stop()
             cmdRep_Click(sender, e)
+            If Timer1.Enabled Then Timer2.Start()
             cpage = (cpage + 1) Mod g_pagenumber
         End If
         ' tim2 counts ticks modulo the period, e.g. 5 loads a page on every fifth tick.
