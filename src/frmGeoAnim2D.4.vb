@@ -560,7 +560,7 @@ jumperr:
             ftmp = Mutil.set_expr(sbr(1)) 'r
             ftmp = setvar(ftmp)                '変数の設定(defined)
             ftmp = Mutil.set_param(ftmp, fnpar, fspar, fvpar) 'ファイル変数の設定
-            poly(npoly).r = ftmp
+            poly(npoly).r = Mutil.set_param(ftmp, 1, spar2, vpar2)       'パラメータ(i)の設定
 
             ' The vertex count is Val of the raw field, so it must be a literal number. An empty
             ' field gives 0.
@@ -568,7 +568,7 @@ jumperr:
 
             ftmp = Mutil.set_expr(sbr(3)) 'c
             ftmp = setvar(ftmp)                '変数の設定(defined)
-            ftmp = Mutil.set_param(ftmp, 1, spar2, vpar2)
+            ftmp = Mutil.set_param(ftmp, fnpar, fspar, fvpar) 'ファイル変数の設定
             poly(npoly).c = Mutil.set_param(ftmp, 1, spar2, vpar2)       'パラメータ(i)の設定
             If sbr(4) <> "" Then
                 ftmp = Mutil.set_expr(sbr(4))
