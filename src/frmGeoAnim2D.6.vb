@@ -68,8 +68,8 @@ Partial Public Class frmGeoAnim2D
         n = n + 1
         ' Polar input is turned into text, not numbers: r becomes the factor of COS and SIN of θ.
         If coord = 1 Then
-            scoord(0) = spart(0) & "*COS(" & spart(1) & ")"
-            scoord(1) = spart(0) & "*SIN(" & spart(1) & ")"
+            scoord(0) = "(" & spart(0) & ")*COS(" & spart(1) & ")"
+            scoord(1) = "(" & spart(0) & ")*SIN(" & spart(1) & ")"
             spart(0) = scoord(0)
             spart(1) = scoord(1)
         End If
@@ -119,6 +119,7 @@ Partial Public Class frmGeoAnim2D
             Next
             sdata = set_expr(sparx(1))
             sdata = setvar(sdata)
+            sdata = set_param(sdata, fnpar, fspar, fvpar)
             param2(nparam2).c = set_param(sdata, 1, spara, para)
 
             ' An empty option falls back to the txtDiv value.
