@@ -247,7 +247,7 @@ Partial Public Class frmGeoAnim3D
         ' When a SET uses RND or NRND, defvar is not run here, so var and nvar keep what they held
         ' before.
         If setmode = 0 Then
-            defvar()
+            If defvar() = 1 Then GoTo is_error
         End If
 
         blackmode = 0
