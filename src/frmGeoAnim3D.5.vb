@@ -76,6 +76,7 @@ Partial Public Class frmGeoAnim3D
             fst = sa(0)
             fst = set_expr(fst)
             fst = setvar(fst)
+            fst = set_param(fst, fnpar, fspar, fvpar)
 
             funcz(nfuncz).func = set_param(fst, 1, a, d)
 
@@ -304,6 +305,7 @@ errorhandle:
 
             fst = set_expr(sa(1))
             fst = setvar(fst)
+            fst = set_param(fst, fnpar, fspar, fvpar)
             param1(nparam1).c = set_param(fst, 1, a, d)
 
             If sa(2) <> "" Then
@@ -435,6 +437,7 @@ errorhandle:
                 param2(nparam2).imode = 0
                 fst = set_expr(sa(1))
                 fst = setvar(fst)
+                fst = set_param(fst, fnpar, fspar, fvpar)
                 param2(nparam2).c = set_param(fst, 1, a, d)
             End If
 
