@@ -131,7 +131,7 @@ Partial Public Class frmGeoAnim3D
             txt2 = set_expr(st1(3))
             txt2 = setvar(txt2)
             txt2 = set_param(txt2, fnpar, fspar, fvpar)
-            tri(ntri).c = txt2
+            tri(ntri).c = set_param(txt2, 1, st6, rtmp)
             If st1(4) <> "" Then
                 txt2 = set_expr(st1(4))
                 txt2 = setvar(txt2)
