@@ -117,9 +117,12 @@ L1:
             Next i
             txtProg.Text = S
 
-            ' This rebuilds and restarts the animation from the new script. cmdRep_Click handles
-            ' its own errors with a message box, so Timer2 keeps cycling after a bad page.
+            ' This rebuilds and restarts the animation from the new script. Timer2 waits while
+            ' cmdRep_Click runs, so no tick reloads the page under its message box; a bad page
+            ' leaves Timer1 stopped and ends page cycling, as set_data does.
+            Timer2.Stop()
             cmdRep_Click(sender, e)
+            If Timer1.Enabled Then Timer2.Start()
             cpage = (cpage + 1) Mod g_pagenumber
         End If
 
