@@ -35,7 +35,7 @@ Partial Public Class frmGraphEdit
             End With
         Next i
 
-        maxarrow = 0
+        maxarrow = -1
         For i = 1 To gr_rownumber
             For j = 1 To gr_rownumber
                 ' A non-empty cell holds one arrow as "name;mode;index;start;dest;value". The
@@ -74,7 +74,7 @@ Partial Public Class frmGraphEdit
             Next j
         Next i
 
-        ' maxarrow becomes the highest arrow index plus one; with no arrow cells it is 1.
+        ' maxarrow becomes the highest arrow index plus one; with no arrow cells it is 0.
         maxarrow = maxarrow + 1
 
         edited = 0
@@ -302,9 +302,9 @@ ErrorHandler:
             Do
                 k = 0
                 ' The cut is always made before the character that overflows, at j - 1 with j from
-                ' 3, so every wrapped line keeps at least 2 characters and the loop always
-                ' advances. The full piece (j = Len) is never measured.
-                For j = 3 To Len(ss) - 1
+                ' 2, so every wrapped line keeps at least 1 character and the loop always
+                ' advances. The full piece (j = Len) is measured too.
+                For j = 2 To Len(ss)
                     wst = SLeft(ss, j)
                     If gtextwidth(wst, 9) > boxwidth - 10 Then
                         wrline(worknum) = SLeft(ss, j - 1)
