@@ -774,7 +774,7 @@ EnErr:
             ' A node's level is stored in its value. Odd levels, with the root at 1, run
             ' horizontally. Even levels are slanted and end on the parent's horizontal bone, at
             ' the parent's y.
-            If (Val(vdata(vno).value) Mod 2 = 0) Then '上下
+            If Val(vdata(vno).value) <> 0 And (Val(vdata(vno).value) Mod 2 = 0) Then '上下
                 x1 = vdata(vno).left + vdata(vno).width / 2
                 y1 = vdata(vno).top + vdata(vno).height / 2
                 ' The parent's bone is computed first, so the recursion goes one call deeper per
@@ -920,6 +920,11 @@ EnErr:
 
         '同ノードを参照する矢印を削除
         delarrow2(no)
+        For i = 1 To no - 1
+            If Val(adata(i).value) >= 1 And adata(i).dest > no Then
+                adata(i).dest = adata(i).dest - 1
+            End If
+        Next
         For i = no To maxvar - 2
             vdata(i) = vdata(i + 1)
             vselect(i) = vselect(i + 1)
