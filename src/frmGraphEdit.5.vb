@@ -645,7 +645,9 @@ non:
         gimage.SmoothingMode = SmoothingMode.AntiAlias
 
         Dim i As Integer
-        For i = 0 To maxarrow - 1 : drawarrow(i, 0) : Next
+        For i = 0 To maxarrow - 1
+            If ((adata(i).mode < 31) Or (adata(i).mode > 39)) And (adata(i).mode <> 45) Then drawarrow(i, 0)
+        Next
         For i = 0 To maxvar - 1 : drawvar(i, 0) : Next
         For i = 0 To maxarrow - 1
             ' Modes 21–29 are straight arrows, 31–39 arcs and 45 a value-gated arrow. Other modes
@@ -662,6 +664,7 @@ non:
         Call drawselect()
         copymode = 0
 non:
+        If gimage IsNot e.Graphics Then gimage.Dispose()
     End Sub
 
     Private Sub delselectvar()
