@@ -294,9 +294,11 @@ errpro:
         Dim str As String
         Dim str2 As String
         Dim str4 As String
+        Dim prevname As String
 
         On Error GoTo errpro
 
+        prevname = gr_selfilename
         OpenFileDialog1.Filter = "テキストファイル(*.txt)|*.txt|csv ファイル(*.csv)|*.csv|すべてのファイル(*.*)|*.*"
         If OpenFileDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
             gr_selfilename = OpenFileDialog1.FileName
@@ -359,6 +361,7 @@ errpro:
 errpro:
         FileClose(1)
         MsgBox(gr_selfilename & "を読めません", MsgBoxStyle.Exclamation)
+        gr_selfilename = prevname
     End Sub
 
     Private Sub M_F_ASave_Click(sender As Object, e As EventArgs) Handles M_F_ASave.Click
@@ -744,11 +747,13 @@ errpro:
 
     Public Sub del_varvalue()
         Dim i As Integer
-        ' The snapshot is taken before clearing, so it holds the values as they were.
+        ' A snapshot is taken before clearing, so it holds the values as they were, and another
+        ' after clearing, so the cleared state is a step of its own.
         set_sdata()
         For i = 0 To maxvar - 1
             vdata(i).value = ""
         Next i
+        set_sdata()
         pctGraph.Refresh()
     End Sub
 
@@ -766,6 +771,7 @@ errpro:
         For i = 0 To maxarrow - 1
             adata(i).value = ""
         Next i
+        set_sdata()
         pctGraph.Refresh()
     End Sub
 

@@ -89,6 +89,28 @@ Public Class GraphsAndEditorsTests
     End Sub
 
     <Fact>
+    Public Sub GraphicEditorOverwritesItsOwnFileAfterAFileItCannotRead()
+        Dim file = Path.Combine(Dir, "own.txt"), other = Path.Combine(Dir, "other.txt")
+        IO.File.WriteAllLines(other, {"2,1,1", "notes"})
+        App.Run(Sub()
+                    App.TypeSheet(New String(,) {
+                        {"", "A", "種類", "順番", "Left", "Top", "Width", "Height", "Value"},
+                        {"A", "", "1", "0", "10", "20", "60", "30", ""}})
+                    g_frmMDIAnalysis.M_O_Graphic.PerformClick()
+                    g_frmGraphEdit.M_E_fromGrid.PerformClick()
+                    App.PickFile(g_frmGraphEdit.SaveFileDialog1, file)
+                    g_frmGraphEdit.M_F_Save.PerformClick()
+                    App.PickFile(g_frmGraphEdit.OpenFileDialog1, other)
+                    g_frmGraphEdit.M_F_Open.PerformClick()
+                    g_frmGraphEdit.M_F_ASave.PerformClick()
+                End Sub)
+        Assert.Contains(other & "を読めません", App.Messages)
+        ' 上書き保存 writes the diagram back to its own file and leaves the unreadable one as it was
+        Assert.Equal({"2,1,1", "notes"}, IO.File.ReadAllLines(other))
+        Assert.Equal("1,1,8", IO.File.ReadAllLines(file, System.Text.Encoding.Default)(0))
+    End Sub
+
+    <Fact>
     Public Sub ThreeDimensionalViewerOpensSavesAndShowsItsData()
         Dim input = Path.Combine(Dir, "m.txt"), output = Path.Combine(Dir, "m2.txt"), image = Path.Combine(Dir, "m.png")
         Dim lines = {"1,3,6", "3,6", ",kind,color,x,y,z,r", "p1,-1,255,0,0,0,5", "p2,-1,255,100,0,0,5", "p3,-1,255,0,100,0,5", "", ""}
