@@ -14,6 +14,7 @@ Partial Public Class frmGraphEdit
         Dim p1 As Bitmap
         p1 = CType(pctGraph.Image, Bitmap)
         pctGraph.Image = New Bitmap(pctGraph.Width, pctGraph.Height)
+        If p1 IsNot Nothing Then p1.Dispose()
         Me.Refresh()
         SaveFileDialog1.Filter = "ビットマップファイル(*.bmp)|*.bmp|JPEGファイル(*.jpg)|*.jpg|GIFファイル(*.gif)|*.gif|PNGファイル(*.png)|*.png|すべてのファイル(*.*)|*.*"
         If SaveFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
@@ -24,7 +25,7 @@ Partial Public Class frmGraphEdit
         End If
         If s <> "" Then
             ' The format is chosen from the last three characters of the name, not from the
-            ' selected filter. "graph.jpeg" ends in "PEG", so nothing is written and no warning
+            ' selected filter. "graph.jpeg" ends in "PEG", so nothing is written and a warning
             ' appears.
             If UCase(SRight(s, 3)) = "JPG" Then
                 pctGraph.Image.Save(s, System.Drawing.Imaging.ImageFormat.Jpeg)
@@ -34,6 +35,8 @@ Partial Public Class frmGraphEdit
                 pctGraph.Image.Save(s, System.Drawing.Imaging.ImageFormat.Bmp)
             ElseIf UCase(SRight(s, 3)) = "PNG" Then
                 pctGraph.Image.Save(s, System.Drawing.Imaging.ImageFormat.Png)
+            Else
+                MsgBox(s & "に書き込めません", MsgBoxStyle.Exclamation)
             End If
         End If
         pctGraph.Refresh()
