@@ -157,9 +157,12 @@ ErrorHandler:
 		grdData.CurrentCell = grdData.Item(0, 0)
 	End Sub
 	
+	Private m_copyFailed As Boolean
+	
 	Public Sub M_E_Copy_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles M_E_Copy.Click
 		Dim i, j, i0, i1, j0, j1 As Integer
 		Dim ClipboardString, StringToCopy, H As String
+		m_copyFailed = True
 		
 		On Error GoTo ErrorHandler
 		
@@ -197,10 +200,15 @@ ErrorHandler:
 			ClipboardString = ClipboardString & StringToCopy & vbCrLf
 		Next i
 		Clipboard.SetDataObject(ClipboardString)
+		m_copyFailed = False
 		
 ErrorHandler: 
 		g_togmode = True
 		g_rowcoldisp = True
+		If m_copyFailed Then
+			g_message = "クリップボードへのコピーに失敗しました。"
+			GoTo ErrorHandler1
+		End If
 		' Exit keeps the empty-selection message from showing after a normal copy.
 		Exit Sub
 ErrorHandler1: 
@@ -229,6 +237,9 @@ ErrorHandler1:
 		
 		' 選択されたデータをクリップボードにコピー
 		M_E_Copy_Click(M_E_Copy, New System.EventArgs)
+		If m_copyFailed Then
+			GoTo ErrorHandler
+		End If
 		
 		'データをカット
 		set_org()
@@ -271,7 +282,7 @@ ErrorHandler1:
 				' inside one quoted cell are replaced and rows still split on all others.
 				Do
 					chk = CChar(Mid(f, i + k, 1))
-					If Asc(chk) = 9 Or chk = """" Then
+					If i + k > n Or Asc(chk) = 9 Or chk = """" Then
 						Exit Do
 					Else
 						Select Case Asc(chk)
@@ -542,6 +553,8 @@ ErrorHandler:
 	Public Sub M_E_Record_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles M_E_Record.Click
 		Dim i As Integer
 		
+		grdData.EndEdit()
+		
 		g_fieldorrecord = False
 		g_string(0) = "行名入力"
 		g_frmField = New frmField
@@ -549,6 +562,7 @@ ErrorHandler:
 			Exit Sub
 		End If
 		g_answer = 0
+		Call set_org()
 		g_editchange = True
 		For i = 1 To g_rownumber(g_currentpage)
 			g_grid(g_currentpage, i, 0) = g_field(i)
@@ -602,6 +616,7 @@ ErrorHandler:
 			' beginning.
 			StrPrint = gridtotext(grdData)
 		End If
+		_Font.Dispose()
 	End Sub
 
 	Private Sub M_F_PSetup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles M_F_PSetup.Click

@@ -278,6 +278,16 @@ Public Class GridEditorTests
     End Sub
 
     <Fact>
+    Public Sub PasteTakesALastCellEndingInAQuoteMark()
+        App.Run(Sub()
+                    App.TypeSheet(Small) : SelectCells(0, 0, 0, 0)
+                    My.Computer.Clipboard.SetText("p" & vbTab & "5""")
+                    g.M_E_Paste.PerformClick()
+                    Assert.Equal(",x,y / a,p,5"" / b,3,4", Shown())
+                End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ExchangeNameMatchingAndSymmetricFillWorkOnSquareSheets()
         App.Run(Sub()
                     App.TypeSheet(Three)
