@@ -176,6 +176,7 @@ L0:
             g_rownumber(i - 1) = rn1(i)
             g_colnumber(i - 1) = cn1(i)
         Next
+        Dim delpage As Integer = g_currentpage
         ' When the last sheet was deleted, the current page steps back so it stays within the
         ' reduced count.
         If g_currentpage = g_pagenumber - 1 Then
@@ -188,11 +189,11 @@ L0:
         grdData.RowCount = g_rownumber(g_currentpage)
         'ページ定義
         ReDim g_pagecomment(g_pagenumber - 1, 1)
-        For i = 0 To g_currentpage
+        For i = 0 To delpage - 1
             g_pagecomment(i, 0) = cm(i, 0)
             g_pagecomment(i, 1) = cm(i, 1)
         Next
-        For i = g_currentpage + 1 To g_pagenumber - 1
+        For i = delpage To g_pagenumber - 1
             g_pagecomment(i, 0) = cm(i + 1, 0)
             g_pagecomment(i, 1) = cm(i + 1, 1)
         Next
@@ -426,8 +427,10 @@ L0:
         g_togmode = 0
 
         selcount = grdData.SelectedCells.Count
-        If selcount < 0 Then
+        If selcount <= 0 Then
             g_message = "範囲を指定して下さい。"
+            g_rowcoldisp = 1
+            g_togmode = 1
             GoTo L1
         End If
 
@@ -445,12 +448,16 @@ L0:
             g_frmInsert = New frmInsert
 
             If g_answer = 0 Then
+                g_rowcoldisp = 1
+                g_togmode = 1
                 Exit Sub
             End If
             g_answer = 1
             endRow = st_row + g_insert - 1
 
             If g_insert <= 0 Then
+                g_rowcoldisp = 1
+                g_togmode = 1
                 Exit Sub
             End If
         Else
@@ -503,8 +510,10 @@ L1:
         g_togmode = 0
 
         selcount = grdData.SelectedCells.Count
-        If selcount < 0 Then
+        If selcount <= 0 Then
             g_message = "範囲を指定して下さい。"
+            g_rowcoldisp = 1
+            g_togmode = 1
             GoTo L1
         End If
 
@@ -517,6 +526,8 @@ L1:
         If g_rownumber(g_currentpage) - no = 0 Then
             'すべてを削除する場合
             MsgBox("すべての行は削除できません。", MsgBoxStyle.Exclamation)
+            g_rowcoldisp = 1
+            g_togmode = 1
             Exit Sub
         End If
 
