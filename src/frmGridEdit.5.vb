@@ -34,11 +34,15 @@ Partial Friend Class frmGridEdit
 
                 ' A g_answer of 0 ends the command without changes.
                 If g_answer = 0 Then
+                    g_rowcoldisp = 1
+                    g_togmode = 1
                     Return
                 End If
                 g_answer = 1
                 eRow = sRow + g_insert - 1
                 If g_insert <= 0 Then
+                    g_rowcoldisp = 1
+                    g_togmode = 1
                     Return
                 End If
             Else
@@ -317,7 +321,7 @@ L0:
 
         s_pointer = 1
         st_pointer = st
-        e_pointer = Len(st_pointer)
+        e_pointer = Len(st_pointer) * 4
 
         Do
             pointer = InStr(s_pointer, st_pointer, Chr(34))
