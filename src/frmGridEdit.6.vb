@@ -422,8 +422,8 @@ L0:
             Dim topcol, botcol As Integer
             Dim i, j As Integer
 
-            ' The rectangle spans only the first and last selected cells. For example, selecting
-            ' from row 2 col 1 to row 4 col 3 clears rows 2 to 4 and cols 1 to 3.
+            ' The first and last selected cells decide the undo snapshot below and the cell that
+            ' becomes current afterwards.
             topcol = smaller(grdData.SelectedCells.Item(0).ColumnIndex, grdData.SelectedCells.Item(rowcount - 1).ColumnIndex)
             botcol = larger(grdData.SelectedCells.Item(0).ColumnIndex, grdData.SelectedCells.Item(rowcount - 1).ColumnIndex)
             rowcount_ = smaller(grdData.SelectedCells.Item(0).RowIndex, grdData.SelectedCells.Item(rowcount - 1).RowIndex)
@@ -434,19 +434,11 @@ L0:
                 set_org()
             End If
 
-            For i = rowcount_ To rowcount
-                For j = topcol To botcol
-                    g_grid(g_currentpage, i + 1, j + 1) = ""
-                Next j
-            Next i
-
-            ' The control is cleared while g_togmode is 0, so CellValueChanged does not write to
-            ' g_grid again.
-            For i = rowcount_ To rowcount
-                For j = topcol To botcol
-                    grdData.Item(j, i).Value = ""
-                Next j
-
+            ' Every selected cell is cleared, and no other. The control is cleared while
+            ' g_togmode is 0, so CellValueChanged does not write to g_grid again.
+            For i = 0 To grdData.SelectedCells.Count - 1
+                g_grid(g_currentpage, grdData.SelectedCells(i).RowIndex + 1, grdData.SelectedCells(i).ColumnIndex + 1) = ""
+                grdData.SelectedCells(i).Value = ""
             Next i
 
             g_rowcoldisp = 1
@@ -454,6 +446,8 @@ L0:
             grdData.CurrentCell = grdData.Item(topcol, rowcount_)
             Exit Sub
 paste:
+            g_rowcoldisp = 1
+            g_togmode = 1
             MsgBox(g_message, 48)
 
         End If
@@ -531,9 +525,10 @@ paste:
             Else
                 ans = MsgBox("グリッドデータ " + g_fname + " の変更を保存しますか？", 3)
                 If ans = 6 Then
-                    ' e.Cancel stays False after this call, so the form closes even if that save
-                    ' was cancelled or failed.
+                    ' g_editchange stays 1 if that save was cancelled or failed, so the form
+                    ' stays open.
                     M_F_ASave_Click(M_F_ASave, New System.EventArgs())
+                    If g_editchange = 1 Then e.Cancel = True
                 ElseIf ans = 2 Then 
                     e.Cancel = True
                 End If
@@ -583,8 +578,10 @@ paste:
 			If Len(fn) - InStrer <= 4 Then
 				
                 fn = fpre + "_utf8." + fesuf
-				strm2.savetofile(fn, 2)
+				strm2.savetofile(fn, 1)
             End If
+			strm2.close()
+			strm.close()
 		Else
 			
 			MsgBox("4文字以内の拡張子のあるファイルに利用して下さい。", 48)
@@ -592,6 +589,8 @@ paste:
         End If
         Exit Sub
 L0:
+        If Not IsNothing(strm2) AndAlso strm2.State = 1 Then strm2.close()
+        If Not IsNothing(strm) AndAlso strm.State = 1 Then strm.close()
         MsgBox("同名のファイルがある可能性があります。書き換えの実行を中止します。", 48)
 
     End Sub

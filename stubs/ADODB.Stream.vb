@@ -33,6 +33,18 @@ Public Class ADODBStream
         buf = New MemoryStream()
     End Sub
 
+    ''' <summary>1 while the stream is open, 0 once closed (adStateOpen, adStateClosed).</summary>
+    Public ReadOnly Property State As Integer
+        Get
+            Return If(buf Is Nothing, 0, 1)
+        End Get
+    End Property
+
+    ''' <summary>Closes the stream and drops its contents.</summary>
+    Public Sub Close()
+        buf = Nothing
+    End Sub
+
     ''' <summary>Replaces the stream's contents with the bytes of the file and rewinds it.</summary>
     Public Sub LoadFromFile(ByVal FileName As String)
         buf = New MemoryStream()
