@@ -104,6 +104,7 @@ Partial Friend Class frmGridEdit
             g_togmode = 1
         Else
             g_rowcoldisp = 1
+            g_togmode = 1
             Exit Sub
         End If
         set_edsize(0)    '編集サイズセット
@@ -484,6 +485,7 @@ L0:
     Private Sub ME_TrPaste_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ME_TrPaste.Click
         Dim r_kosu, c_kosu As Integer
         On Error GoTo L0
+        g_message = "貼り付けに問題があります。"
         grdData.EndEdit()
         '最初の行との区別のためそのまま出力
         g_rowcoldisp = 0
