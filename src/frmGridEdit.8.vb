@@ -67,7 +67,7 @@ Partial Friend Class frmGridEdit
             ' With a row-name column the last grid column written is wcol-1, so the test is
             ' against ColumnCount rather than ColumnCount-1.
             If wcol > grdData.ColumnCount Then
-                c_add(wcol - grdData.ColumnCount + 1)
+                c_add(wcol - grdData.ColumnCount)
             End If
 
             g_togmode = 0
