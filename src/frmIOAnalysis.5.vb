@@ -132,7 +132,7 @@ ErrorHandler:
         On Error GoTo ErrorHandler
 
 
-        Call unit_structure()
+        If unit_structure() = 0 Then Exit Sub
         g_3Dgraphtype = 4
 
         g_3Dgraphrow = gindustry
@@ -398,7 +398,7 @@ ErrorHandler:
         ' result is stored in an Integer, so a fractional entry is rounded.
         If txtRange.Text = "" Then
             timeran = 1
-        ElseIf Val(txtRange.Text) > 0 Then
+        ElseIf CInt(Val(txtRange.Text)) > 0 Then
             timeran = Val(txtRange.Text)
         Else
             MsgBox("２時点比較の間隔のエラーです。", MsgBoxStyle.Exclamation)
