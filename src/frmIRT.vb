@@ -651,8 +651,8 @@ Err:
             ' when frac divides by gf.
             wth(j) = Math.Exp(-(val ^ 2) / 2)
             For i = 0 To m_varsel - 1
-                pfunc(i, j) = ch(i) + (1 - ch(i)) / (1 + Math.Exp(-ah(i) * (val - dh(i))))
-                qfunc(i, j) = 1 / (1 + Math.Exp(-ah(i) * (val - dh(i))))
+                pfunc(i, j) = ch(i) + (1 - ch(i)) / (1 + Math.Exp(-dval * ah(i) * (val - dh(i))))
+                qfunc(i, j) = 1 / (1 + Math.Exp(-dval * ah(i) * (val - dh(i))))
             Next i
         Next j
         For k = 0 To num - 1
@@ -982,7 +982,7 @@ Err0:
             Next i
             If (dtmp2 <> num) Then
                 g_message = "質問データの数と質問数（順番も）は同じでなければなりません。"
-                GoTo Err1
+                Return 1
             End If
             ' Keeps the values read and trims theta to the examinee count.
             ReDim Preserve theta(num - 1)
@@ -1405,7 +1405,7 @@ Err:
                 dbih(i) = 0
                 dbih2(i) = 0
                 For j = 0 To var_datasel - 1
-                    tmp1 = 1 / (1 + Math.Exp(-ah0(j) * (tmpdh(i) - dh0(j))))
+                    tmp1 = 1 / (1 + Math.Exp(-dval * ah0(j) * (tmpdh(i) - dh0(j))))
                     tmp2 = ch0(j) + (1 - ch0(j)) * tmp1
                     ' tmp1 is the logistic part and tmp2 the full 3PL probability. This sum is the
                     ' log-likelihood derivative apart from the D factor applied below.
