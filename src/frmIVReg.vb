@@ -825,7 +825,11 @@ ErrorHandler:
             g_resgriddata(k, 2) = "R^2"
             g_resgriddata(k, 3) = (firstrv(j) / firsttv(j))
             g_resgriddata(k, 4) = "調整済R"
-            g_resgriddata(k, 5) = (1 - firstev(j) / (recnumber - nfirst(j) - 1) / (firsttv(j) / (recnumber - 1))) ^ 0.5
+            If 1 - firstev(j) / (recnumber - nfirst(j) - 1) / (firsttv(j) / (recnumber - 1)) < 0 Then
+                g_resgriddata(k, 5) = 0
+            Else
+                g_resgriddata(k, 5) = (1 - firstev(j) / (recnumber - nfirst(j) - 1) / (firsttv(j) / (recnumber - 1))) ^ 0.5
+            End If
             g_resgriddata(k, 6) = "調整済R^2"
             g_resgriddata(k, 7) = 1 - firstev(j) / (recnumber - nfirst(j) - 1) / (firsttv(j) / (recnumber - 1))
             k = k + 1
@@ -1122,11 +1126,11 @@ ErrorHandler:
                 ovfval2 = ovfval2 + x(k + 1) * inv_s4(k, l) * x(l + 1)
             Next
         Next
-        ' This is a Wald statistic on the instrument coefficients alone, divided by its count to
-        ' give an F with (ninstvar, ∞) degrees of freedom. The display turns it back into a
-        ' chi-square with ovfval2 * novvar2.
-        ovfval2 = ovfval2 / novvar2
-        ovdf2 = novvar2
+        ' This is a Wald statistic on the instrument coefficients alone, divided by the number of
+        ' over-identifying restrictions to give an F with (ninstvar - nendovar, ∞) degrees of
+        ' freedom. The display turns it back into a chi-square with ovfval2 * ovdf2.
+        ovfval2 = ovfval2 / (novvar2 - nendovar)
+        ovdf2 = novvar2 - nendovar
         Return 0
 ErrorHandler:
         g_message = "過剰識別の検定の計算に問題があります。(set_overindent)"
@@ -1210,9 +1214,9 @@ ErrorHandler:
         g_resgriddata(novvar + 4, 0) = "過識別F値"
         g_resgriddata(novvar + 4, 1) = ovfval2
         g_resgriddata(novvar + 4, 2) = "過識別自由度"
-        g_resgriddata(novvar + 4, 3) = Format(novvar2, "") & ",∞"
+        g_resgriddata(novvar + 4, 3) = Format(ovdf2, "") & ",∞"
         g_resgriddata(novvar + 4, 4) = "過識別確率"
-        g_resgriddata(novvar + 4, 5) = pchi2_dist(novvar2, ovfval2 * novvar2)
+        g_resgriddata(novvar + 4, 5) = pchi2_dist(ovdf2, ovfval2 * ovdf2)
         g_resgriddata(novvar + 4, 6) = "≧αで良"
 
         g_resgridautodecimal = False
