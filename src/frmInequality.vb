@@ -197,7 +197,7 @@ L0:
         ' Ticks start one step in from the minimum and stop before the maximum, so none is drawn
         ' on the image edges.
         x = sxmin + divx
-        Do While x < sxmax - g_err0
+        Do While divx > 0 And x < sxmax - g_err0
             dx = (x - sxmin) * gsize / (sxmax - sxmin)
             If keisen = 1 Then
                 mypen.Color = System.Drawing.Color.LightGray
@@ -231,7 +231,7 @@ L0:
         Loop
 
         y = symin + divy
-        Do While y < symax - g_err0
+        Do While divy > 0 And y < symax - g_err0
             dy = gsize - (y - symin) * gsize / (symax - symin)
             If keisen = 1 Then
                 mypen.Color = System.Drawing.Color.LightGray
@@ -593,6 +593,7 @@ L0:
         End If
 
         g_bmp = New System.Drawing.Bitmap(gsize, gsize)
+        If Not IsNothing(gimage) Then gimage.Dispose()
         gimage = System.Drawing.Graphics.FromImage(g_bmp)
 
         mybrush.Color = System.Drawing.Color.White
