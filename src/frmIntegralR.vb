@@ -234,7 +234,9 @@ Public Class frmIntegralR
                     tmpR = 0
                     For i = 0 To div1 - 1
                         ' Disc slices π y² dx use y at the left end of each step.
-                        tmpR = tmpR + Math.PI * funy(i) ^ 2 * (funx(i + 1) - funx(i))
+                        If funx(i) <> -9.99999999E+99 And funy(i) <> -9.99999999E+99 And funx(i + 1) <> -9.99999999E+99 Then
+                            tmpR = tmpR + Math.PI * funy(i) ^ 2 * (funx(i + 1) - funx(i))
+                        End If
                     Next i
                     ' When x decreases along u, every dx is negative. Taking the absolute value
                     ' keeps the reported volume non-negative.
@@ -281,12 +283,11 @@ L1:
         Dim lin_arr(lin_tot - 1) As String
 
         k = 0
-        ' Unlike the calculation path, only blank lines are dropped here. Lines starting with #
-        ' are passed on to the plot.
+        ' As in the calculation path, blank lines and lines starting with # are dropped here.
         For i = 0 To lin_tot - 1
             work = txtIntegrand.Lines(i)
             work = UCase(DelSpace(work))
-            If work = "" Then
+            If work = "" OrElse SLeft(work, 1) = "#" Then
             Else
                 lin_arr(k) = txtIntegrand.Lines(i)
                 k = k + 1
