@@ -356,6 +356,8 @@ Public Class frmIntegralR3D
                                 ' tetrahedron from the origin. For example, p=(0,0,1), d=(1,0,0),
                                 ' h=(0,1,0) gives r=1, s=0.5, volume 1/6.
                                 rr = (xt2(i, j) ^ 2 + yt2(i, j) ^ 2 + zt2(i, j) ^ 2) ^ 0.5
+                                ' A corner at the origin adds no volume; any nonzero rr then gives zero.
+                                If rr = 0 Then rr = 1
                                 ex = xt2(i, j) / rr
                                 ey = yt2(i, j) / rr
                                 ez = zt2(i, j) / rr
@@ -379,6 +381,7 @@ Public Class frmIntegralR3D
                                 rr = (xt2(i + 1, j + 1) ^ 2 + _
                                       yt2(i + 1, j + 1) ^ 2 + _
                                       zt2(i + 1, j + 1) ^ 2) ^ 0.5
+                                If rr = 0 Then rr = 1
                                 ex = xt2(i + 1, j + 1) / rr
                                 ey = yt2(i + 1, j + 1) / rr
                                 ez = zt2(i + 1, j + 1) / rr
@@ -425,7 +428,10 @@ Public Class frmIntegralR3D
                 For i = 0 To nu - 1
                     If xt3(i) <> -9.99999999E+99 And _
                        yt3(i) <> -9.99999999E+99 And _
-                       zt3(i) <> -9.99999999E+99 _
+                       zt3(i) <> -9.99999999E+99 And _
+                       xt3(i + 1) <> -9.99999999E+99 And _
+                       yt3(i + 1) <> -9.99999999E+99 And _
+                       zt3(i + 1) <> -9.99999999E+99 _
                     Then
                         dx2 = xt3(i + 1) - xt3(i)
                         dy2 = yt3(i + 1) - yt3(i)

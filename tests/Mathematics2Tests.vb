@@ -181,6 +181,23 @@ Public Class Mathematics2Tests
     End Sub
 
     <Fact>
+    Public Sub SpaceParametricVolumeCountsASurfaceThroughTheOrigin()
+        App.Run(Sub()
+                    g_frmMDIAnalysis.MATI_IntegralR3D.PerformClick()
+                    g_frmIntegralR3D.txtIntegrand.Text = "sin(u)*cos(v)" & vbCrLf & "sin(u)*sin(v)" & vbCrLf & "1-cos(u)"
+                    g_frmIntegralR3D.txtMin1.Text = "0"
+                    g_frmIntegralR3D.txtMax1.Text = "pi"
+                    g_frmIntegralR3D.txtMin2.Text = "0"
+                    g_frmIntegralR3D.txtMax2.Text = "2*pi"
+                    g_frmIntegralR3D.rdbdv.Checked = True
+                    g_frmIntegralR3D.cmdCalc.PerformClick()
+                    ' the unit sphere about (0, 0, 1) touches the origin at u = 0: volume 4*pi/3 = 4.19
+                    Assert.Equal(4.19, Val(g_frmIntegralR3D.txtValue.Text), 2)
+                End Sub)
+        Assert.Empty(App.Messages)
+    End Sub
+
+    <Fact>
     Public Sub OldNonlinearLeastSquaresFitsAStraightLine()
         App.Run(Sub()
                     App.TypeSheet(New String(,) {{"", "y", "x"}, {"1", "3", "1"}, {"2", "5", "2"}, {"3", "7", "3"}, {"4", "9", "4"}, {"5", "11", "5"}})
