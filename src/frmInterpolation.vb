@@ -188,11 +188,11 @@ Public Class frmInterpolation
                     ' Rounds the first non-empty time up to a multiple of the step. Example: time
                     ' 0.23 with step 0.1 gives a start of 0.3. If every time is empty, ystart
                     ' stays 0.
-                    tv = gs_data(ibkno, 0) Mod xint
-                    If tv = 0 Then
-                        ystart = Int(gs_data(ibkno, 0) / xint) * xint
+                    tv = gs_data(ibkno, 0) / xint
+                    If Math.Abs(tv - Math.Round(tv)) < 0.000001 Then
+                        ystart = Math.Round(tv) * xint
                     Else
-                        ystart = (Int(gs_data(ibkno, 0) / xint) + 1) * xint
+                        ystart = (Int(tv) + 1) * xint
                     End If
                     Exit For
                 End If
@@ -321,7 +321,7 @@ Public Class frmInterpolation
             ymaxv = Val(txtMax.Text)
             For j = 1 To colnum - 1
                 For ibkno = 0 To rowcount - 1
-                    If griddata(ibkno, j) > ymaxv Then
+                    If Not TypeOf griddata(ibkno, j) Is String AndAlso griddata(ibkno, j) > ymaxv Then
                         griddata(ibkno, j) = ymaxv
                     End If
                 Next
@@ -332,7 +332,7 @@ Public Class frmInterpolation
             yminv = Val(txtMin.Text)
             For j = 1 To colnum - 1
                 For ibkno = 0 To rowcount - 1
-                    If griddata(ibkno, j) < yminv Then
+                    If Not TypeOf griddata(ibkno, j) Is String AndAlso griddata(ibkno, j) < yminv Then
                         griddata(ibkno, j) = yminv
                     End If
                 Next

@@ -37,6 +37,20 @@ Public Class ScienceTests
     End Sub
 
     <Fact>
+    Public Sub InterpolationStartsOnTheFirstTimeAndCapsASignalThatStartsLater()
+        App.Run(Sub()
+                    App.TypeSheet(New String(,) {{"", "t", "a", "b"}, {"1", "1.1", "1", ""}, {"2", "1.2", "2", "5"}, {"3", "1.3", "3", "6"}, {"4", "1.4", "4", "7"}})
+                    g_frmMDIAnalysis.MA_Interpolation.PerformClick()
+                    App.ChooseVariables(1, 2, 3)
+                    g_frmInterpolation.cmdSet.PerformClick()
+                    g_frmInterpolation.txtMax.Text = "5.5"
+                    g_frmInterpolation.cmdRun.PerformClick()
+                    ' step 0.1: the grid starts on the first time 1.1, where b has no data yet; b's 6 at 1.3 is capped at 5.5
+                    Assert.Equal({"1.1", "1.0000", "", "5.5000"}, {App.ResultCell(0, 0), App.ResultCell(0, 1), App.ResultCell(0, 2), App.ResultCell(2, 2)})
+                End Sub)
+    End Sub
+
+    <Fact>
     Public Sub FrequencyAnalysisGivesThePhaseOfEachFrequency()
         App.Run(Sub()
                     App.TypeSheet(New String(,) {{"", "t", "y"}, {"1", "0", "2"}, {"2", "1", "1"}, {"3", "2", "0"}, {"4", "3", "0"}, {"5", "4", "0"}, {"6", "5", "0"}, {"7", "6", "0"}, {"8", "7", "0"}})
