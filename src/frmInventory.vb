@@ -88,7 +88,7 @@ Public Class frmInventory
         ' case, or -1 if no header matches.
         For k = 0 To gs_varnumber - 1
             r(k) = -1
-            For i = 0 To g_colnumber(0) - 1
+            For i = 0 To g_colnumber(page) - 1
                 If UCase(gs_varname(k)) = UCase(g_grid(page, 0, i + 1)) Then
                     r(k) = i
                     Exit For
@@ -104,7 +104,7 @@ chkvarnameErr:
         On Error GoTo set_statErr
         Dim k, i, j, l, p As Integer
         Dim s As String
-        Dim a, b As Integer
+        Dim a, b As Double
         Dim c, d, o As Double
         Dim m() As Integer
         ReDim m(gs_varnumber - 1)
@@ -132,7 +132,7 @@ chkvarnameErr:
                     ' pdemand is filled from index 1 so it lines up with demand(z) for simulated
                     ' days z = 1 to maxtime.
                     pdemand(i) = o
-                    If j = 0 Then
+                    If i = 1 Then
                         d = o
                         c = o
                     Else
@@ -631,7 +631,7 @@ cmdBOutputErr:
 
     Private Function set_simulation() As Integer
         On Error GoTo set_simulationErr
-        Dim k, z, ito, ifo, quantity, rorder As Integer
+        Dim k, z, ito, ifo, quantity, rorder, addq As Integer
         Dim imemory() As Integer
         Dim imemory2() As Integer
         Dim nos As Double
@@ -741,15 +741,17 @@ cmdBOutputErr:
                     ' makes Mod raise an error, which reaches the error handler.
                     If z Mod rorder = 0 Then
                         imemory(z + quantity) = 1
+                        addq = 0
                         If maxinvent(0) - qinput(z) - qinvent(z) > 0 Then
                             ' The order brings stock plus on-order quantity up to the maximum and
                             ' adds to any amount already scheduled for the same arrival day.
-                            imemory2(z + quantity) = CInt(imemory2(z + quantity) + maxinvent(0) - qinput(z) - qinvent(z))
+                            addq = CInt(maxinvent(0) - qinput(z) - qinvent(z))
+                            imemory2(z + quantity) = imemory2(z + quantity) + addq
                         End If
-                        qinput(z) = qinput(z) + imemory2(z + quantity)
-                        If imemory2(z + quantity) > 0 Then
+                        qinput(z) = qinput(z) + addq
+                        If addq > 0 Then
                             orderno(ifo) = orderno(ifo) + 1
-                            torder(ifo) = torder(ifo) + imemory2(z + quantity)
+                            torder(ifo) = torder(ifo) + addq
                         End If
                     End If
                 End If

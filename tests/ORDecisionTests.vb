@@ -100,6 +100,32 @@ Public Class ORDecisionTests
     End Sub
 
     <Fact>
+    Public Sub InventoryFromFileTakesTheDailyFiguresAsTheyAre()
+        ' Item A on page 2 ships -, 1.5, 2.5, 3.5 a day: 3 figures, least 1.5 (shown as 2), mean
+        ' 7.5 / 3 = 2.5.
+        App.Run(Sub()
+                    Sheet(",A", "発注量（定量）,50", "発注間隔（定期）,7", "欠品危険率(%),5", "調達日数平均,3", "調達日数偏差,1", "調達危険率(%),5")
+                    App.Dialogs.Enqueue(Sub(f)
+                                            Dim d = DirectCast(f, frmInsSheet)
+                                            d.txtRow.Text = "4"
+                                            d.txtCol.Text = "1"
+                                            d.cmdRun.PerformClick()
+                                        End Sub)
+                    g_frmGridEdit.M_I_PAdd.PerformClick()
+                    App.TypeCells(App.Table(",A", "1,", "2,1.5", "3,2.5", "4,3.5"))
+                    g_frmGridEdit.M_V_First.PerformClick()
+                    App.Menu("M_A_O_Inventory").PerformClick()
+                    g_frmInventory.rdbFile.Checked = True
+                    App.ChooseVariables(1)
+                    g_frmInventory.cmdSet.PerformClick()
+                    g_frmInventory.cmdDispData.PerformClick()
+                End Sub)
+        Assert.Empty(App.Messages.Where(Function(m) Not m.Contains("保存しますか")))
+        Assert.Matches("出庫最小／日　　　　　：2\r\n", App.ResultText())
+        Assert.Matches("出庫平均／日　　　　　：2\.50", App.ResultText())
+    End Sub
+
+    <Fact>
     Public Sub PertScheduleFindsTheCriticalPath()
         ' A(3); B(2), C(4) after A; D(1) after B and C: the project takes 8 days and B has 2 days float.
         App.Run(Sub()
