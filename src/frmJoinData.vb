@@ -93,6 +93,12 @@ label0:
         set_ndiv = 1
     End Function
 
+    Private Function keys_equal(ByVal key As Object, ByVal cell As Object) As Boolean
+        If chkKeyStr.Checked = True Then Return CStr(key) = CStr(cell)
+        If CStr(cell) = "" Then Return False
+        Return CDbl(key) = CDbl(cell)
+    End Function
+
     Private Sub cmdKeyCheck_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdKeyCheck.Click
 
         On Error GoTo label1
@@ -152,7 +158,7 @@ label0:
                         ' Deduplication is a linear scan, so cost grows with the square of the key
                         ' count. Under Option Compare Text, string keys that differ only in letter
                         ' case count as the same key.
-                        If nkey(ksp) = gs_data(i, isp) Then
+                        If keys_equal(nkey(ksp), gs_data(i, isp)) Then
                             kflg = 1
                             Exit For
                         End If
@@ -209,7 +215,7 @@ label0:
             isp = varspan(j)
             For i = 0 To nk - 1
                 For f = 0 To gs_recnumber(0) - 1
-                    If CStr(nkey(i)) = CStr(gs_data(f, isp)) Then
+                    If keys_equal(nkey(i), gs_data(f, isp)) Then
                         ' A filled cell means an earlier row in the same group had this key. The
                         ' message reports the column name and the 1-based row.
                         If CStr(resdata(i, j + 1)) = "" Then
@@ -307,7 +313,7 @@ label1:
                 If CStr(gs_data(i, isp)) <> "" Then
                     kflg = 0
                     For ksp = 0 To nk - 1
-                        If nkey(ksp) = gs_data(i, isp) Then
+                        If keys_equal(nkey(ksp), gs_data(i, isp)) Then
                             kflg = 1
                             Exit For
                         End If
@@ -370,10 +376,11 @@ label1:
         For j = 0 To ndiv - 1
             isp = varspan(j)
             For i = 0 To nk - 1
+                kflg = 0
                 For f = 0 To gs_recnumber(0) - 1
-                    If CStr(nkey(i)) = CStr(gs_data(f, isp)) Then
+                    If keys_equal(nkey(i), gs_data(f, isp)) Then
                         For k = 0 To nvar(j) - 2
-                            If CStr(resdata(i, isp2 + k)) = "" Then
+                            If kflg = 0 Then
                                 resdata(i, isp2 + k) = gs_data(f, isp + k + 1)
                             Else
                                 g_message = "キーが2重登録されています。" & gs_varname(isp) & " : " _
@@ -381,6 +388,7 @@ label1:
                                 GoTo label1
                             End If
                         Next k
+                        kflg = 1
                     End If
                 Next f
             Next i

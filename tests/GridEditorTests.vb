@@ -550,6 +550,20 @@ Public Class GridEditorTests
     End Sub
 
     <Fact>
+    Public Sub KeyJoinMatchesNumericKeysWrittenDifferently()
+        App.Run(Sub()
+                    App.TypeSheet({{"", "k1", "v1", "k2", "v2"}, {"a", "1.0", "p", "2", "x"}, {"b", "2", "q", "1", "y"}})
+                    g_frmGridEdit.MT_Join.PerformClick()
+                    App.ChooseVariables(1, 2, 3, 4)
+                    g_frmJoinData.cmdSet.PerformClick()
+                    g_frmJoinData.txtNVar.Text = "2,2"
+                    g_frmJoinData.cmdOutput.PerformClick()
+                    g_frmJoinData.Close()
+                    Assert.Equal("キー,v1,v2 / 1:1,p,y / 2:2,q,x", ResultGrid())
+                End Sub)
+    End Sub
+
+    <Fact>
     Public Sub DataCheckCountsClassesNumbersAndMissingCells()
         App.Run(Sub()
                     App.TypeSheet({{"", "x", "y", "name"}, {"a", "1", "5", "p q"}, {"b", "4", "", "r"}, {"c", "7", "8", "s"}, {"d", "2", "5", "t"}})
