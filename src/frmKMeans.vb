@@ -81,6 +81,7 @@ Public Class frmKMeans
                     ' and sd sqrt(14/3 - 4) ≈ 0.816, so the standardized values are ≈ -1.22, 0,
                     ' 1.22.
                     sd(i) = (sumd2(i) / gs_recnumber(0) - mean(i) ^ 2) ^ 0.5
+                    If Not (sd(i) > 0.0) Then GoTo ErrorHandler
                 Next i
 
                 For i = 0 To gs_varnumber - 1
