@@ -61,6 +61,7 @@ Public Class frmKMeansColor
         bwidth = cbmp.Width
         bheight = cbmp.Height
         nsize = bwidth * bheight
+        gcdata = Nothing
         ' The limit is one million pixels, so 1000x1000 is the largest square image accepted.
         If nsize > 1000000 Then
             g_message = "画像のサイズが大きすぎます。"
@@ -222,7 +223,7 @@ ErrorHandler:
         ReDim gelno(ncluster - 1)
 
         '最初の分離点設定
-        cenindex(0) = nvarcalc * Rnd()
+        cenindex(0) = Int(nvarcalc * CDbl(Rnd()))
         For k = 0 To ncluster - 2
             probsum = 0.0
             For i = 0 To nvarcalc - 1
@@ -316,9 +317,11 @@ ErrorHandler:
                         n = n + 1
                     End If
                 Next i
-                For j = 0 To K0 - 1
-                    cenvalopt(k, j) = sumval(j) / n
-                Next j
+                If n > 0 Then
+                    For j = 0 To K0 - 1
+                        cenvalopt(k, j) = sumval(j) / n
+                    Next j
+                End If
             Next k
 
             '各クラスター要素の再計算
@@ -385,7 +388,7 @@ ErrorHandler:
         On Error GoTo ErrorHandler
         g_message = "処理に問題があります。"
         ncluster = Val(txtGroup.Text)
-        If IsNothing(g_frmResultGrid) Then
+        If IsNothing(g_frmResultGrid) Or IsNothing(gcdata) Then
             g_message = "「K 平均法」を先に実行しておいて下さい。"
             GoTo ErrorHandler
         End If
@@ -500,7 +503,7 @@ ErrorHandler:
         On Error GoTo ErrorHandler
         g_message = "画像が表示できません。"
         ncluster = Val(txtGroup.Text)
-        If IsNothing(g_frmResultGrid) Then
+        If IsNothing(g_frmResultGrid) Or IsNothing(gcdata) Then
             g_message = "「K 平均法」を先に実行しておいて下さい。"
             GoTo ErrorHandler
         End If
