@@ -143,6 +143,7 @@ Public Class frmKNN
             ' Population standard deviation, dividing by the count rather than count-1. For
             ' example, the values 1 and 3 give mean 2, and 5-4=1 gives a std of 1.
             gtmean(j) = work / kwork : gtstd(j) = (work2 / kwork - gtmean(j) ^ 2) ^ 0.5
+            If chkStandard.Checked = True And Not (gtstd(j) > 0.0) Then GoTo L1
         Next j
         ReDim no(ncat - 1)
         'データ数を取得する
@@ -448,7 +449,11 @@ L1:
         If gvar <> nvar Then
             g_message = "変数数がトレーニングデータと違います。" : GoTo L1
         Else
-            k = set_pred()
+            If rdbData.Checked = True Then
+                k = set_pred_all()
+            Else
+                k = set_pred()
+            End If
             If k = 1 Then GoTo L1
             'Matrix resultに表示する
             g_resgraphrow = gno + no : g_resgraphcol = nvar + 1 : ReDim g_resgraphdata(g_resgraphrow, g_resgraphcol)
