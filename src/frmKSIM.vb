@@ -78,6 +78,7 @@ L0:
         Next 
         Exit Sub
 L0:
+        Err.Raise(Err.Number, Err.Source, Err.Description)
     End Sub
 	
     Private Sub cmdRun_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdRun.Click
@@ -187,6 +188,8 @@ L0:
         ' For example, period 10, dt 0.5 and interval 1 give graphnum 10 and idiv 2, so the graph
         ' takes every second step.
         idiv = CInt(resmax / graphnum)
+        If idiv < 1 Then idiv = 1
+        graphnum = Int(resmax / idiv)
 		
         g_resgraphcaption = "計算結果グラフ"
         g_graphtype = 7 'ks

@@ -249,6 +249,22 @@ Public Class ORDecisionTests
     End Sub
 
     <Fact>
+    Public Sub KSIMGraphsAPeriodThatTheIntervalDoesNotDivide()
+        ' Period 10 in steps of 0.35 gives 28 steps; with interval 1 the graph takes every third
+        ' step, rows 0, 3, ..., 27: ten rows.
+        App.Run(Sub()
+                    Sheet(",x1,x2", "init,0.5,0.5", "x1,0,0.5", "x2,0,0")
+                    App.Menu("M_A_E_KSIM").PerformClick()
+                    App.ChooseVariables(1, 2)
+                    g_frmKSIM.cmdSet.PerformClick()
+                    g_frmKSIM.txtDt.Text = "0.35"
+                    g_frmKSIM.cmdRun.PerformClick()
+                End Sub)
+        Assert.DoesNotContain("処理できません。", App.Messages)
+        Assert.Equal(10, g_resgraphrow)
+    End Sub
+
+    <Fact>
     Public Sub SocialDecisionScoresRanksAtEqualIntervals()
         ' a is ranked 1, 1, 2 by three voters: 3 + 3 + 2 = 8 points, 2.667 on average.
         App.Run(Sub()
