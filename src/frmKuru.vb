@@ -249,6 +249,8 @@ L0:
                     adata(maxarrow).start = p
                 End If
             End If
+        ElseIf (gselect = 2) Then
+            adata(maxarrow).start = -1
         End If
 L0:
     End Sub
@@ -294,7 +296,7 @@ L0:
 
         If (gselect = 1) Then
             'ポイント設定
-            If (movemode = 0) Then
+            If (movemode = 0 And maxvar <= UBound(vdata)) Then
                 ' Clicks left of the axis are moved onto it so no point gets a negative radius.
                 If (SengenX < 5) Then
                     SengenX = 5
@@ -315,7 +317,7 @@ L0:
                 'ライン設定
                 q = chkvar(SengenX, SengenY)
                 ' A release on empty space or on the start point itself adds no line.
-                If (q >= 0 And adata(maxarrow).start <> q) Then
+                If (q >= 0 And adata(maxarrow).start >= 0 And adata(maxarrow).start <> q) Then
                     p = prevarrow(adata(maxarrow).start, q)
                     If (p = -1) Then
                         adata(maxarrow).mode = gselect
@@ -611,13 +613,12 @@ L0:
                     adata(q).start = arrow.start
                     adata(q).dest = arrow.dest
                     adata(q).color = arrow.color
-                    If (maxarrow < q) Then
-                        maxarrow = q
+                    If (maxarrow < q + 1) Then
+                        maxarrow = q + 1
                     End If
                 End If
             Next
         Next
-        maxarrow = maxarrow + 1
 
         Me.Refresh()
         Return (0)
