@@ -360,7 +360,7 @@ ErrorHandler:
             ' Stops when the change in the coefficient vector is under 1e-5 of its length. For
             ' example, |b| of 2 and |Δb| of 0.00001 give 5e-6 and end the loop.
             If tmax / nmax < 0.00001 Then
-                For j = 0 To xnumber - 1 : bparam(j) = param0(j) : Next
+                For j = 0 To xnumber : bparam(j) = param0(j) : Next
                 Exit For
             End If
         Next
@@ -423,7 +423,7 @@ ErrorHandler:
                     frest = frest + resvect(i) * resinv(i, j) * resvect(j)
                 Next
             Next
-            dfrest1 = gs_nqrest
+            frest = frest / gs_nqrest : dfrest1 = gs_nqrest
         End If
         '判別
         ReDim yreg(gs_recnumber(0) - 1)
@@ -987,8 +987,8 @@ ErrorHandler:
         Dim itest As Integer
         itest = stat_makedata(4) : If itest = 1 Then Exit Sub
         ' setcat 1 lets get_catname accept the current names without comparing them. It returns to
-        ' 0 only after success.
-        setcat = 1 : itest = get_catname() : If itest = 1 Then GoTo ErrorHandler
+        ' 0 once the call ends.
+        setcat = 1 : itest = get_catname() : setcat = 0 : If itest = 1 Then GoTo ErrorHandler
         setcat = 0 : cmbYData.Items.Clear()
         cmbYData.Items.Add(catname(0)) : cmbYData.Items.Add(catname(1))
         ' Pre-selects catname(1) as the target.
