@@ -1136,6 +1136,7 @@ LABEL_cmdReset_click_ERR:
 
         'データの標準化
         i = set_standard()
+        If i = 1 Then GoTo LABEL_cmdPredict_click_ERR
 
         'ロジスティック回帰
         If rdbNominal.Checked = True Then
