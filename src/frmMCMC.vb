@@ -413,6 +413,7 @@ Public Class frmMCMC
                 If j <> MsgBoxResult.Ok Then Exit Sub
             End If
             kn = 2
+            nc = row
         ElseIf va_num = 1 Then ' 一次元の場合
             If col = g_colnumber(g_currentpage) + 1 Then
                 disp = 1
@@ -584,7 +585,7 @@ Public Class frmMCMC
 RoutineERR1:
         g_rowcoldisp = 1
         g_togmode = 1
-        g_frmGridEdit.grdData.CurrentCell = g_frmGridEdit.grdData(col - 1, st_row - 1)
+        If st_row > 0 Then g_frmGridEdit.grdData.CurrentCell = g_frmGridEdit.grdData(col - 1, st_row - 1)
         MsgBox(g_message, MsgBoxStyle.Exclamation)
         Exit Sub
 RoutineERR2:
@@ -1445,9 +1446,9 @@ RoutineERR:
 
             g_frmResultGraph.pctGraph.Refresh()
         ElseIf va_num = 2 Then '2次元の場合
-            xmin = Val(txtMinx.Text)
-            xmax = Val(txtMaxx.Text)
-            x_del = Val(txtDx.Text)
+            xmin = s_finit(0)
+            xmax = s_finit(0) + s_fdx(0) * s_fdiv(0)
+            x_del = s_fdx(0)
             ' The small addition keeps floating-point division from losing a bin: (0.3 - 0)/0.1 is
             ' 2.9999999999999996, which Int truncates to 2, but adding 0.00001 gives 3.
             fx = Int((xmax - xmin + 0.00001) / x_del)
@@ -1456,9 +1457,9 @@ RoutineERR:
             g_axisdata.xnd = 5
             g_axisdata.xdiv = (xmax - xmin) / g_axisdata.xnd
             '
-            ymin = Val(txtMiny.Text)
-            ymax = Val(txtMaxy.Text)
-            y_del = Val(txtDy.Text)
+            ymin = s_finit(1)
+            ymax = s_finit(1) + s_fdx(1) * s_fdiv(1)
+            y_del = s_fdx(1)
             fy = Int((ymax - ymin + 0.00001) / y_del)
             g_axisdata.ymin = ymin
             g_axisdata.ymax = ymax
@@ -1665,8 +1666,6 @@ RoutineERR:
                 If txtMaxx.Text <> "" Then
                     enddat(0) = Val(txtMaxx.Text)
                 End If
-                initdat(0) = Val(txtMinx.Text)
-                enddat(0) = Val(txtMaxx.Text)
                 ' Discrete bins have width 1 and both ends are included. Example: 0 to 10 gives 11
                 ' bins, [0,1) through [10,11).
                 div(0) = enddat(0) - initdat(0) + 1
@@ -1957,20 +1956,24 @@ RoutineERR:
                     r2 = Rnd()
                     If r2 < kt Then
                         kn = 1
+                    Else
+                        kn = 2
+                        r1 = r0
+                        d2 = d1
                     End If
                     If i >= nd Then
                         kr = kr + 1
                     End If
                 End If
             End While
-            ' Only accepted proposals reach this line; a rejection draws a new proposal rather
-            ' than repeating r0. r0 and d1 move together so that the next ratio uses the density
+            ' A proposal rejected by the uniform draw repeats r0 (kn = 2); only accepted proposals
+            ' count in dcnt. r0 and d1 move together so that the next ratio uses the density
             ' of the new point.
             r0 = r1
             d1 = d2
             If i >= nd Then
                 data(i - nd, 0) = r1
-                dcnt = dcnt + 1
+                If kn = 1 Then dcnt = dcnt + 1
             End If
         Next
         ' kr counts only post-burn-in tries that got a uniform draw, so tries rejected for an
@@ -2049,6 +2052,11 @@ RoutineERR:
                         ' Rnd() is below 1.
                         If r3 < kt Then
                             kn = 1
+                        Else
+                            kn = 2
+                            r2(col) = r1(col)
+                            param(col) = r1(col)
+                            d2 = d1
                         End If
                         If i >= nd Then
                             kr(col) = kr(col) + 1
@@ -2056,12 +2064,12 @@ RoutineERR:
                     End If
                 End While
                 r1(col) = r2(col)
-                ' d1 becomes the density of the point just accepted, which the next coordinate's
+                ' d1 becomes the density of the point now held, which the next coordinate's
                 ' ratio uses.
                 d1 = d2
                 If i >= nd Then
                     data(i - nd, col) = r2(col)
-                    dcnt(col) = dcnt(col) + 1
+                    If kn = 1 Then dcnt(col) = dcnt(col) + 1
                 End If
             Next col
         Next

@@ -595,6 +595,24 @@ Public Class BasicStatsTests
     End Sub
 
     <Fact>
+    Public Sub McmcChainRepeatsItsPointWhenAProposalIsRejected()
+        Dim draws(39) As String
+        App.Run(Sub()
+                    App.TypeSheet(Column("x", Enumerable.Repeat("0", 40).ToArray()))
+                    g_frmMDIAnalysis.MASU_MCMC.PerformClick()
+                    g_frmMCMC.cmbVar.Text = "002-x"
+                    g_frmMCMC.txtNo.Text = "40"
+                    g_frmMCMC.cmdOutput.PerformClick()
+                    For r = 1 To 40
+                        draws(r - 1) = CStr(g_grid(g_currentpage, r, 1))
+                    Next
+                End Sub)
+        ' Metropolis keeps the current point on a rejection, so some draw equals the one before it.
+        Assert.True(draws.Distinct().Count() > 10)
+        Assert.Contains(Enumerable.Range(1, 39), Function(r) draws(r) = draws(r - 1))
+    End Sub
+
+    <Fact>
     Public Sub TwoGroupTestWithOneVariableChosenSaysToChooseTwo()
         App.Run(Sub()
                     App.TypeSheet(TwoGroups)
