@@ -409,14 +409,14 @@ nextstep:
 
         '距離行列の計算
         Dim xdist(gs_varnumber - 1, gs_varnumber - 1) As Double
-        ' These distances use power 2 whatever mink is.
+        ' These distances use the Minkowski power mink, as in the solver.
         For i = 0 To gs_varnumber - 1
             For j = 0 To gs_varnumber - 1
                 xdist(i, j) = 0
                 For k = 0 To dmsn - 1
-                    xdist(i, j) = xdist(i, j) + (xval(i, k) - xval(j, k)) ^ 2.0#
+                    xdist(i, j) = xdist(i, j) + Math.Abs(xval(i, k) - xval(j, k)) ^ CDbl(mink)
                 Next k
-                xdist(i, j) = xdist(i, j) ^ 0.5
+                xdist(i, j) = xdist(i, j) ^ (1.0# / mink)
             Next j
         Next i
 
@@ -497,8 +497,8 @@ ErrorHandler:
                         prange = zz(i, j)
                     End If
                 ElseIf CStr(gs_data(i, j)) <> CStr(gs_data(j, i)) Then
-                    zz(i, j) = CDbl((gs_data(i, j) + gs_data(j, i)) / 2)
-                    zz(j, i) = CDbl((gs_data(i, j) + gs_data(j, i)) / 2)
+                    zz(i, j) = (CDbl(gs_data(i, j)) + CDbl(gs_data(j, i))) / 2
+                    zz(j, i) = (CDbl(gs_data(i, j)) + CDbl(gs_data(j, i))) / 2
                     If prange < zz(i, j) Then
                         prange = zz(i, j)
                     End If
@@ -842,6 +842,7 @@ ErrorHandler:
             g_message = "変数数より大きくできません。"
             GoTo ErrorHandler
         End If
+        analyzed = 0
         k = set_metric(dimension)
         If k = 1 Then GoTo ErrorHandler
         mink = CInt(Val(Me.txtMink.Text))
@@ -889,9 +890,10 @@ ErrorHandler:
         mink = CInt(Val(Me.txtMink.Text))
         sdim = CInt(Val(Me.txtSDim.Text))
         ReDim stress(sdim - 1)
+        analyzed = 0
         If Me.rdbMetric1.Checked = True Then
             ' Each pass overwrites xval, dmat, ord and the other fields, so afterwards they hold
-            ' the sdim-dimensional result while analyzed keeps its value. Non-metric mode runs the
+            ' the sdim-dimensional result and analyzed is cleared. Non-metric mode runs the
             ' solver sdim times.
             For i = 1 To sdim
                 k = set_metric(i)
@@ -1013,6 +1015,7 @@ ErrorHandler:
         mink = CInt(Val(Me.txtMink.Text))
         ' Computes disparities from the metric distances without the solver, so analyzed is not
         ' required.
+        analyzed = 0
         k = set_metric(dimension)
         If k = 1 Then GoTo ErrorHandler
         k = set_disparity()

@@ -123,6 +123,16 @@ Public Class MultivariateTests
     End Sub
 
     <Fact>
+    Public Sub MultidimensionalScalingAveragesUnequalMirrorCells()
+        ' A-B is given as 2 above the diagonal and 4 below it: their mean 3 is used (not "24" / 2 = 12),
+        ' so the triangle 3, 4, 5 comes back.
+        Dim cells = New String(,) {{"", "A", "B", "C"}, {"A", "0", "2", "4"}, {"B", "4", "0", "5"}, {"C", "4", "5", "0"}}
+        RunJob(cells, Function() g_frmMDIAnalysis.MAMC_MDScaling, Function() g_frmMDScaling, {1, 2, 3}, "cmdMDS")
+        Dim d = Function(p As String, q As String) Math.Sqrt((Num(p, 0) - Num(q, 0)) ^ 2 + (Num(p, 1) - Num(q, 1)) ^ 2)
+        Assert.Equal(3.0, d("A", "B"), 2)
+    End Sub
+
+    <Fact>
     Public Sub QuantificationIVGivesTheEigenvaluesOfTheSimilarityMatrix()
         ' H = [[14,-6,-8],[-6,16,-10],[-8,-10,18]] (pairs counted both ways): trace 48, minors 564,
         ' so the eigenvalues are 24 +- sqrt(12).
