@@ -94,7 +94,7 @@ Partial Public Class frmMGraph
         pctGraph.Width = Me.ClientRectangle.Width - 350
         pctGraph.Height = Me.ClientRectangle.Height
 
-        Me.Text = " (" & Format$(pctGraph.Width) & "," & Format$(pctGraph.Height) & ")"
+        Me.Text = g_resgraphcaption & " (" & Format$(pctGraph.Width) & "," & Format$(pctGraph.Height) & ")"
         ' The ratios map a 0 to 1000 logical range onto pixels, e.g. a 570 px width gives xratio
         ' 0.57.
         xratio = pctGraph.Width / 1000  'pctGraph Width:　Height:
