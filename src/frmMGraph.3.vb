@@ -141,13 +141,17 @@ ERR0:
             Next row
         End If
         'logarithmic and lenear
-        work1 = tdata(10) - tdata(0)
-        work2 = tdata(20) - tdata(10)
-        work = work2 * 0.01
-        If (Math.Abs(work2 - work1) < work) Then
-            logmode = 0
+        If (m > 20) Then
+            work1 = tdata(10) - tdata(0)
+            work2 = tdata(20) - tdata(10)
+            work = work2 * 0.01
+            If (Math.Abs(work2 - work1) < work) Then
+                logmode = 0
+            Else
+                logmode = 1
+            End If
         Else
-            logmode = 1
+            logmode = 0
         End If
         For row = 0 To m - 1
             ' Time is scaled to 0..1 over the full range, for example t = 2.5 with range 0..10
@@ -406,7 +410,11 @@ ERR1:
         Dim row As Integer
         Dim sno As Integer
         Dim eno As Integer
-        row = gs_recnumber(0)
+        If (rdbData1.Checked) Then
+            row = gs_recnumber(0)
+        Else
+            row = gf_nrow
+        End If
         dispno = CInt(Val(txtDispNo.Text))
         hsbRegion.LargeChange = CInt(1000 * dispno / row)
         ' This maps the 0..1000 scale back to a record, for example Value 250 with 2000 records

@@ -313,6 +313,25 @@ Public Class ScienceTests
                     Assert.Equal({"5", "15", "10.0000", "21", "0", "4", "1.9048", "1.4444"}, Enumerable.Range(0, 8).Select(Function(r) App.ResultCell(r, 0)).ToArray())
                 End Sub)
     End Sub
+
+    <Fact>
+    Public Sub MeasurementAnalysisDrawsAShortSignal()
+        Dim cells(10, 2) As String
+        cells(0, 1) = "t" : cells(0, 2) = "y"
+        For r = 1 To 10 : cells(r, 0) = CStr(r) : cells(r, 1) = CStr((r - 1) / 2) : cells(r, 2) = CStr(r Mod 3) : Next
+        Dim shown = ""
+        App.Run(Sub()
+                    App.TypeSheet(cells)
+                    g_frmMDIAnalysis.MA_Signal.PerformClick()
+                    App.ChooseVariables(1, 2)
+                    g_frmMGraph.cmdSet.PerformClick()
+                    g_frmMGraph.cmdGraph.PerformClick()
+                    shown = g_frmMGraph.txtDispNo.Text
+                End Sub)
+        ' ten samples, fewer than the 21 that the time-axis check reads, are drawn all the same
+        Assert.All(App.Messages, Sub(m) Assert.Equal("編集中のグリッドデータを保存しますか？", m))
+        Assert.Equal("10", shown)
+    End Sub
     <Fact>
     Public Sub InterpolationQuadraticSplinePassesThroughEveryDataPoint()
         App.Run(Sub()
