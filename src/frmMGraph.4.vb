@@ -456,7 +456,11 @@ Partial Public Class frmMGraph
                         mysbrush.Color = gr_color(i Mod 16)
                         mygx = gxmin * xratio + 5
                         mygy = gyminp(i) * yratio + myfont.Height * 0.5
-                        str1 = SLeft(gs_varname(i + 1), 6) & ".(" & Format(phase(i), "") & ")"
+                        If (rdbData1.Checked = True) Then
+                            str1 = SLeft(gs_varname(i + 1), 6) & ".(" & Format(phase(i), "") & ")"
+                        Else
+                            str1 = SLeft(gf_name(i + 1), 6) & ".(" & Format(phase(i), "") & ")"
+                        End If
                         gimage.DrawString(str1, myfont, mysbrush, mygx, mygy)
                         nn = nn + 1
                     End If
@@ -530,9 +534,11 @@ Partial Public Class frmMGraph
         mybrush.Color = Color.Black
         mysbrush.Color = Color.Black
         disp_line = 0
+        myformat.Dispose()
         Exit Function
 err_disp:
         disp_line = 1
+        If myformat IsNot Nothing Then myformat.Dispose()
         g_message = "グラフの描画に問題があります。(disp_line)"
     End Function
 
