@@ -176,13 +176,15 @@ ploterr:
         On Error GoTo gerr
 #End If
         Dim h As Integer
+        Dim nrec As Integer
         h = Val(txtPStep.Text)
+        If rdbData1.Checked Then nrec = gs_recnumber(0) Else nrec = gf_nrow
         ' gselect counts from 1, and 0 means no trace is selected. Index gselect - 1 is the trace.
         If gselect > 0 Then
             ' Moving the selected trace left raises its phase. This is allowed only while its
-            ' shifted last visible record, stopno + phase, stays at or below record
-            ' gs_recnumber(0) - 1.
-            If stopno + phase(gselect - 1) + h <= gs_recnumber(0) - 1 Then
+            ' shifted last visible record, stopno + phase, stays at or below the last record of
+            ' the selected data source.
+            If stopno + phase(gselect - 1) + h <= nrec - 1 Then
                 phase(gselect - 1) = phase(gselect - 1) + h
                 pctGraph.Refresh()
             End If
@@ -303,7 +305,11 @@ gerr:
         If dispgraph <> 1 Then
             Exit Sub
         End If
-        dini = gs_recnumber(0)
+        If rdbData1.Checked Then
+            dini = gs_recnumber(0)
+        Else
+            dini = gf_nrow
+        End If
 
         dstart = Val(txtDispStart.Text)
         disno = Val(txtDispNo.Text)
@@ -316,8 +322,7 @@ gerr:
             ' scrollonly is 1 only while this code sets the scrollbar value.
             scrollonly = 1
             ' The scrollbar runs from 0 to 1000 over all records, so start 250 of 1000 records
-            ' gives 250. The record total always comes from gs_recnumber(0), whichever data source
-            ' is selected.
+            ' gives 250. The record total comes from the selected data source.
             hsbRegion.Value = 1000 * startno / dini
             scrollonly = 0
             ' reset_basedata returns 1 on failure. The redraw is then skipped.
@@ -353,7 +358,11 @@ gerr:
             Exit Sub
         End If
         If dispgraph <> 1 Then Exit Sub
-        dini = gs_recnumber(0)
+        If rdbData1.Checked Then
+            dini = gs_recnumber(0)
+        Else
+            dini = gf_nrow
+        End If
         dstart = Val(txtDispStart.Text)
         disno = Val(txtDispNo.Text)
         If changeonly = 0 Then
@@ -513,7 +522,7 @@ gerr:
         End If
         If pcf = "" Then Exit Sub
         ' The format is chosen from the last three characters, in any letter case. A name with any
-        ' other ending, such as ".jpeg", writes no file.
+        ' other ending, such as ".jpeg", writes no file and gives a warning.
         If UCase(SRight(pcf, 3)) = "JPG" Then
             pctGraph.Image.Save(pcf, System.Drawing.Imaging.ImageFormat.Jpeg)
         ElseIf UCase(SRight(pcf, 3)) = "GIF" Then
@@ -522,6 +531,8 @@ gerr:
             pctGraph.Image.Save(pcf, System.Drawing.Imaging.ImageFormat.Bmp)
         ElseIf UCase(SRight(pcf, 3)) = "PNG" Then
             pctGraph.Image.Save(pcf, System.Drawing.Imaging.ImageFormat.Png)
+        Else
+            MsgBox(pcf & "に書き込めません", MsgBoxStyle.Exclamation)
         End If
         Exit Sub
 save_err:
