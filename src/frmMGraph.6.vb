@@ -131,9 +131,14 @@ L1:
 		
 		Dim disp_result As Integer
 		Dim my_bitmap As Bitmap
+		Dim old_image As Image
+		Dim copy_graphics As Graphics = Nothing
 		
 		font_name = "ＭＳ ゴシック"
 		font_style = FontStyle.Regular
+		If Not IsNothing(myfont) Then
+			myfont.Dispose()
+		End If
 		myfont = New Font(font_name, font_size, font_style)
 		
 		gimage = e.Graphics
@@ -142,8 +147,13 @@ L1:
 		' cleared at once, so later paints draw to the screen again.
 		If copymode = 1 Then
 			my_bitmap = New Bitmap(pctGraph.Width, pctGraph.Height)
+			old_image = pctGraph.Image
 			pctGraph.Image = CType(my_bitmap, Image)
+			If Not IsNothing(old_image) Then
+				old_image.Dispose()
+			End If
 			gimage = Graphics.FromImage(pctGraph.Image)
+			copy_graphics = gimage
 			copymode = 0
 		End If
 		
@@ -154,10 +164,13 @@ L1:
 		If dispgraph = 1 Then
 			disp_result = disp_line()
 			If disp_result = 1 Then
-				Exit Sub
+				GoTo L1
 			End If
 		End If
 L1: 
+		If Not IsNothing(copy_graphics) Then
+			copy_graphics.Dispose()
+		End If
 		
 	End Sub
 	
@@ -201,7 +214,7 @@ L1:
         Next
         buff = buff & buff1 & vbCrLf
 
-        buff1 = "R1" & VB.Chr(9) & "nrec" & VB.Chr(9) & Format(gs_recnumber(0), "") & VB.Chr(9) & "ncol" & VB.Chr(9) & Format(end_col, "")
+        buff1 = "R1" & VB.Chr(9) & "nrec" & VB.Chr(9) & Format(end_row, "") & VB.Chr(9) & "ncol" & VB.Chr(9) & Format(end_col, "")
         buff = buff & buff1 & vbCrLf
 
         buff1 = "R2" & VB.Chr(9) & "startno" & VB.Chr(9) & Format(startno, "") & VB.Chr(9) & "stopno" & VB.Chr(9) & Format(stopno, "")
@@ -660,7 +673,7 @@ L1:
 			' Statistics are recomputed only when the open result grid is showing vertical-cursor
 			' information.
 			If repvcinfo = 1 Then
-				If Not IsNothing(g_frmResultGrid) And g_frmResultGrid.Text = "縦カーソル情報表示" Then
+				If Not IsNothing(g_frmResultGrid) AndAlso g_frmResultGrid.Text = "縦カーソル情報表示" Then
 					ret = get_vcdata()
 					If ret = 1 Then
 						GoTo L1
@@ -806,7 +819,9 @@ L1:
 					
 					While CStr(ge_data(i + no, j)) = ""
 						no = no + 1
-						If i + no > gf_nrow - 1 Then
+						If i + no > ge_nrow - 1 Then
+							g_message = "選択範囲の先頭と最後は欠損値以外のデータが必要です。"
+							GoTo L1
 						End If
 					End While
 					
