@@ -73,7 +73,7 @@ Partial Public Class frmMGraph
                 For j = 0 To l2 - 1
                     For k = k1 To k2
                         d = (gxdata(k) - gmousex) ^ 2 + (gydata(k, j) - gmousey) ^ 2
-                        If dd > d Then
+                        If dd > d And vlist(j) = 1 Then
                             dd = d
                             m = k
                             l = j
@@ -84,7 +84,7 @@ Partial Public Class frmMGraph
                 If dd < 400 Then gselect = l + 1 Else gselect = 0
             End If
             If gselect > 0 Then
-                lblVarname.Text = gs_varname(gselect)
+                If rdbData1.Checked Then lblVarname.Text = gs_varname(gselect) Else lblVarname.Text = gf_name(gselect)
                 ' zymax and zymin are 0-based while gs_varname is 1-based.
                 txtAMax.Text = zymax(gselect - 1)
                 txtAMin.Text = zymin(gselect - 1)
@@ -129,10 +129,10 @@ Partial Public Class frmMGraph
 			' marks a shown variable.
 			If vlist(i) = 1 Then
 				vlist(i) = 0
-				lstVisual.Items(i) = " " & gs_varname(i + 1)
+				lstVisual.Items(i) = " " & Mid(lstVisual.Items(i), 2)
 			ElseIf vlist(i) = 0 Then
 				vlist(i) = 1
-				lstVisual.Items(i) = "*" & gs_varname(i + 1)
+				lstVisual.Items(i) = "*" & Mid(lstVisual.Items(i), 2)
 			End If
 			pctGraph.Refresh()
 		ElseIf e.Button = MouseButtons.Right Then
