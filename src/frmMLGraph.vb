@@ -443,7 +443,7 @@ L1:
             sq = sq ^ 0.5
             ds = ds ^ 0.5
             If ds / sq < 0.00001 Then
-                For i = 0 To xnumber - 1
+                For i = 0 To xnumber
                     bparam(i) = dx1(i)
                 Next i
                 Exit For
