@@ -386,11 +386,12 @@ ErrorHandler:
 			Next 
 		Next 
 		coef(ncol) = 0
-		' Adds sgn·w·(1 - d/z) for each objective whose constant cell d is filled; objectives with
-		' a blank constant add nothing.
+		' Adds sgn·w·(1 - d/z) for each objective; a blank constant cell d counts as 0, so that
+		' objective adds sgn·w.
 		For p = 0 To pnumber - 1
+			coef(ncol) = coef(ncol) + sgn(p) * weight(p)
 			If g_grid(g_currentpage, p + 1, ncol + 1) <> "" Then
-				coef(ncol) = coef(ncol) + sgn(p) * weight(p) - sgn(p) * weight(p) * g_grid(g_currentpage, p + 1, ncol + 1) / funcresult(p, p)
+				coef(ncol) = coef(ncol) - sgn(p) * weight(p) * g_grid(g_currentpage, p + 1, ncol + 1) / funcresult(p, p)
 			End If
 		Next 
 		
@@ -850,6 +851,8 @@ ErrorHandler:
                             str = "+" + str1 + "*" + str2
                         ElseIf Val(str1) < 0 Then
                             str = str1 + "*" + str2
+                        Else
+                            str = ""
                         End If
                     End If
                 End If
