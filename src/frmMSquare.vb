@@ -184,7 +184,7 @@ Partial Public Class frmMSquare
             Next i
             g_integer(0) = 0 : g_integer(1) = 0
             For i = 0 To send - 1
-                varar(0) = UCase(gs_varname(1))
+                varar(0) = "VAR" & gs_vardata(1)
                 ' The next x values continue the spacing of the last two records. For example,
                 ' last x values of 8 and 10 with send = 3 give 12, 14 and 16. This needs at least
                 ' two records.
