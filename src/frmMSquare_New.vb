@@ -18,7 +18,8 @@ Public Class frmMSquare_New
     Dim svar() As String
     ''' <summary>
     ''' 1 only after cmdNLinear_Click completes. It is reset to 0 on load, on a new variable
-    ''' selection and on any edit of the formula, so results never come from a stale fit.
+    ''' selection, on any edit of the formula and when prediction data replaces the shared data,
+    ''' so results never come from a stale fit.
     ''' </summary>
     Dim solvedata As Integer
 
@@ -1317,6 +1318,7 @@ L0:
         Dim dtype As Integer
 
         dtype = 100
+        solvedata = 0
         ret = stat_makedata(dtype)
         If ret = 1 Then
             GoTo L1
