@@ -166,9 +166,9 @@ Public Class frmM_ARate
             g_resgriddata(2, k + 1) = Sum(k)
             g_resgriddata(3, k + 1) = ARate(k) * 100
             g_resgriddata(4, k + 1) = ARate0 * 100
-            ' The two-sided probability is taken as twice the one-tail mid-p value from above. In
-            ' the example above it is about 0.269.
-            g_resgriddata(5, k + 1) = 2 * Prob(k)
+            ' The two-sided probability is taken as twice the smaller of the upper mid-p value from
+            ' above and the lower mid-p value (1 - upper). In the example above it is about 0.269.
+            g_resgriddata(5, k + 1) = 2 * Math.Min(Prob(k), 1 - Prob(k))
             g_resgriddata(6, k + 1) = DL(k) * 100
             g_resgriddata(7, k + 1) = DU(k) * 100
         Next k

@@ -425,6 +425,13 @@ Public Class BasicStatsTests
         ' 5 cases in 100: 5%; exact lower bound chi2(10, 0.975)/2/100 = 1.6235%
         Assert.Equal("5.0000", App.ResultCell(2, 0))
         Assert.Equal("1.6235", App.ResultCell(5, 0))
+        ' against a reference rate of 10% the Poisson mean is 10, above the 5 seen: the two-sided mid-p
+        ' is twice the lower tail, P(X <= 4) + P(X = 5) / 2 = 0.0293 + 0.0189, giving 0.0963 (not 1.9037)
+        App.Run(Sub()
+                    g_frmM_ARate.txtARate0.Text = "0.1"
+                    g_frmM_ARate.cmdTest1.PerformClick()
+                End Sub)
+        Assert.Equal("0.0963", App.ResultCell(4, 0))
     End Sub
 
     <Fact>
