@@ -550,10 +550,9 @@ ErrorHandler:
         Dim auc(nvar - 1), ypoint(nvar - 1), cypoint(nvar - 1), youden(nvar - 1), cyoueden(nvar - 1) As Double
         Dim xdata(), ydata() As Double
         Dim pnum(nvar - 1), nnum(nvar - 1) As Double
-        ' Sized by nrec(0) for every variable, so no group of a later variable may hold more
-        ' records than that; an index error goes to ErrorHandler.
-        Dim x(nvar - 1, nrec(0) - 1) As Double
-        Dim y(nvar - 1, nrec(0) - 1) As Double
+        ' Sized by maxrec for every variable, so any group of any variable fits.
+        Dim x(nvar - 1, maxrec - 1) As Double
+        Dim y(nvar - 1, maxrec - 1) As Double
         Dim values(nvar - 1, nvar - 1) As Double
         Dim length, d1, d2 As Double
         Dim youden1, z1, z2 As Double
