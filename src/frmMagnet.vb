@@ -1363,9 +1363,16 @@ err_Renamed:
         '                       粒子運動のアニメーション
         Call disp_result2()
         ' tim cycles through 1..dispno−1 in steps of dmes. With dispno 501 and dmes 5, 496 → 501
-        ' Mod 500 + 1 = 2. dispno must be at least 2. With several particles, their samples play
-        ' one after another.
-        tim = (tim + dmes) Mod (dispno - 1) + 1
+        ' Mod 500 + 1 = 2. With several particles, their samples play one after another. A single
+        ' sample is shown by the first tick, and the animation then stops, as tim = 0 would rebuild
+        ' the view on every tick.
+        If dispno > 1 Then
+            tim = (tim + dmes) Mod (dispno - 1) + 1
+        Else
+            graphdisp = 0
+            Timer1.Stop()
+            Timer1.Enabled = False
+        End If
         ' Animation stops once the 3D view has been closed.
         If IsNothing(g_frmView3D) Then
             graphdisp = 0
@@ -1398,6 +1405,7 @@ err_Renamed:
             Timer1.Enabled = False
             If dispno > 0 Then
                 Dim ret As Integer
+                ret = disp_result()                '粒子運動グラフ表示
                 If ret = 1 Then GoTo err_Renamed
             Else
                 g_message = "一度描画を実行して下さい。"
