@@ -478,7 +478,7 @@ L1:
                     kdata.data = vdata(ir, 1)
                     kdata.no = vdata(ir, 2)
                     If kdata.stype = "LOR" Then
-                        kdata.var = 16 * alpha / kdata.no
+                        kdata.var = 16 * alpha ^ 2 / kdata.no
                     ElseIf kdata.stype = "D" Then
                         kdata.var = (4 * alpha + kdata.data ^ 2 / 2) / kdata.no
                     ElseIf kdata.stype = "G" Then
@@ -554,7 +554,7 @@ L1:
                     ElseIf vdata(ir, 2) = "" And Not vdata(ir, 3) = "" Then
                         kdata.no = vdata(ir, 3)
                         If kdata.stype = "LOR" Then
-                            kdata.var = 16 * alpha / kdata.no
+                            kdata.var = 16 * alpha ^ 2 / kdata.no
                         ElseIf kdata.stype = "D" Then
                             kdata.var = (4 * alpha + kdata.data ^ 2 / 2) / kdata.no
                         ElseIf kdata.stype = "G" Then
@@ -629,7 +629,7 @@ L1:
                 vv = 1 - 3 / (4 * (pdata(ir).no - 2) - 1)
                 pdata(ir).var = (4 * alpha * vv ^ 2 + pdata(ir).data ^ 2 / 2) / pdata(ir).no
             ElseIf pdata(ir).stype = "R" Then
-                pdata(ir).var = (1 - pdata(ir).data ^ 2) ^ 2 / pdata(ir).no
+                pdata(ir).var = (1 - pdata(ir).data ^ 2) ^ 2 / (pdata(ir).no - 1)
             ElseIf pdata(ir).stype = "T" Then
                 pdata(ir).var = 1 + pdata(ir).data ^ 2 / 2 / pdata(ir).no
             Else
@@ -746,7 +746,7 @@ L0:
                     vv = 1 - 3 / (4 * (mpdata(gr, ir).no - 2) - 1)
                     mpdata(gr, ir).var = (4 * alpha * vv ^ 2 + mpdata(gr, ir).data ^ 2 / 2) / mpdata(gr, ir).no
                 ElseIf mpdata(gr, ir).stype = "R" Then
-                    mpdata(gr, ir).var = (1 - mpdata(gr, ir).data ^ 2) ^ 2 / mpdata(gr, ir).no
+                    mpdata(gr, ir).var = (1 - mpdata(gr, ir).data ^ 2) ^ 2 / (mpdata(gr, ir).no - 1)
                 ElseIf mpdata(gr, ir).stype = "T" Then
                     mpdata(gr, ir).var = 1 + mpdata(gr, ir).data ^ 2 / 2 / mpdata(gr, ir).no
                 End If
@@ -884,7 +884,7 @@ L0:
                     vv = 1 - 3 / (4 * (pdata(ir).no - 2) - 1)
                     pdata(ir).var = (4 * alpha * vv ^ 2 + pdata(ir).data ^ 2 / 2) / pdata(ir).no
                 ElseIf pdata(ir).stype = "R" Then
-                    pdata(ir).var = (1 - pdata(ir).data ^ 2) ^ 2 / pdata(ir).no
+                    pdata(ir).var = (1 - pdata(ir).data ^ 2) ^ 2 / (pdata(ir).no - 1)
                 ElseIf pdata(ir).stype = "T" Then
                     pdata(ir).var = 1 + pdata(ir).data ^ 2 / 2 / pdata(ir).no
                 Else
@@ -950,7 +950,7 @@ L0:
                 qq = 1 - 3 / (4 * (mpdata(gr, ir).no - 2) - 1)
                 mpdata(gr, ir).var = (4 * alpha * qq ^ 2 + mpdata(gr, ir).data ^ 2 / 2) / mpdata(gr, ir).no
             ElseIf mpdata(gr, ir).stype = "R" Then
-                mpdata(gr, ir).var = (1 - mpdata(gr, ir).data ^ 2) ^ 2 / mpdata(gr, ir).no
+                mpdata(gr, ir).var = (1 - mpdata(gr, ir).data ^ 2) ^ 2 / (mpdata(gr, ir).no - 1)
             ElseIf mpdata(gr, ir).stype = "T" Then
                 mpdata(gr, ir).var = 1 + mpdata(gr, ir).data ^ 2 / 2 / mpdata(gr, ir).no
             End If
@@ -1060,6 +1060,7 @@ L0:
             ' and C = mm. Take two studies, d 0.2 (var 0.04) and 0.6 (var 0.09). Then Q = 1.231, C
             ' = 15.384 and t = 0.0150.
             t = (nn - dmax1 + 1) / mm
+            If t < 0 Then t = 0
             ai = 0 : h = 0 : rs = 0
             For ir = 0 To dmax1 - 1
                 ' Every row's weight adds the same between-study variance t to its own variance.
@@ -1189,6 +1190,7 @@ L1:
             nn = bz - (ai ^ 2 / h)
             mm = h - zz / h
             t = (nn - dmax1 + 1) / mm
+            If t < 0 Then t = 0
             ai = 0 : h = 0 : rs = 0
             For ir = 0 To dmax1 - 1
                 vw = 1 / (pdata(ir).var + t)
@@ -1408,6 +1410,7 @@ L1:
                 nn2(ir) = mm - (nn ^ 2 / h2)
                 mm2(ir) = h2 - zz2 / h2
                 hh(ir) = (nn2(ir) - dmax2(ir) + 1) / mm2(ir)
+                If hh(ir) < 0 Then hh(ir) = 0
             Next
             g = bz - (ai ^ 2 / h)
             ss = h - zz / h
@@ -1462,10 +1465,10 @@ L1:
         For ir = 0 To group - 1
             If rdbData1.Checked Or rdbData2.Checked Then
                 jr = InStr(1, gs_varname(3 * ir), "-", vbTextCompare)
-                resval = SLeft(gs_varname(3 * ir), 1)
+                resval = SLeft(gs_varname(3 * ir), IIf(jr > 0, jr - 1, 1))
             ElseIf rdbData3.Checked Then
                 jr = InStr(1, gs_varname(4 * ir), "-", vbTextCompare)
-                resval = SLeft(gs_varname(4 * ir), 1)
+                resval = SLeft(gs_varname(4 * ir), IIf(jr > 0, jr - 1, 1))
             End If
             outval = "研究群　" & resval
             resprint(outval)
@@ -1575,6 +1578,7 @@ L1:
         d = bz - (ai ^ 2 / h)
         v = h - zz / h
         rdd = (d - dmax1 + 1) / v
+        If rdd < 0 Then rdd = 0
         ' With one study the degrees of freedom are 0.
         dd = dmax1 - 1
         rv = pchi2_dist(dd, d)
