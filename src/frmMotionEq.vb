@@ -1197,6 +1197,7 @@ L0:
             vparam(1) = y - h / 2
             cmd = set_param(pbindz, 2, sparam, vparam)
             fmm = valexp(0, cmd)
+            df2 = (fpp - fp - fm + fmm) / h ^ 2
             If Math.Abs(df2) < 0.0001 Then
                 df2 = 0
             Else '例 d/dX(dF/dy),d/dY(dF/dx)
@@ -1563,9 +1564,8 @@ L0:
             ' row dispno − 1.
             sdata(dispno - 1, nq + 1) = Na
             dispno = dispno + 1
-            ' Needs tdiv of at least 20; below that the divisor is 0, Mod raises, and the run ends
-            ' through L2.
-            If si Mod VB.Int(tdiv \ 20) = 0 Then
+            ' The divisor is kept at least 1, so a tdiv below 20 updates the bar every step.
+            If si Mod Math.Max(1, VB.Int(tdiv \ 20)) = 0 Then
                 pgbRun.Value = (si / tdiv) * 100
             End If
         Next
@@ -2024,9 +2024,9 @@ L0:
                 sdata(dispno - 1, nq + 1 + i) = bsave(i)
             Next
             dispno = dispno + 1
-            ' VB.Int(tdiv \ 20) is 0 when tdiv is below 20, and Mod 0 raises, ending the run
-            ' through L0. At tdiv 1000 the bar moves every 50 steps.
-            If si Mod VB.Int(tdiv \ 20) = 0 Then
+            ' VB.Int(tdiv \ 20) is 0 when tdiv is below 20, so the divisor is kept at least 1.
+            ' At tdiv 1000 the bar moves every 50 steps.
+            If si Mod Math.Max(1, VB.Int(tdiv \ 20)) = 0 Then
                 pgbRun.Value = (si / tdiv) * 100
             End If
         Next

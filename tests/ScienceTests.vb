@@ -219,6 +219,20 @@ Public Class ScienceTests
     End Sub
 
     <Fact>
+    Public Sub MotionOfPointMassesRunsWithFewerThanTwentySteps()
+        App.Run(Sub()
+                    g_frmMDIAnalysis.M_A_E_P_MotionEq.PerformClick()
+                    g_frmMotionEq.chkAnim.Checked = False
+                    g_frmMotionEq.txtEnd.Text = "0.1"
+                    g_frmMotionEq.txtDiv.Text = "10"
+                    g_frmMotionEq.cmdAnim.PerformClick()
+                    g_frmMotionEq.cmdData.PerformClick()
+                    ' 10 steps of 0.01: at t = 0.1, x = 2.5 cos 0.1 = 2.4875 and vx = -2.5 sin 0.1 = -0.2496.
+                    Assert.Equal({"0.1000", "2.4875", "-0.2496"}, {App.ResultCell(5, 0), App.ResultCell(5, 1), App.ResultCell(5, 2)})
+                End Sub)
+    End Sub
+
+    <Fact>
     Public Sub CurrentAndMagneticFieldOfARing()
         App.Run(Sub()
                     g_frmMDIAnalysis.M_A_E_P_Magnet.PerformClick()
