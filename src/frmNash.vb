@@ -1599,6 +1599,7 @@ L1:
 
 
                                 If ans_nums = 0 Then
+                                    If nstrat > UBound(nash) Then ReDim Preserve nash(nstrat)
                                     ReDim nash(nstrat).p(row - 1)
                                     ReDim nash(nstrat).q(col - 1)
                                     For j_pquse = 0 To row - 1
@@ -1735,6 +1736,7 @@ L1:
                     Next i_pquse
 
                     If ng_flag = 0 Then
+                        If nstrat > UBound(nash) Then ReDim Preserve nash(nstrat)
                         ReDim nash(nstrat).p(row - 1)
                         ReDim nash(nstrat).q(col - 1)
                         For j_pquse = 0 To row - 1
@@ -2478,7 +2480,7 @@ L0:
         Dim row As Integer, col As Integer
 
         Dim dans(,) As Integer
-        Dim temp1 As Integer, temp2 As Integer
+        Dim temp1 As Integer, temp2 As Double
 
 
         g_message = "純粋戦略解の取得に問題があります。"
@@ -2513,13 +2515,11 @@ L0:
                 For i = 0 To row - 1
                     For j = 0 To col - 1
                         dans(i, j) = 0
-                        '利得行列についての自然数部分が有効
+                        '利得行列の値をそのまま比較
                         temp1 = 0
-                        ' CInt rounds the cell to the nearest integer (2.5 becomes 2, 3.5 becomes
-                        ' 4) before it is compared with the unrounded entries. For example, a
-                        ' column holding 2.6 and 2.9 marks 2.6 as best as well, because 3 is not
-                        ' less than 2.9.
-                        temp2 = CInt(dmat(sel1).mat(i, j))
+                        ' The cell is compared with the other entries of its column as stored.
+                        ' For example, a column holding 2.6 and 2.9 marks only 2.9 as best.
+                        temp2 = dmat(sel1).mat(i, j)
                         For k = 0 To dmat(sel1).row - 1
                             If mode1 = 0 Then
                                 If temp2 < dmat(sel1).mat(k, j) Then
@@ -2539,9 +2539,9 @@ L0:
                         End If
 
                         temp1 = 0
-                        ' This uses the same rounding, applied to Player2's entry compared across
-                        ' its row.
-                        temp2 = CInt(dmat(sel2).mat(i, j))
+                        ' This uses the same comparison, applied to Player2's entry compared
+                        ' across its row.
+                        temp2 = dmat(sel2).mat(i, j)
                         For k = 0 To dmat(sel2).col - 1
                             If mode2 = 0 Then
                                 If temp2 < dmat(sel2).mat(i, k) Then
@@ -3299,6 +3299,7 @@ L1:
 
             ' gain1 = p^T*A*q and gain2 = p^T*B*q over the full matrices.
             If k = 0 Then
+                If nstrat > UBound(nash) Then ReDim Preserve nash(nstrat)
                 ReDim nash(nstrat).p(nrow - 1)
                 ReDim nash(nstrat).q(ncol - 1)
                 For i = 0 To nrow - 1

@@ -153,6 +153,21 @@ Public Class ORDecisionTests
     End Sub
 
     <Fact>
+    Public Sub NashComparesPayoffsWithoutRounding()
+        ' A's first column holds 2.6 and 2.9: only 2.9 is Player1's best reply there, so 2.6 is not
+        ' bracketed (rounded to 3 it was, as 3 is not below 2.9).
+        App.Run(Sub()
+                    Sheet(",c1,c2,c3,c4,c5", "r1,A=,2.6,0,,", "r2,,2.9,1,,", "r3,,,,,", "r4,B=,3,5,,", "r5,,0,1,,")
+                    App.Menu("MAO_Nash").PerformClick()
+                    g_frmNash.cmdSetMat.PerformClick()
+                    g_frmNash.cmbMat2.Text = "B"
+                    g_frmNash.cmdDAns.PerformClick()
+                End Sub)
+        Assert.Equal("2.6 , 3", App.ResultCell(0, 0))
+        Assert.Equal("(2.9) , 0", App.ResultCell(1, 0))
+    End Sub
+
+    <Fact>
     Public Sub MahalanobisDistanceFromTheReferencePage()
         ' x = 1..5: mean 3, variance 2.5, so x = 1 lies (1 - 3)^2 / 2.5 = 1.6 away.
         App.Run(Sub()
