@@ -90,6 +90,7 @@ Private Sub cmdOK_Click(ByVal eventSender As System.Object, ByVal eventArgs As S
 		g_message = "シート数は1から100までです。"
 		GoTo err_frmNewData
 	End If
+	If maxpage <> grdData.RowCount Then set_page()
 	
 	For i = 1 To maxpage
 		rownumber = grdData.Item(0, i - 1).Value
