@@ -672,7 +672,7 @@ Ehandle:
     ''' <summary>
     ''' Product of two 2-level columns. Letters are pooled and sorted so equal letters sit together,
     ''' and each doubled letter cancels because x + x = 0 mod 2. Example: "ab" and "bc" give "abbc",
-    ''' then "ac". Only the pairs aa to dd are removed.
+    ''' then "ac". Only the pairs aa to ee are removed.
     ''' </summary>
     Private Function abcalc(ByVal s1 As String, ByVal s2 As String) As String
         '交互作用同士の計算
@@ -684,6 +684,7 @@ Ehandle:
         a = change_string(a, "bb", "")
         a = change_string(a, "cc", "")
         a = change_string(a, "dd", "")
+        a = change_string(a, "ee", "")
 
         Return a
     End Function
@@ -1203,7 +1204,7 @@ Ehandle:
         For i1 = 0 To recn - 1
             i3 = InStr(1, dat(i1, 0), "*", CompareMethod.Text)
             If i3 = 0 Then  '交互作用名を含まない因子名
-                If Stat.gs_data(i1, 1) = "2" Then
+                If dat(i1, 1) = "2" Then
                     nfact2 = nfact2 + 1
                     sfact(nfact) = dat(i1, 0)
                     fno(nfact) = 2
@@ -1388,6 +1389,9 @@ Ehandle:
                     If i = 1 Then GoTo Ehandle
                     i = Me.remake_otable23()
                     If i = 1 Then GoTo Ehandle
+                Else
+                    g_message = "このソフトでは扱えません。"
+                    GoTo Ehandle
                 End If
             End If
         Else
@@ -1429,6 +1433,10 @@ Ehandle:
                     If i = 1 Then GoTo Ehandle
                     i = Me.fit_otable2()
                     If i = 1 Then GoTo Ehandle
+                    If c3to4 = 1 Then
+                        i = remake_otable34()
+                        If i = 1 Then GoTo Ehandle
+                    End If
                 ElseIf nfact3 > nfact2 Then
                     g_message = "2水準系の直交表は使えません。"
                     GoTo Ehandle
@@ -2216,7 +2224,8 @@ Ehandle:
                             val1(i2) = 0
                             cnt1(i2) = 0
                             For i3 = 0 To nrow - 1
-                                If sdata(i3) = pat(i2) Then
+                                If (x1 = 1 And sdata(i3) = pat(i2)) Or _
+                                    (x1 = 0 And Stat.gs_data(i3, i1) = i2 + 1) Then
                                     val1(i2) = val1(i2) + Stat.gs_data(i3, ncol)
                                     cnt1(i2) = cnt1(i2) + 1
                                 End If
@@ -2278,11 +2287,11 @@ Ehandle:
                                 val2(i3, i6) = 0
                                 cnt2(i3, i6) = 0
                                 For i5 = 0 To nrow - 1
-                                    ' The first side of an interaction is grouped by pattern
-                                    ' string (sdata against pat), the second by its plain level
-                                    ' code.
-                                    If sdata(i5) = pat(i3) And _
-                                        Stat.gs_data(i5, i2) = i6 + 1 Then
+                                    ' The split factor's side of an interaction is grouped by
+                                    ' pattern string (sdata against pat), the other side by its
+                                    ' plain level code.
+                                    If ((x1 = 1 And sdata(i5) = pat(i3)) Or (x1 <> 1 And Stat.gs_data(i5, i1) = i3 + 1)) And _
+                                        ((x1 = 2 And sdata(i5) = pat(i6)) Or (x1 <> 2 And Stat.gs_data(i5, i2) = i6 + 1)) Then
                                         val2(i3, i6) = val2(i3, i6) + Stat.gs_data(i5, ncol)
                                         cnt2(i3, i6) = cnt2(i3, i6) + 1
                                     End If
