@@ -112,11 +112,11 @@ Public Class frmPDesign
             rs(5) = "122112222112211"
             rs(6) = "122221111222211"
             rs(7) = "122221122111122"
-            rs(8) = "221212112121212"
-            rs(9) = "211212121212121"
-            rs(10) = "212221212122121"
-            rs(11) = "212211221211212"
-            rs(12) = "221122212211221"
+            rs(8) = "212121212121212"
+            rs(9) = "212121221212121"
+            rs(10) = "212212112122121"
+            rs(11) = "212212121211212"
+            rs(12) = "221122112211221"
             rs(13) = "221122121122112"
             rs(14) = "221211212212112"
             rs(15) = "221211221121221"
@@ -296,7 +296,7 @@ Label1:
         Dim grt As Integer
         grt = 4
         grt = stat_makedata(grt)
-        If grt = 1 Then Exit Function
+        If grt = 1 Then Return 1
 
         '制御因子数、信号水準数、誤差水準数、実験回数を設定する。
         '紙を採用
@@ -377,7 +377,7 @@ Label1:
         Dim grt As Integer
         grt = 4
         grt = stat_makedata(grt)
-        If grt = 1 Then Exit Function
+        If grt = 1 Then Return 1
 
         '制御因子数、信号水準数、誤差水準数、実験回数を設定する。
         '紙を採用
@@ -623,6 +623,24 @@ Label1:
         ReDim seA(ncdata - 1)
         ReDim csnratio(ncdata - 1)
         ReDim csvalue(ncdata - 1)
+
+        ' A static characteristic evaluates the confirmation rows with the set_psreg formulas.
+        If rdbStatic.Checked = True Then
+            Dim wpdata(,) As Double = pdata
+            Dim wsnratio() As Double = snratio
+            Dim wsvalue() As Double = svalue
+            Dim wnexp As Integer = nexp
+            pdata = cdata
+            nexp = ncdata
+            kflag = set_psreg()
+            csnratio = snratio
+            csvalue = svalue
+            pdata = wpdata
+            snratio = wsnratio
+            svalue = wsvalue
+            nexp = wnexp
+            Return kflag
+        End If
 
         ' This is the same zero-point proportional decomposition as set_pdreg, applied to the
         ' confirmation rows.
@@ -1279,10 +1297,10 @@ Label1:
             ' msncond holds the levels from the last press of 設定, because set_snbest is not called
             ' here. If 設定 was never pressed, this access raises and the generic message is shown.
             If msncond(ll) <> esncond(ll) Then
-                ' w1 and w2 are the level-mean gaps between the entered optimum level and the
-                ' highest-SN level of a factor.
-                w1 = snpratio(ll, esncond(ll)) - snpratio(ll, msncond(ll))
-                w2 = spvalue(ll, esncond(ll)) - spvalue(ll, msncond(ll))
+                ' w1 and w2 sum the level-mean gaps between the entered optimum level and the
+                ' highest-SN level of each factor.
+                w1 = w1 + snpratio(ll, esncond(ll)) - snpratio(ll, msncond(ll))
+                w2 = w2 + spvalue(ll, esncond(ll)) - spvalue(ll, msncond(ll))
             End If
         Next
 
