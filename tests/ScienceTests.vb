@@ -302,6 +302,25 @@ Public Class ScienceTests
     End Sub
 
     <Fact>
+    Public Sub GeometricSimulationMovesAHeavyParticleAtItsVelocity()
+        App.Run(Sub()
+                    g_frmMDIAnalysis.M_A_E_P_PSimulation.PerformClick()
+                    Dim p = g_frmPSimulation
+                    ' Mass 2, at the origin with velocity (1, 0, 0) and no force: x = t.
+                    p.txtProg.Text = "particle P,2,0,0,0,0,1,0,0" & vbCrLf & "ball (XP,YP,ZP), 0.2, 255"
+                    Dim before = g_frmView3D
+                    p.cmdRep.PerformClick()
+                    Dim limit = DateTime.Now.AddSeconds(20)
+                    Do While (g_frmView3D Is Nothing OrElse g_frmView3D Is before OrElse CDbl(App.Member(p, "tim")) < 0.5) AndAlso DateTime.Now < limit
+                        Application.DoEvents()
+                    Loop
+                    p.cmdStop.PerformClick()
+                    ' Each tick moves the ball to where the particle is at the new time.
+                    Assert.Equal(CDbl(App.Member(p, "tim")), Cell3D(1, 3), 6)
+                End Sub)
+    End Sub
+
+    <Fact>
     Public Sub MeasurementAnalysisDrawsTheSignalAndReportsTheDataBetweenTheCursors()
         Dim cells(40, 2) As String
         cells(0, 1) = "t" : cells(0, 2) = "y"
