@@ -245,13 +245,13 @@ CollisionProc:
         ElseIf cplanet = -1 And nparticle > 0 Then '重心を中心とした場合
             w0 = 0.0#
             For i = 0 To nparticle - 1
-                ' The centre of mass uses the initial masses from mass(), not pmass.
-                w0 = w0 + mass(3 * i) '総質量
+                ' The centre of mass uses the current masses in pmass.
+                w0 = w0 + pmass(i) '総質量
             Next i
             For j = 0 To 2
                 'x,y,zについてループを回す
                 For i = 0 To nparticle - 1
-                    dami3(j) = dami3(j) + mass(3 * i) * calcdata(0, 3 * i + j)
+                    dami3(j) = dami3(j) + pmass(i) * calcdata(0, 3 * i + j)
                 Next i
                 dami3(j) = dami3(j) / w0
                 '重心位置を得る
