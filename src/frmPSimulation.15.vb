@@ -209,7 +209,7 @@ Partial Public Class frmPSimulation
                             For k = 0 To conductor(j).div1 - 1
                                 For jk = 0 To conductor(j).div2 - 1
                                     For kc = 0 To 2
-                                        vp(kc) = x(i, kc) - condata(j).x(k, jk, kc)
+                                        vp(kc) = xp(kc) - condata(j).x(k, jk, kc)
                                     Next
                                     r = vp(0) ^ 2 + vp(1) ^ 2 + vp(2) ^ 2
                                     If r < (maxr * 0.03) Then
@@ -242,21 +242,21 @@ Partial Public Class frmPSimulation
                                 Next
                             Next
                             For jk = 0 To ecurrent([cint]).div - 1
-                                el2 = ((x(i, 0) - bu(jk, 0)) ^ 2 + (x(i, 1) - bu(jk, 1)) ^ 2 + (x(i, 2) - bu(jk, 2)) ^ 2) ^ 0.5
+                                el2 = ((xp(0) - bu(jk, 0)) ^ 2 + (xp(1) - bu(jk, 1)) ^ 2 + (xp(2) - bu(jk, 2)) ^ 2) ^ 0.5
                                 For j = 0 To 2
                                     wd(j) = bu(jk + 1, j) - bu(jk, j)
                                 Next
-                                E0(0) = E0(0) + ecurrent([cint]).current * (wd(1) * (x(i, 2) - bu(jk, 2)) - wd(2) * (x(i, 1) - bu(jk, 1))) / el2 ^ 3
-                                E0(1) = E0(1) + ecurrent([cint]).current * (wd(2) * (x(i, 0) - bu(jk, 0)) - wd(0) * (x(i, 2) - bu(jk, 2))) / el2 ^ 3
-                                E0(2) = E0(2) + ecurrent([cint]).current * (wd(0) * (x(i, 1) - bu(jk, 1)) - wd(1) * (x(i, 0) - bu(jk, 0))) / el2 ^ 3
+                                E0(0) = E0(0) + ecurrent([cint]).current * (wd(1) * (xp(2) - bu(jk, 2)) - wd(2) * (xp(1) - bu(jk, 1))) / el2 ^ 3
+                                E0(1) = E0(1) + ecurrent([cint]).current * (wd(2) * (xp(0) - bu(jk, 0)) - wd(0) * (xp(2) - bu(jk, 2))) / el2 ^ 3
+                                E0(2) = E0(2) + ecurrent([cint]).current * (wd(0) * (xp(1) - bu(jk, 1)) - wd(1) * (xp(0) - bu(jk, 0))) / el2 ^ 3
                             Next
                         Next
                         For jk = 0 To 2
                             bv(jk) = 10 ^ (-7) * E0(jk)
                         Next
-                        k2(ik, i, 0) = k2(ik, i, 0) + pcharge(i) * (v(i, 1) * bv(2) - v(i, 2) * bv(1)) / pmass(i)
-                        k2(ik, i, 1) = k2(ik, i, 1) + pcharge(i) * (v(i, 2) * bv(0) - v(i, 0) * bv(2)) / pmass(i)
-                        k2(ik, i, 2) = k2(ik, i, 2) + pcharge(i) * (v(i, 0) * bv(1) - v(i, 1) * bv(0)) / pmass(i)
+                        k2(ik, i, 0) = k2(ik, i, 0) + pcharge(i) * (k1(ik, i, 1) * bv(2) - k1(ik, i, 2) * bv(1)) / pmass(i)
+                        k2(ik, i, 1) = k2(ik, i, 1) + pcharge(i) * (k1(ik, i, 2) * bv(0) - k1(ik, i, 0) * bv(2)) / pmass(i)
+                        k2(ik, i, 2) = k2(ik, i, 2) + pcharge(i) * (k1(ik, i, 0) * bv(1) - k1(ik, i, 1) * bv(0)) / pmass(i)
 
                     End If
                 Next
@@ -294,7 +294,7 @@ Partial Public Class frmPSimulation
                         For k = 0 To conductor(j).div1 - 1
                             For jk = 0 To conductor(j).div2 - 1
                                 For kc = 0 To 2
-                                    vp(kc) = x(i, kc) - condata(j).x(k, jk, kc)
+                                    vp(kc) = xp(kc) - condata(j).x(k, jk, kc)
                                 Next
                                 r = vp(0) ^ 2 + vp(1) ^ 2 + vp(2) ^ 2
                                 If r < (maxr * 0.03) Then
@@ -327,21 +327,21 @@ Partial Public Class frmPSimulation
                             Next
                         Next
                         For jk = 0 To ecurrent([cint]).div - 1
-                            el2 = ((x(i, 0) - bu(jk, 0)) ^ 2 + (x(i, 1) - bu(jk, 1)) ^ 2 + (x(i, 2) - bu(jk, 2)) ^ 2) ^ 0.5
+                            el2 = ((xp(0) - bu(jk, 0)) ^ 2 + (xp(1) - bu(jk, 1)) ^ 2 + (xp(2) - bu(jk, 2)) ^ 2) ^ 0.5
                             For j = 0 To 2
                                 wd(j) = bu(jk + 1, j) - bu(jk, j)
                             Next
-                            E0(0) = E0(0) + ecurrent([cint]).current * (wd(1) * (x(i, 2) - bu(jk, 2)) - wd(2) * (x(i, 1) - bu(jk, 1))) / el2 ^ 3
-                            E0(1) = E0(1) + ecurrent([cint]).current * (wd(2) * (x(i, 0) - bu(jk, 0)) - wd(0) * (x(i, 2) - bu(jk, 2))) / el2 ^ 3
-                            E0(2) = E0(2) + ecurrent([cint]).current * (wd(0) * (x(i, 1) - bu(jk, 1)) - wd(1) * (x(i, 0) - bu(jk, 0))) / el2 ^ 3
+                            E0(0) = E0(0) + ecurrent([cint]).current * (wd(1) * (xp(2) - bu(jk, 2)) - wd(2) * (xp(1) - bu(jk, 1))) / el2 ^ 3
+                            E0(1) = E0(1) + ecurrent([cint]).current * (wd(2) * (xp(0) - bu(jk, 0)) - wd(0) * (xp(2) - bu(jk, 2))) / el2 ^ 3
+                            E0(2) = E0(2) + ecurrent([cint]).current * (wd(0) * (xp(1) - bu(jk, 1)) - wd(1) * (xp(0) - bu(jk, 0))) / el2 ^ 3
                         Next
                     Next
                     For jk = 0 To 2
                         bv(jk) = 10 ^ (-7) * E0(jk)
                     Next
-                    k2(3, i, 0) = k2(3, i, 0) + pcharge(i) * (v(i, 1) * bv(2) - v(i, 2) * bv(1)) / pmass(i)
-                    k2(3, i, 1) = k2(3, i, 1) + pcharge(i) * (v(i, 2) * bv(0) - v(i, 0) * bv(2)) / pmass(i)
-                    k2(3, i, 2) = k2(3, i, 2) + pcharge(i) * (v(i, 0) * bv(1) - v(i, 1) * bv(0)) / pmass(i)
+                    k2(3, i, 0) = k2(3, i, 0) + pcharge(i) * (k1(3, i, 1) * bv(2) - k1(3, i, 2) * bv(1)) / pmass(i)
+                    k2(3, i, 1) = k2(3, i, 1) + pcharge(i) * (k1(3, i, 2) * bv(0) - k1(3, i, 0) * bv(2)) / pmass(i)
+                    k2(3, i, 2) = k2(3, i, 2) + pcharge(i) * (k1(3, i, 0) * bv(1) - k1(3, i, 1) * bv(0)) / pmass(i)
 
                 End If
             Next
@@ -621,7 +621,7 @@ L0:
 
     ''' <summary>
     ''' Derivative of potential by variable no; slot 0 of the list is reserved for T, taken from
-    ''' vp1(0), so it holds npotvar + 1 names.
+    ''' pt, so it holds npotvar + 1 names.
     ''' </summary>
     Private Function dpotential(ByVal no As Integer, ByVal vp1() As Double, ByVal pt As Double) As Double
 
@@ -643,7 +643,7 @@ L0:
 
 
         qx(0) = "T"
-        pvalue(0) = vp1(0)
+        pvalue(0) = pt
 
         nl = 1
         For i = 0 To nq - 1
