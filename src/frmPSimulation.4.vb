@@ -354,6 +354,7 @@ errorhandler:
 
         Return 0
 errorhandler:
+        FileClose(1)
         g_message = "stlデータの読み込みに問題があります。(get_loadstl)"
         Return 1
 
