@@ -470,6 +470,17 @@ errlabel:
             Next j
         Next i
 
+        ' Links are made transitive, so each group is closed under linking.
+        For k = 0 To nconductor - 1
+            For i = 0 To nconductor - 1
+                If (cmat(i, k) = 1) Then
+                    For j = 0 To nconductor - 1
+                        If (cmat(k, j) = 1) Then cmat(i, j) = 1
+                    Next j
+                End If
+            Next i
+        Next k
+
         ' Groups conductors. A conductor opens a new group only if it has no link to a lower
         ' index, and its higher-index links join that group. For example, with 3 conductors and 0
         ' linked to 2, the groups are {0,2} and {1}, cvec = 0,1,0, and bn=2.
