@@ -313,8 +313,17 @@ Partial Public Class frmPSimulation
                 End If
             Next m
         Next i
+        For k = 0 To nconductor - 1
+            For i = 0 To nconductor - 1
+                If rel(i, k) = 1 Then
+                    For m = 0 To nconductor - 1
+                        If rel(k, m) = 1 Then rel(i, m) = 1
+                    Next m
+                End If
+            Next i
+        Next k
         ' A row whose first link points to a lower index is skipped as already placed. Otherwise
-        ' the row starts a new group made of itself plus its directly linked higher-index
+        ' the row starts a new group made of itself plus its linked higher-index
         ' conductors. For example, three conductors with 0 linked to 2 give ip = 2 and relt = {0,
         ' 1, 0}. Each group's charge is the sum of its members' dba1.
         ip = 0
