@@ -144,7 +144,7 @@ Partial Public Class frmPSimulation
             s1 = set_expr(o(3))
             s1 = setvar(s1)
             s1 = set_param(s1, fnpar, fspar, fvpar)
-            tri(ntri).c = s1
+            tri(ntri).c = set_param(s1, 1, alp, bet)
 
             ' An empty field stores "", which disp_tri writes as "" into column 12.
             If o(4) <> "" Then
@@ -594,11 +594,13 @@ lbmaxError1:
                 Next j
                 For j = 0 To 2
                     x(j) = tri(i).sx2(j)
+                    x(j) = set_calcdata(x(j))
                     x(j) = set_param(x(j), 1, v, vp)
                     g_3Dgraphdata(ndisp + 1, 6 + j) = valexp(0, x(j))
                 Next j
                 For j = 0 To 2
                     x(j) = tri(i).sx3(j)
+                    x(j) = set_calcdata(x(j))
                     x(j) = set_param(x(j), 1, v, vp)
                     g_3Dgraphdata(ndisp + 1, 9 + j) = valexp(0, x(j))
                 Next j
