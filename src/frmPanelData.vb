@@ -1230,7 +1230,7 @@ ErrorHandler:
             Else
                 pp = pnorm_dist(Abs(dt))
             End If
-            g_resgriddata(i, 5) = Format(2 * pnorm_dist(Abs(dt)), "")
+            g_resgriddata(i, 5) = Format(pp, "")
             g_resgriddata(i, 6) = bpar(i) - vnorm_dist(gs_sigvalue / 2) * tc
             g_resgriddata(i, 7) = bpar(i) + vnorm_dist(gs_sigvalue / 2) * tc
         Next
@@ -1245,7 +1245,7 @@ ErrorHandler:
         Else
             pp = pnorm_dist(Abs(dt))
         End If
-        g_resgriddata(j, 5) = Format(2 * pnorm_dist(Abs(dt)), "")
+        g_resgriddata(j, 5) = Format(pp, "")
         g_resgriddata(j, 6) = bpar(0) - vnorm_dist(gs_sigvalue / 2) * tc
         g_resgriddata(j, 7) = bpar(0) + vnorm_dist(gs_sigvalue / 2) * tc
         g_resgriddata(g_resgridrow, 0) = "R"
