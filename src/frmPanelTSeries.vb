@@ -764,8 +764,8 @@ FuncError:
             Main.g_message = "目的変数をすべてにした場合は表示できません。"
         Else
             '時系列設定
-            If chkTSeries.Checked = True Or pcurrentpage <> Main.g_currentpage Then
-                If tseriesOK = 0 Then
+            If chkTSeries.Checked Then
+                If tseriesOK = 0 Or pcurrentpage <> Main.g_currentpage Then
                     MsgBox("時系列設定ボタンをクリックしてから始めて下さい。設定には多少時間がかかります。", MsgBoxStyle.Exclamation)
                     lblTSeries.Text = "未設定です。"
                     Exit Sub
@@ -833,8 +833,8 @@ FuncError:
             Main.g_message = "目的変数をすべてにした場合は表示できません。"
         Else
             '時系列設定
-            If chkTSeries.Checked = True Then
-                If tseriesOK = 0 Then
+            If chkTSeries.Checked Then
+                If tseriesOK = 0 Or pcurrentpage <> Main.g_currentpage Then
                     MsgBox("時系列設定ボタンをクリックしてから始めて下さい。設定には多少時間がかかります。", MsgBoxStyle.Exclamation)
                     lblTSeries.Text = "未設定です。"
                     Exit Sub
@@ -858,22 +858,22 @@ FuncError:
             For var = 0 To pvarnumber - 1
                 sum1 = 0
                 sum2 = 0
-                For rec = 0 To precnumber - 1
+                For rec = ptstart To precnumber - 1
                     sum1 = sum1 + panel(rec, var)
                     sum2 = sum2 + panel(rec, var) ^ 2
                 Next rec
-                mean(var) = sum1 / precnumber
+                mean(var) = sum1 / (precnumber - ptstart)
                 ' stdev holds the sample variance, not its root. The root is taken when the
                 ' correlation is formed below.
-                stdev(var) = sum2 / (precnumber - 1) - mean(var) ^ 2 * precnumber / (precnumber - 1)
+                stdev(var) = sum2 / (precnumber - ptstart - 1) - mean(var) ^ 2 * (precnumber - ptstart) / (precnumber - ptstart - 1)
             Next var
             For line = 0 To pvarnumber - 1
                 For var = 0 To pvarnumber - 1
                     sum = 0
-                    For rec = 0 To precnumber - 1
+                    For rec = ptstart To precnumber - 1
                         sum = sum + panel(rec, line) * panel(rec, var)
                     Next rec
-                    sum = sum / (precnumber - 1) - mean(line) * mean(var) * precnumber / (precnumber - 1)
+                    sum = sum / (precnumber - ptstart - 1) - mean(line) * mean(var) * (precnumber - ptstart) / (precnumber - ptstart - 1)
                     pcorrel(line, var) = sum / (stdev(line) ^ 0.5) / (stdev(var) ^ 0.5)
                 Next var
             Next line
@@ -967,9 +967,9 @@ FuncError:
             rstart = CInt(Val(txtMFirst.Text))
             driff = CInt(Val(txtMDev.Text))
             For rec = 0 To precnumber - 1
-                ' Only every driff-th label from rstart is shown. A spacing of 0 makes Mod raise,
-                ' which lands in FuncError.
-                If rec - rstart >= 0 And (rec - rstart) Mod driff = 0 Then
+                ' Only every driff-th label from rstart is shown. A spacing of 0 (a blank field) shows
+                ' no labels.
+                If driff <> 0 AndAlso rec - rstart >= 0 AndAlso (rec - rstart) Mod driff = 0 Then
                     Main.g_resgraphdata(rec + 1, 0) = gs_recname1(rec + period + (npred - 1))
                 End If
                 Main.g_resgraphdata(rec + 1, 1) = Format$(panel(rec, 0), "")
@@ -1149,7 +1149,7 @@ FuncError:
             driff = CInt(Val(txtMDev.Text))
             For rec = precnumber - ncross To precnumber - 1
                 ' Label spacing counts from the first held-out row, not from row 0.
-                If rec - rstart - (precnumber - ncross) >= 0 And (rec - rstart - (precnumber - ncross)) Mod driff = 0 Then
+                If driff <> 0 AndAlso rec - rstart - (precnumber - ncross) >= 0 AndAlso (rec - rstart - (precnumber - ncross)) Mod driff = 0 Then
                     Main.g_resgraphdata(rec + 1 - precnumber + ncross, 0) = gs_recname1(rec + period + (npred - 1))
                 End If
                 Main.g_resgraphdata(rec + 1 - precnumber + ncross, 1) = Format$(panel(rec, 0), "")
@@ -1197,7 +1197,7 @@ FuncError:
         rstart = CInt(Val(txtMFirst.Text))
         driff = CInt(Val(txtMDev.Text))
         For rec = 1 To Main.g_resgraphrow
-            If rec - rstart >= 0 And (rec - rstart) Mod driff = 0 Then
+            If driff <> 0 AndAlso rec - rstart >= 0 AndAlso (rec - rstart) Mod driff = 0 Then
                 Main.g_resgraphdata(rec, 0) = gs_recname1(rec - 1)
             End If
         Next rec
@@ -1830,6 +1830,8 @@ FuncError:
     End Function
 
     Private Sub chkTSeries_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkTSeries.CheckedChanged
+        tseriesOK = 0
+        lblTSeries.Text = "未設定です。"
         If chkTSeries.Checked Then
             lblPBand.Enabled = True
             txtPBand.Enabled = True
