@@ -105,8 +105,8 @@ ErrorHandler:
         On Error GoTo ErrorHandler
         g_message = "このデータではグラフィックエディタへの出力はできません。(cmdGOutput)"
 
-        ' A page with as many rows as columns is left alone without a message.
-        If g_rownumber(g_currentpage) = g_colnumber(g_currentpage) Then Exit Sub
+        ' A page with as many rows as columns has no layout columns, so it shows the message.
+        If g_rownumber(g_currentpage) = g_colnumber(g_currentpage) Then GoTo ErrorHandler
 
         gr_rownumber = g_rownumber(g_currentpage)
         gr_colnumber = g_colnumber(g_currentpage)
@@ -598,7 +598,7 @@ ErrorHandler:
         Dim ret As Integer
 
         ret = set_grdata()
-        If ret = 1 Then Exit Sub
+        If ret = 1 Then GoTo ErrorHandler
 
         ' Every recursive walk, including decomp2 and decomp3, assumes this check passed. With a
         ' cycle they would recurse without end.
