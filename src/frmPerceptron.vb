@@ -642,11 +642,11 @@ catchError:
                 buffer = txtFunc.Lines(i)
                 buffer = DelSpace(buffer)
                 buffer = UCase(buffer)
-                ' Blank lines and lines starting with "#" are ignored. Kept lines are passed on as
-                ' typed.
+                ' Blank lines and lines starting with "#" are ignored. Kept lines are passed on
+                ' without spaces or a leading "y=".
                 If buffer <> "" And SLeft(buffer, 1) <> "#" Then
                     If SLeft(buffer, 2) = "Y=" Then buffer = SRight(buffer, Len(buffer) - 2)
-                    f_data(k) = txtFunc.Lines(i)
+                    f_data(k) = buffer
                     k = k + 1
                 End If
             Next i
@@ -1147,7 +1147,7 @@ catchError:
         g_message = "タイマー処理に問題があります。"
 
         flag = disp_perceptron()
-        If flag = 1 Then GoTo catchError
+        If flag = 1 Then Exit Sub
 
         Exit Sub
 
