@@ -879,9 +879,16 @@ L1:
 
         ' sinterval is the number of recorded intervals. tim cycles from 1 to sinterval - 3. For
         ' example, tdiv 10000 and dmes 10 give 1000, so tim runs 1 to 997 and then wraps.
-        sinterval = tdiv \ dmes
-        disp_result2()
-        tim = (tim + 1) Mod (sinterval - 2)
+        sinterval = dispno - 1
+        ' A view closed by the user is not an error; the check below stops the timer then.
+        If disp_result2() = 1 And Not IsNothing(g_frmView3D) Then
+            graphdisp = 0
+            Timer1.Stop()
+            Timer1.Enabled = False
+            MsgBox(g_message, MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
+        tim = (tim + 1) Mod Math.Max(sinterval - 2, 1)
         ' tim is kept from returning to 0, because 0 would make disp_result2 dispose of the view
         ' and rebuild it on every wrap.
         If tim = 0 Then tim = 1

@@ -207,6 +207,26 @@ Public Class ScienceTests
     End Sub
 
     <Fact>
+    Public Sub PlanetAnimationPlaysTwoRecordedIntervals()
+        App.Run(Sub()
+                    g_frmMDIAnalysis.M_A_E_P_Planet.PerformClick()
+                    g_frmPlanet.chkAnim.Checked = True
+                    g_frmPlanet.txtDiv.Text = "10"
+                    g_frmPlanet.txtMes.Text = "5"
+                    g_frmPlanet.cmdAnim.PerformClick()
+                    Dim limit = DateTime.Now.AddSeconds(2)
+                    Do While DateTime.Now < limit
+                        Application.DoEvents()
+                    Loop
+                    ' 10 steps recorded every 5: samples 0 to 2. The animation keeps showing the sun
+                    ' and the earth up to sample 1, two rows each.
+                    Assert.Equal(4, g_3Dgraphrow)
+                    g_frmPlanet.cmdStop.PerformClick()
+                End Sub)
+        Assert.Empty(App.Messages)
+    End Sub
+
+    <Fact>
     Public Sub MotionOfPointMassesFollowsTheOscillator()
         App.Run(Sub()
                     g_frmMDIAnalysis.M_A_E_P_MotionEq.PerformClick()
