@@ -257,10 +257,10 @@ ErrorHandler:
                         pcont(i).rmsopt = (pcont(i).dopt ^ 2 / 3 + ((pcont(i).nopt + 1) / 2 + pcont(i).tlag) * pcont(i).dopt ^ 2 / pcont(i).uopt) ^ 0.5
                         pcont(i).cpopt = 2 * pcont(i).delta / 6 / pcont(i).rmsopt
                     Else
-                        pcont(i).rms0 = (pcont(i).d0 ^ 2 / 3 + ((pcont(i).n0 + 1) / 2 + pcont(i).tlag) * pcont(i).d0 ^ 2 / pcont(i).u0) ^ 0.5
+                        pcont(i).rms0 = (pcont(i).d0 ^ 2 * (1 + 3 * alpha ^ 2) / 3 + ((pcont(i).n0 + 1) / 2 + pcont(i).tlag) * (1 + alpha ^ 2) * pcont(i).d0 ^ 2 / pcont(i).u0) ^ 0.5
                         ' For [0,Δ] the tolerance width is Δ alone.
                         pcont(i).cp0 = pcont(i).delta / 6 / pcont(i).rms0
-                        pcont(i).rmsopt = (pcont(i).dopt ^ 2 / 3 + ((pcont(i).nopt + 1) / 2 + pcont(i).tlag) * pcont(i).dopt ^ 2 / pcont(i).uopt) ^ 0.5
+                        pcont(i).rmsopt = (pcont(i).dopt ^ 2 * (1 + 3 * alpha ^ 2) / 3 + ((pcont(i).nopt + 1) / 2 + pcont(i).tlag) * (1 + alpha ^ 2) * pcont(i).dopt ^ 2 / pcont(i).uopt) ^ 0.5
                         pcont(i).cpopt = pcont(i).delta / 6 / pcont(i).rmsopt
                     End If
                 Else
@@ -274,10 +274,10 @@ ErrorHandler:
                         pcont(i).cpopt = 2 * pcont(i).delta / 6 / pcont(i).rmsopt
                         pcont(i).bratioopt = (pcont(i).bstd / pcont(i).rmsopt) ^ 2
                     Else
-                        pcont(i).rms0 = (pcont(i).d0 ^ 2 / 3 + ((pcont(i).n0 + 1) / 2 + pcont(i).tlag) * pcont(i).d0 ^ 2 / pcont(i).u0 + pcont(i).bstd ^ 2) ^ 0.5
+                        pcont(i).rms0 = (pcont(i).d0 ^ 2 * (1 + 3 * alpha ^ 2) / 3 + ((pcont(i).n0 + 1) / 2 + pcont(i).tlag) * (1 + alpha ^ 2) * pcont(i).d0 ^ 2 / pcont(i).u0 + pcont(i).bstd ^ 2) ^ 0.5
                         pcont(i).cp0 = pcont(i).delta / 6 / pcont(i).rms0
                         pcont(i).bratio0 = (pcont(i).bstd / pcont(i).rms0) ^ 2
-                        pcont(i).rmsopt = (pcont(i).dopt ^ 2 / 3 + ((pcont(i).nopt + 1) / 2 + pcont(i).tlag) * pcont(i).dopt ^ 2 / pcont(i).uopt + pcont(i).bstd ^ 2) ^ 0.5
+                        pcont(i).rmsopt = (pcont(i).dopt ^ 2 * (1 + 3 * alpha ^ 2) / 3 + ((pcont(i).nopt + 1) / 2 + pcont(i).tlag) * (1 + alpha ^ 2) * pcont(i).dopt ^ 2 / pcont(i).uopt + pcont(i).bstd ^ 2) ^ 0.5
                         pcont(i).cpopt = pcont(i).delta / 6 / pcont(i).rmsopt
                         pcont(i).bratioopt = (pcont(i).bstd / pcont(i).rmsopt) ^ 2
                     End If

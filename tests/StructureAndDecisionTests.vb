@@ -105,6 +105,14 @@ Public Class StructureAndDecisionTests
                 End Sub)
         Assert.Equal(134.164, Cell(0, 1), 3)
         Assert.Equal(3.112, Cell(1, 1), 3)
+        ' [0,Δ] with alpha 1.5: RMS^2 = 25*(1+3*2.25)/3 + 301.5*(1+2.25)*25/1200 = 84.997, the
+        ' variance the quality loss 80/100*84.997 = 67.998 is taken from, so RMS = 9.219.
+        App.Run(Sub()
+                    g_frmQCOnLine.rdb0PDelta.Checked = True
+                    g_frmQCOnLine.cmdRun.PerformClick()
+                End Sub)
+        Assert.Equal(67.998, Double.Parse(App.ResultCell("品質損失/個", 0)), 3)
+        Assert.Equal(9.219, Double.Parse(App.ResultCell("RMS", 0)), 3)
     End Sub
 
     <Fact>
