@@ -133,6 +133,8 @@ errhand:
         Exit Sub
 
 errhand:
+        If g_frmQDAText IsNot Nothing Then g_frmQDAText.rtbCode.WordWrap = True
+        rtfdata.Dispose()
         MsgBox(g_message, MsgBoxStyle.Exclamation)
 
     End Sub
@@ -189,6 +191,8 @@ errhand:
         Exit Sub
 
 errhand:
+        codedata.Dispose()
+        rtfdata.Dispose()
         MsgBox(g_message, MsgBoxStyle.Exclamation)
 
     End Sub
