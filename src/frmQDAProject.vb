@@ -335,8 +335,9 @@ L0:
         trvCode.Nodes(0).Name = "f" & Format(g_tvnode, "")
         g_tvnode = g_tvnode + 1
 
-        ' Only the data tree history is seeded here.
+        ' Both tree histories are seeded here.
         currentdata = 0 : lastdata = 0 : set_prevdata(0)
+        currentcode = 0 : lastcode = 0 : set_prevdata(1)
 
         g_prjfolder = "" : g_prjfile = "" : g_prjpath = ""
         Me.Text = "NewProject.prj"
@@ -377,7 +378,9 @@ L0:
         g_prjfile = SRight(g_prjpath, Len(g_prjpath) - k)
         Dim emsgflag As Integer = 0
         If g_rtfdno > 0 Then
-            g_rtfdata(i).data.Dispose()
+            For i = 0 To g_rtfdno - 1
+                g_rtfdata(i).data.Dispose()
+            Next i
         End If
         ' The file layout is the node count, one line of comma-separated names, count rows of
         ' comma-separated 0/1 parent flags, then the same three parts for the code tree. Input
@@ -455,6 +458,7 @@ L0:
         set_codetree()
         trvCode.SelectedNode = trvCode.Nodes(0)
         currentdata = 0 : lastdata = 0
+        currentcode = 0 : lastcode = 0
         ' The loaded trees become the first snapshots in both histories.
         set_prevdata(0) : set_prevdata(1)
         ' node_sort with mode 1 does not sort by name. It only regroups each folder's children:
@@ -536,7 +540,7 @@ L0:
         FileClose(1)
         ' Unsaved editor text is copied into its document slot before the documents are written.
         If IsNothing(g_frmQDAText) = False Then
-            If g_frmQDAText.tchanged = True Then
+            If g_frmQDAText.tchanged = True And g_crtfno >= 0 Then
                 g_rtfdata(g_crtfno).data.Rtf = g_frmQDAText.rtbData.Rtf
                 g_rtfdata(g_crtfno).changed = True
             End If
@@ -579,6 +583,7 @@ L0:
         Else
             Exit Sub
         End If
+        Dim oldfolder As String = g_prjfolder
         Dim k As Integer : k = InStrRev(g_prjpath, "\") : g_prjfolder = SLeft(g_prjpath, k)
         g_prjfile = SRight(g_prjpath, Len(g_prjpath) - k)
         get_rtfdata(trvData.Nodes(0), 0)
@@ -623,14 +628,14 @@ L0:
         Next i
         FileClose(1)
         Me.Text = g_prjfile
-        ' Only changed documents are written, into the newly chosen folder; unchanged ones are not
-        ' copied there.
-        If g_frmQDAText.tchanged = True Then
+        ' Changed documents are written into the chosen folder, and every document is written
+        ' there when the folder differs from the previous one.
+        If IsNothing(g_frmQDAText) = False AndAlso g_frmQDAText.tchanged = True AndAlso g_crtfno >= 0 Then
             g_rtfdata(g_crtfno).data.Rtf = g_frmQDAText.rtbData.Rtf
             g_rtfdata(g_crtfno).changed = True
         End If
         For i = 0 To g_rtfdno - 1
-            If g_rtfdata(i).changed = True Then
+            If g_rtfdata(i).changed = True Or g_prjfolder <> oldfolder Then
                 g_rtfdata(i).data.SaveFile(g_prjfolder & g_rtfdata(i).fname)
             End If
         Next i
@@ -765,7 +770,7 @@ L1:
         If trv.Focused = False Then
             Exit Sub
         End If
-        If trv.SelectedNode.Text = trv.Nodes(0).Name Then
+        If trv.SelectedNode.Name = trv.Nodes(0).Name Then
             g_message = "ルートフォルダは消せません。"
             GoTo L0
         End If
@@ -1449,6 +1454,15 @@ L0:
             If modkey <> Keys.Control Then
                 ' A TreeNode can sit in only one collection, so a moved node is taken out before
                 ' it is added under the target. A copy leaves the original in place.
+                ' A node is not moved under one of its own descendants.
+                Dim anode As TreeNode = pnode
+                Do While IsNothing(anode) = False
+                    If anode Is selnode Then
+                        g_qdadragmode = 0
+                        Exit Sub
+                    End If
+                    anode = anode.Parent
+                Loop
                 trv.Nodes.Remove(selnode)
             End If
             If modkey = Keys.Control Then
@@ -1652,7 +1666,6 @@ L0:
         If pnode.IsExpanded = False Then
             pnode.Toggle()
         End If
-        set_prevdata(0)
         Exit Sub
 
 L0:
@@ -1670,6 +1683,7 @@ L0:
         End If
 
         node_sort(trvData.SelectedNode, 0)
+        set_prevdata(0)
 
         Exit Sub
 L0:
@@ -1686,6 +1700,7 @@ L0:
         End If
 
         node_sort(trvCode.SelectedNode, 0)
+        set_prevdata(1)
 
         Exit Sub
 L0:
