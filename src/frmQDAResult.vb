@@ -45,7 +45,7 @@ Public Class frmQDAResult
 
     Private Sub rtbData_MouseDoubleClick(sender As Object, e As MouseEventArgs) Handles rtbData.MouseDoubleClick
 
-        ' Any runtime error ends the handler silently at L0.
+        ' Any runtime error ends the handler at L0, which shows the prepared message.
         On Error GoTo L0
 
         g_message = "ファイルの表示に問題があります。"
@@ -59,7 +59,7 @@ Public Class frmQDAResult
         pos2 = InStr(idx, rtbData.Text, "】", CompareMethod.Text)
 
         ' When no closing bracket follows, pos2 is 0, so the handler exits without searching.
-        If pos1 >= pos2 Then
+        If pos1 = 0 OrElse pos1 >= pos2 OrElse InStr(pos1 + 1, rtbData.Text, "】", CompareMethod.Text) <> pos2 Then
             Exit Sub
         End If
 
@@ -74,6 +74,7 @@ Public Class frmQDAResult
 
         Exit Sub
 L0:
+        MsgBox(g_message)
     End Sub
 
     Private Sub M_E_ACopy_Click(sender As Object, e As EventArgs) Handles M_E_ACopy.Click
@@ -96,7 +97,11 @@ L0:
 
     Private Sub M_E_Paste_Click(sender As Object, e As EventArgs) Handles M_E_Paste.Click
 
-        rtbData.SelectedRtf = CStr(Clipboard.GetData(DataFormats.Rtf))
+        If Clipboard.ContainsData(DataFormats.Rtf) Then
+            rtbData.SelectedRtf = CStr(Clipboard.GetData(DataFormats.Rtf))
+        ElseIf Clipboard.ContainsText() Then
+            rtbData.SelectedText = Clipboard.GetText()
+        End If
 
     End Sub
 End Class

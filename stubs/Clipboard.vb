@@ -47,6 +47,15 @@ Namespace Global.System.Windows.Forms
             Return ""
         End Function
 
+        Public Shared Function ContainsData(ByVal format As String) As Boolean
+            Take()
+            Return held.GetDataPresent(format)
+        End Function
+
+        Public Shared Function ContainsText() As Boolean
+            Return GetText() <> ""
+        End Function
+
         ' A copy of the picture held, or Nothing when none is.
         Public Shared Function GetImage() As Image
             Take()
