@@ -110,6 +110,7 @@ Public Class frmQDASearch
                         ' Turns wrapping off so GetLineFromCharIndex counts text lines rather than
                         ' wrapped display lines; it is turned back on below.
                         g_rtfdata(j).data.WordWrap = 0
+                        If ny + 1 >= ndmax Then ndmax = ndmax * 2 : ReDim Preserve totstring(ndmax)
                         totstring(ny) = "" & vbLf & "【" & g_rtfsname(i) & "】"
                         ny = ny + 1
                         startr = 0
@@ -131,7 +132,10 @@ Public Class frmQDASearch
                                             nn = 1 : Exit For
                                         End If
                                     Next nq
-                                    If nn = 0 Then instring(startr) = ny1 : startr = startr + 1
+                                    If nn = 0 Then
+                                        If startr > UBound(instring) Then ReDim Preserve instring(startr * 2)
+                                        instring(startr) = ny1 : startr = startr + 1
+                                    End If
                                     ' The next search starts at the end of the current line, so
                                     ' each line is found at most once per term. On the last line
                                     ' GetFirstCharIndexFromLine returns -1, and the loop ends.
@@ -157,6 +161,7 @@ Public Class frmQDASearch
                             instring(nchar) = dddstring(nchar) '切り換えしてソートして結果をもどす
                         Next nchar
 
+                        If ny + 2 * startr > ndmax Then ndmax = ny + 2 * startr + ndmax : ReDim Preserve totstring(ndmax)
                         For nchar = 0 To startr - 1
                             ' Shows 1-based line numbers, e.g. index 0 prints "1 行目".
                             totstring(ny) = Format(instring(nchar) + 1, "") & " 行目"
@@ -250,7 +255,7 @@ ErrorHandler:
         End If
 
         If Not IsNothing(g_frmQDAText) Then
-            If g_frmQDAText.tchanged Then g_rtfdata(g_crtfno).data.Rtf = g_frmQDAText.rtbData.Rtf : g_rtfdata(g_crtfno).changed = True
+            If g_crtfno >= 0 And g_frmQDAText.tchanged Then g_rtfdata(g_crtfno).data.Rtf = g_frmQDAText.rtbData.Rtf : g_rtfdata(g_crtfno).changed = True
         End If
         Dim pnode As TreeNode
         pnode = g_frmQDAProject.trvData.SelectedNode
@@ -307,7 +312,7 @@ ErrorHandler:
                         kchar = InStr(1, wstr, kck1, vbTextCompare)  '大文字・小文字は区別せず
                         ipncorus = InStr(1, wstr, kck2, vbTextCompare)  '大文字・小文字は区別せず
                         Do While kchar > 0 And ipncorus > kchar
-                            wstr = SLeft(wstr, kchar - 1) & SRight(wstr, Len(wstr) - ipncorus - Len(kck2))
+                            wstr = SLeft(wstr, kchar - 1) & SRight(wstr, Len(wstr) - ipncorus - Len(kck2) + 1)
                             ipncorus = InStr(kchar, wstr, kck2, vbTextCompare)  '大文字・小文字は区別せず
                             ' Searching again from kchar is enough, because the text before the
                             ' cut is unchanged.
