@@ -254,18 +254,18 @@ ErrHandler:
             If startl < Len(rtbData.Text) - 1 Then
                 ' The block is gone, so the search resumes from startl.
                 startl = rtbData.Find(selcodein, startl, RichTextBoxFinds.None)
-                endl = rtbData.Find(selcodeout, startl, RichTextBoxFinds.None)
+                endl = rtbData.Find(selcodeout, Math.Max(startl, 0), RichTextBoxFinds.None)
             Else
                 Exit Do
             End If
 
         Loop
 
-        selline = rtbCode.Find(selcode)
+        selline = InStr(1, vbLf & rtbCode.Text, vbLf & selcode & vbLf) - 1
         rtbCode.Text = SLeft(rtbCode.Text, selline) & SRight(rtbCode.Text, Len(rtbCode.Text) - selline - Len(selcode) - 1)
         set_prevdata()
         ' Keeps the project copy in step with the edited text.
-        g_rtfdata(g_crtfno).data.Rtf = rtbData.Rtf
+        If g_crtfno >= 0 Then g_rtfdata(g_crtfno).data.Rtf = rtbData.Rtf
 
         Exit Sub
 
@@ -311,7 +311,11 @@ ErrHandler:
             End If
         End If
 
-        rtbData.LoadFile(g_path)
+        If System.IO.Path.GetExtension(g_path) = ".txt" Then
+            rtbData.LoadFile(g_path, RichTextBoxStreamType.PlainText)
+        Else
+            rtbData.LoadFile(g_path)
+        End If
         ' LoadFile raises TextChanged, so the flag is reset after it.
         tchanged = False
         g_crtfname = g_file
@@ -656,7 +660,7 @@ ErrHandler:
         ' Refreshes the code list, then copies the result into the project entry for this
         ' document.
         set_codedata()
-        g_rtfdata(g_crtfno).data.Rtf = rtbData.Rtf
+        If g_crtfno >= 0 Then g_rtfdata(g_crtfno).data.Rtf = rtbData.Rtf
         mycode_add = 0
         Exit Function
 
@@ -684,9 +688,10 @@ ErrHandler:
         oldlen = 0
         length = 0
 
-        ' Find selects the first match in the list, so SelectedText overwrites it with the new
+        ' The matching line of the list is selected, so SelectedText overwrites it with the new
         ' name.
-        rtbCode.Find(g_code, 0, RichTextBoxFinds.None)
+        istart = InStr(1, vbLf & rtbCode.Text, vbLf & g_code & vbLf) - 1
+        If istart >= 0 Then rtbCode.Select(istart, Len(g_code))
         rtbCode.SelectedText = g_editcode
         rtbtemp = New System.Windows.Forms.RichTextBox
         'Ver2は、file内にstartcodeがない場合でもコード名を変える。vb6V2
@@ -733,7 +738,7 @@ ErrHandler:
             rtbData.SelectedRtf = rtbtemp.SelectedRtf
         End If
         rtbtemp.Dispose()
-        g_rtfdata(g_crtfno).data.Rtf = rtbData.Rtf
+        If g_crtfno >= 0 Then g_rtfdata(g_crtfno).data.Rtf = rtbData.Rtf
         mycode_replace = 0
         Exit Function
 
@@ -786,7 +791,11 @@ ErrHandler:
 
     Private Sub M_E_Paste_Click(sender As Object, e As EventArgs) Handles M_E_Paste.Click
         set_prevdata()
-        rtbData.SelectedRtf = Clipboard.GetData(DataFormats.Rtf)
+        If Clipboard.ContainsData(DataFormats.Rtf) Then
+            rtbData.SelectedRtf = Clipboard.GetData(DataFormats.Rtf)
+        Else
+            rtbData.SelectedText = Clipboard.GetText()
+        End If
     End Sub
 
     Private Sub M_C_Edit_Click(sender As Object, e As EventArgs) Handles M_C_Edit.Click
@@ -854,14 +863,14 @@ ErrHandler:
             rtbData.SelectedRtf = ""
             If startl < Len(rtbData.Text) - 1 Then
                 startl = rtbData.Find(selcodein, startl, RichTextBoxFinds.None)
-                endl = rtbData.Find(selcodeout, startl, RichTextBoxFinds.None)
+                endl = rtbData.Find(selcodeout, Math.Max(startl, 0), RichTextBoxFinds.None)
             Else
                 Exit Do
             End If
         Loop
 
         set_prevdata()
-        g_rtfdata(g_crtfno).data.Rtf = rtbData.Rtf
+        If g_crtfno >= 0 Then g_rtfdata(g_crtfno).data.Rtf = rtbData.Rtf
 
         Exit Sub
 
@@ -934,10 +943,12 @@ ErrHandler:
         g_frmQDAResult = New frmQDAResult
         g_frmQDAResult.rtbData.Rtf = rtbtemp.Rtf
         g_frmQDAResult.Text = "元文書"
+        rtbtemp.Dispose()
 
         Exit Sub
 
 ErrHandler:
+        rtbtemp.Dispose()
         MsgBox(g_message, MsgBoxStyle.Exclamation)
     End Sub
 
@@ -963,7 +974,7 @@ ErrHandler:
         End If
         currentdata = currentdata + 1
 
-        For i = currentdata + 1 To lastdata
+        For i = currentdata To lastdata
             prevdata(i).Dispose()
         Next
 
@@ -990,7 +1001,7 @@ ErrHandler:
         'A new routine by vb6V2.
 
         Dim i As Integer
-        If lastdata > 0 Then
+        If Not IsNothing(prevdata) Then
             For i = startdata To lastdata
                 prevdata(i).Dispose()
             Next i
@@ -1006,7 +1017,7 @@ ErrHandler:
     Private Sub M_E_Backward_Click(sender As Object, e As EventArgs) Handles M_E_Backward.Click
         'A new routine by vb6V2.
 
-        If currentdata <= startdata Then
+        If currentdata <= startdata And Not datachanged Then
             Exit Sub
         End If
 
@@ -1032,6 +1043,7 @@ ErrHandler:
     Private Sub M_E_Forward_Click(sender As Object, e As EventArgs) Handles M_E_Forward.Click
         'A new routine by vb6V2.
 
+        set_prevdata()
         If currentdata >= lastdata Then
             Exit Sub
         End If
