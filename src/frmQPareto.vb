@@ -468,6 +468,7 @@ ErrorHandler:
 
     Private Sub cmdCont_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCont.Click
         On Error GoTo ErrorHandler
+        g_message = "分割表の作成に問題があります。"
         ' Checked before building data, so a wrong selection never reaches stat_makedata.
         If (gs_pvarnumber <> 1) And (gs_pvarnumber <> 2) Then
             g_message = "変数を１つか２つ選んで下さい。"
@@ -553,8 +554,8 @@ ErrorHandler:
         g_frmResultGrid = New frmResultGrid
         Exit Sub
 ErrorHandler:
-        ' A fixed message is shown here, and g_message is ignored even when set above.
-        MsgBox("分割表の作成に問題があります。", MsgBoxStyle.Exclamation)
+        ' The current g_message is shown here, either the default or a more specific one set above.
+        MsgBox(g_message, MsgBoxStyle.Exclamation)
     End Sub
 
 End Class
