@@ -553,7 +553,7 @@ L1:
             io = io + (win * lo) ^ i / fact(i)
         Next i
         If qmax < qinf Then
-            no = qmax + 1
+            no = qmax + win
             po = (1 - lo) / ((1 - lo) * io + (win * lo) ^ win / fact(win) * (lo - lo ^ (no - win + 1)))
         Else
             po = (1 - lo) / ((1 - lo) * io + (win * lo) ^ win / fact(win) * lo)
@@ -632,6 +632,9 @@ L1:
                     pri3 = pwin - 1
                     For j = pknum To pri3
                         winin(j) = 0
+                        If serv(j, i - 1) = 0 Then
+                            winout(j) = 0
+                        End If
                     Next j
                 End If
                 ' Rates change with the schedule, so the deterministic spacing is recomputed every
@@ -913,7 +916,7 @@ L0:
 			For i = 0 To num - 1
 				queue(i, 0) = 0
 			Next i
-			k = qinit / num
+			k = qinit \ num
 			j = qinit Mod num
 			For i = 0 To num - 1
 				serv(i, 0) = k
@@ -1037,6 +1040,7 @@ L0:
 		
 		Exit Sub
 L0: 
+		MsgBox(g_message, MsgBoxStyle.Exclamation)
 	End Sub
 	
 	Private Sub frmQueue_Closed(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Closed

@@ -83,6 +83,24 @@ Public Class ORDecisionTests
     End Sub
 
     <Fact>
+    Public Sub QueueShowsTheTheoreticalValuesOfTwoWindowsWithALimitedLine()
+        ' M/M/2 with one waiting place (K = 3), arrival 3, service 4: rho = 0.375, a = 0.75,
+        ' P0 = 1 / (1 + 0.75 + 0.28125 + 0.28125 * 0.375) = 0.4680, Lq = P0 * 0.28125 * 0.375 = 0.0494,
+        ' idle = 1 - P0 * 0.28125 * 1.375 = 0.819.
+        App.Run(Sub()
+                    App.Menu("M_A_O_Queue").PerformClick()
+                    g_frmQueue.rdArrival2.Checked = True
+                    g_frmQueue.rdService2.Checked = True
+                    g_frmQueue.txtWin.Text = "2"
+                    g_frmQueue.chkQmax.Checked = True
+                    g_frmQueue.txtQmax.Text = "1"
+                    g_frmQueue.cmdRun.PerformClick()
+                End Sub)
+        Assert.Matches("待ち数平均　 = [0-9.]+ +理論値 = 0\.0494", App.ResultText())
+        Assert.Matches("窓口空き確率 = [0-9.]+ +理論値 = 0\.819", App.ResultText())
+    End Sub
+
+    <Fact>
     Public Sub InventorySimulationAveragesItsOrders()
         App.Run(Sub()
                     App.Menu("M_A_O_Inventory").PerformClick()
