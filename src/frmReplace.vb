@@ -79,7 +79,7 @@ Friend Class frmReplace
 							st1 = change_string(repc, wildcard11, g_wild)
 							st2 = change_string(repc2, wildcard11, g_wild)
 							' Under Option Compare Text this search ignores case.
-							int_Len = InStr(1, st, st1)
+							int_Len = InStr(ASTA_Point, st, st1)
 							' Splice example: st "abcde", st1 "c", st2 "XY" gives int_Len 3, keeps
 							' "ab" and "de", result "abXYde".
 							st = SLeft(st, int_Len - 1) & st2 & SRight(st, Len(st) - (int_Len - 1) - Len(st1))

@@ -536,6 +536,21 @@ Public Class GridEditorTests
     End Sub
 
     <Fact>
+    Public Sub PartReplaceByALongerTextHoldingItChangesEachPlaceOnce()
+        App.Run(Sub()
+                    App.TypeSheet({{"", "w"}, {"a", "aba"}, {"b", "c"}})
+                    g.MTS_Replace.PerformClick()
+                    SelectCells(0, 0, 1, 0)
+                    g_frmReplace.optMode2.Checked = True
+                    g_frmReplace.txtRep1.Text = "a"
+                    g_frmReplace.txtRep2.Text = "aa"
+                    g_frmReplace.cmdOK.PerformClick()
+                    g_frmReplace.Close()
+                    Assert.Equal(",w / a,aabaa / b,c", Shown())
+                End Sub)
+    End Sub
+
+    <Fact>
     Public Sub KeyJoinMatchesRowsOfTwoColumnGroupsByKey()
         App.Run(Sub()
                     App.TypeSheet({{"", "k1", "v1", "k2", "v2"}, {"a", "1", "p", "2", "x"}, {"b", "2", "q", "3", "y"}, {"c", "3", "r", "4", "z"}})
