@@ -242,8 +242,8 @@ exitsub:
 
         Call setstatic(0)
 
-        ' A saved count of 0 or less is shown as 3.
-        If pointcol <= 0 Then pointcol = 3
+        ' A negative saved count is shown as 3.
+        If pointcol < 0 Then pointcol = 3
 
         txtPointCol.Text = Format(pointcol, "")
         chkPercent.CheckState = checkpercent
@@ -281,7 +281,7 @@ exitsub:
         Me.AcceptButton = cmdRefresh '2006.7.27
     End Sub
 
-    Private Sub optFormat1_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles optFormat1.CheckedChanged
+    Private Sub optFormat1_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles optFormat1.CheckedChanged, optFormat3.CheckedChanged
         lblPoint.Enabled = False
         lblPoint2.Enabled = False
         txtPointCol.Enabled = False
@@ -300,10 +300,10 @@ exitsub:
     End Sub
 
     Private Sub optFormat3_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles optFormat4.CheckedChanged
-        lblPoint.Enabled = True
-        lblPoint2.Enabled = True
-        txtPointCol.Enabled = True
-        chkPercent.Enabled = True
+        lblPoint.Enabled = False
+        lblPoint2.Enabled = False
+        txtPointCol.Enabled = False
+        chkPercent.Enabled = False
         lblFrac.Enabled = True
         txtFrac.Enabled = True
     End Sub
