@@ -219,7 +219,7 @@ Partial Friend Class frmResultGraph
                 ' In this mode the stored expression is used as is; otherwise it is stripped
                 ' of spaces, upper-cased and converted by set_expr.
                 If graph_invPorland = 1 Then
-                    exptext(0) = lltext
+                    exptext(i) = lltext
                 Else
                     lltext = DelSpace(lltext)
                     lltext = UCase(lltext)
@@ -291,7 +291,7 @@ Partial Friend Class frmResultGraph
             mybrush.Color = Main.g_color(0)
             varxi = 500.0# : varyi = 950.0#
             Dim cm_szX As Single = gtextwidth(graph_comment, myfont.Size) / 2
-            mygx = varxi * xratio - cm_szX / 2 : mygy = varyi * yratio
+            mygx = varxi * xratio - cm_szX : mygy = varyi * yratio
             gimage.DrawString(graph_comment, myfont, mybrush, mygx, mygy)
             ' Cleared after drawing, so the title appears only on this draw unless it is set
             ' again.
