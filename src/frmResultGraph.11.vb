@@ -78,7 +78,7 @@ Partial Friend Class frmResultGraph
 				yfirst = graph_double(0)
 				ylast = graph_double(1)
 				ydiv = graph_double(2)
-				ynd = CInt((minvalue - maxvalue) / ydiv)
+				ynd = CInt((ylast - yfirst) / ydiv)
 			End If
 		ElseIf gs_axismode = 1 Then 
 			yfirst = gs_first(1)
@@ -415,7 +415,7 @@ ErrorHandler:
 			value_y = d_div * maxor_value + minv(1)
 			For i = 1 To divcount
 				value_r = minv(0) + (i * div_value)
-				interceptY = (value_x - reqpoint(0)) ^ 2
+				interceptY = (value_r - reqpoint(0)) ^ 2
 				d_div = System.Math.Exp(-interceptY / (pband ^ 2) / (localdev ^ 2))
 				minor_value = d_div * maxor_value + minv(1)
 				height = 100 + (value_x - minv(0)) / (maxv(0) - minv(0)) * 800
