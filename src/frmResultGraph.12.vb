@@ -80,6 +80,7 @@ On Error GoTo L0
 
         Exit Sub
 L0:
+        If Not mybrush Is Nothing Then mybrush.Color = oldcolor
 
     End Sub
 
