@@ -67,20 +67,20 @@ Partial Friend Class frmResultGraph
         Dim talabel() As String
         Dim tgelem() As Integer
 
-        ReDim talabel(nplabels - 1)
-        ReDim tgelem(nplabels - 1)
+        ReDim talabel(nplabels - 1 - gelem)
+        ReDim tgelem(nplabels - 1 - gelem)
 
-        For i As Integer = 0 To nplabels - 1
+        For i As Integer = 0 To nplabels - 1 - gelem
             talabel(i) = alabel(i)
         Next
 
-        cl = Mutil.str_bubble_sort(nplabels, talabel, tgelem, 0)
+        cl = Mutil.str_bubble_sort(nplabels - gelem, talabel, tgelem, 0)
 
         If (cl = 1) Then
             GoTo err_
         End If
 
-        For i As Integer = 0 To nplabels - 1
+        For i As Integer = 0 To nplabels - 1 - gelem
             alabel(i) = talabel(i)
         Next
 
@@ -589,7 +589,7 @@ Partial Friend Class frmResultGraph
             End If
 
             For m = 0 To nplabels - 1
-                If (ncase(m) = 1) Then
+                If (ncase(m) <= 2) Then
                     Continue For
                 End If
                 mypen.Color = g_selcolor((m + 1) Mod 16, g_currentpattern)
@@ -604,8 +604,8 @@ Partial Friend Class frmResultGraph
 
                 ' Residual variance about the fitted line, with n - 2 degrees of freedom.
                 dx2(m) = dx2(m) / (ncase(m) - 2)
-                ' Turns the population variance of x into the n - 1 form.
-                b20 = sp(m, 0) * ncase(m) / (ncase(m) - 1)
+                ' Turns the population variance of x into the sum of squared deviations.
+                b20 = sp(m, 0) * ncase(m)
                 For k = 0 To 1
                     ' Each band is drawn as 50 segments across the group's x range. (1 - 2*k)
                     ' gives the upper band for k = 0 and the lower band for k = 1.
