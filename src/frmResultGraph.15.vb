@@ -509,7 +509,7 @@ Partial Friend Class frmResultGraph
             mybrush.Color = g_color(0)
             Dim valx As Single
             valx = CSng(gtextwidth(graph_comment, myfont.Size) / 2)
-            mygx = x * xratio - valx / 2
+            mygx = x * xratio - valx
             mygy = y * yratio
             gimage.DrawString(graph_comment, myfont, mybrush, mygx, mygy)
 
