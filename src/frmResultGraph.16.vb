@@ -73,11 +73,11 @@ Partial Friend Class frmResultGraph
 					For k = 0 To nrow - 1
 						If CStr(data(k, i)) <> "" Then
 							For m = 0 To np - 1
-								' Bins are half-open, [dm, dn). For example, min 0 and max 10 give
-								' [0,2), [2,4), and so on.
+								' Bins are half-open, [dm, dn), except the last, which also takes the
+								' maximum. For example, min 0 and max 10 give [0,2), [2,4), and so on.
 								dm = min(i) + m * (max(i) - min(i)) / np
 								dn = min(i) + (m + 1) * (max(i) - min(i)) / np
-								If data(k, i) >= dm And data(k, i) < dn Then
+								If data(k, i) >= dm And (data(k, i) < dn Or m = np - 1) Then
 									ind(m) = ind(m) + 1
 									Exit For
 								End If
@@ -498,10 +498,10 @@ ERR_:
 
 
 		disp_histogram = 0
-		g_message = "ヒストグラムの描画に問題があります。(disp_histogram)"
 		Exit Function
 		
 ERR_: 
+		g_message = "ヒストグラムの描画に問題があります。(disp_histogram)"
 		disp_histogram = 1
 	End Function
 	
@@ -639,10 +639,10 @@ ERR_:
 		Next
 
 		disp_histogramx = 0
-		g_message = "不均一ヒストグラムの描画に問題があります。(disp_histogramx)"
 		Exit Function
 		
 ERR_: 
+		g_message = "不均一ヒストグラムの描画に問題があります。(disp_histogramx)"
 		disp_histogramx = 1
 	End Function
 End Class
