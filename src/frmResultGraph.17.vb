@@ -652,11 +652,13 @@ ErrorHandler:
             For j = 0 To g_resgraphcol - 1 Step 1
                 'Xの描画範囲算定
                 xleft = 100 + (i + item_dis) * xlabeldiv + (j + 0.1) * ylabeldiv
+                If CStr(newsdata(i + 1, j + 1)) = "" Then Continue For
                 yitem = newsdata(i + 1, j + 1)
                 ' Percent mode requires non-negative values.
                 If graph_percent = 1 And yitem < 0 Then
                     g_message = "パーセント表示では負の値は扱えません。"
-                    GoTo ErrorHandler
+                    disp_bar = 1
+                    Exit Function
                 End If
                 ybartop = ybottom - (yitem - yfirst) / (ylast - yfirst) * (ybottom - 100)
                 ybarbase = yright

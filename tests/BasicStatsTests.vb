@@ -508,6 +508,21 @@ Public Class BasicStatsTests
     End Sub
 
     <Fact>
+    Public Sub BarGraphOnALogAxisLeavesOutAZero()
+        App.Run(Sub()
+                    App.TypeSheet(Columns({"x"}, {"10"}, {"0"}, {"100"}))
+                    g_frmMDIAnalysis.MASG_SGraph2D.PerformClick()
+                    App.ChooseVariables(1)
+                    g_frmSt_Graph.cmdSet.PerformClick()
+                    g_frmSt_Graph.cmbGraph.Text = "棒グラフ"
+                    g_frmSt_Graph.cmdGraph.PerformClick()
+                    g_frmResultGraph.M_S_Log.PerformClick()
+                End Sub)
+        ' the 0 has no logarithm: its bar is left out and the other two are drawn
+        Assert.All(App.Messages, Sub(m) Assert.Equal("編集中のグリッドデータを保存しますか？", m))
+    End Sub
+
+    <Fact>
     Public Sub ThreeDimensionalGraphIsDrawn()
         App.Run(Sub()
                     App.TypeSheet(Columns({"x", "y", "z"}, {"1", "2", "3"}, {"2", "4", "1"}, {"3", "5", "2"}))
