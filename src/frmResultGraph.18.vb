@@ -344,7 +344,7 @@ L1:
             n = n + 1
         Loop
 
-        If graph_percent = 0 Or temp > (1 + g_err0) Then 'パーセントグラフに属する場合yfirstは0,ylast =1,ydiv=0.1
+        If graph_percent = 0 Or y > (1 + g_err0) Then 'パーセントグラフに属する場合yfirstは0,ylast =1,ydiv=0.1
             yfirst = 0
             ylast = temp
         Else '%表示の場合   1以下。すなわちパーセントグラフに属する場合
@@ -361,7 +361,7 @@ L1:
         ' Stores the step and top actually used, so later reads of gs_width(1) and gs_last(1) see
         ' these instead of the unset marker.
         gs_width(1) = ratio
-        gs_last(1) = y
+        gs_last(1) = ylast
 
 
         If graph_notes = 0 Then 'ユーザー変更
@@ -444,7 +444,8 @@ L1:
                 y = y2 + g_resgraphdata(j + 1, i + 1)
                 If graph_percent = 1 And g_resgraphdata(j + 1, i + 1) < 0 Then
                     g_message = "パーセント表示では負の値は扱えません。"
-                    GoTo L1
+                    disp_bar2 = 1
+                    Exit Function
                 End If
                 ' y2 is the running total below this segment and y the total above it. The mapping
                 ' assumes yfirst is 0.
