@@ -412,8 +412,9 @@ Partial Module Mutil
             If Double.IsNaN(cval2.x) Then GoTo L1
             l = InStr(1, st, " ", CompareMethod.Text)
         Loop
-        ' The result is whatever is left on top of the stack.
+        ' The result is whatever is left on top of the stack; an empty stack gives the error value.
         j = cpop(cval2)
+        If j <> 0 Then GoTo L1
         If Double.IsNaN(cval2.x) Or Double.IsInfinity(cval2.x) Then GoTo L1
         cvalexp = cval2
         Exit Function
