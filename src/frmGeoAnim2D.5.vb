@@ -632,10 +632,10 @@ L1:
 			spoint(0) = SRight(spoint(0), Len(spoint(0)) - p0)
 		Next 
 		p = p + 1
-		' Polar form becomes Cartesian text: "(2,T)" gives "2*COS(T)" and "2*SIN(T)".
+		' Polar form becomes Cartesian text: "(2,T)" gives "(2)*COS(T)" and "(2)*SIN(T)".
 		If coord = 1 Then
-			stmp(0) = sp(0) & "*COS(" & sp(1) & ")"
-			stmp(1) = sp(0) & "*SIN(" & sp(1) & ")"
+			stmp(0) = "(" & sp(0) & ")*COS(" & sp(1) & ")"
+			stmp(1) = "(" & sp(0) & ")*SIN(" & sp(1) & ")"
 			sp(0) = stmp(0)
 			sp(1) = stmp(1)
 		End If
