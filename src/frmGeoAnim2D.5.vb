@@ -676,6 +676,7 @@ L1:
 			Next 
 			sexp = set_expr(spoint(1))
 			sexp = setvar(sexp)
+			sexp = set_param(sexp, fnpar, fspar, fvpar)
 			sexp = set_param(sexp, 1, ssel, xsel)
 			param1(nparam1).c = sexp
 			If spoint(2) <> "" Then
