@@ -321,7 +321,7 @@ Partial Public Class frmGeoAnim2D
             End If
         Next
         If setmode = 0 Then
-            defvar()
+            If defvar() = 1 Then GoTo label_1
         End If
 
         blackmode = 0 '	'(*** modified 2005/05/04 ***)
