@@ -60,10 +60,11 @@ Public Class frmScatFunc
                 myStr = UCase(myStr)
                 'スペースを取った後、""でない場合
                 If myStr <> "" And SLeft(myStr, 1) <> "#" Then
+                    Func(NumFunc) = Me.txtFunc.Lines(CommLine)
                     If SLeft(myStr, 2) = "Y=" Then
                         myStr = SRight(myStr, Len(myStr) - 2)
+                        Func(NumFunc) = myStr
                     End If
-                    Func(NumFunc) = Me.txtFunc.Lines(CommLine)
 
                     NumFunc = NumFunc + 1
                 End If
