@@ -348,6 +348,7 @@ L0:
 			sexp = spoint(0)
 			sexp = set_expr(sexp)
 			sexp = setvar(sexp)
+			sexp = set_param(sexp, fnpar, fspar, fvpar)
 			func(nfunc).func = set_param(sexp, 1, ssel, xsel)
 			If xy = 2 Then
 				' The leading space lets a Y at the very start count. Only a Y with spaces on both
@@ -450,6 +451,7 @@ L0:
 			sexp = spoint(0)
 			sexp = set_expr(sexp)
 			sexp = setvar(sexp)
+			sexp = set_param(sexp, fnpar, fspar, fvpar)
 			impfun(nimpfun).func = set_param(sexp, 1, ssel, xsel)
 			sexp = set_expr(spoint(1))
 			sexp = setvar(sexp)
@@ -523,6 +525,7 @@ L0:
 			sexp = spoint(0)
 			sexp = set_expr(sexp)
 			sexp = setvar(sexp)
+			sexp = set_param(sexp, fnpar, fspar, fvpar)
 			colorz(ncolorz).func = set_param(sexp, 1, ssel, xsel)
 			If spoint(1) <> "" Then
 				colorz(ncolorz).mode = Val(spoint(1))
