@@ -305,9 +305,9 @@ ErrorHandler:
 		m2 = Val(txtMDev.Text)
 		For j = 1 To g_resgraphrow 
 			' Only every m2-th record gets an axis label, counting from the 1-based position m1.
-			' With m1 = 1 and m2 = 5, labels appear at 1, 6 and 11. An m2 of 0 raises a division
-			' error, and rep_line then returns 1.
-			If ((j - m1) >= 0) And (((j - m1) Mod m2) = 0) Then
+			' With m1 = 1 and m2 = 5, labels appear at 1, 6 and 11. An m2 of 0 (a blank field)
+			' gives no labels.
+			If m2 <> 0 AndAlso ((j - m1) >= 0) AndAlso (((j - m1) Mod m2) = 0) Then
 				g_resgraphdata(j, 0) = gs_recname1(j - 1)
 			End If
 		Next 
