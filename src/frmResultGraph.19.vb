@@ -456,7 +456,8 @@ ErrorEnd:
                 pmin = g_resgraphdata(c + 1, d + 1)
                 If graph_percent = 1 And pmin < 0 Then
                     g_message = "パーセント表示では負の値は扱えません。"
-                    GoTo ErrorEnd
+                    disp_hbar = 1
+                    Exit Function
                 End If
                 bx1 = ax
                 bx2 = gx1 + (pmin - yfirst) / (ylast - yfirst) * (gx2 - gx1)
