@@ -119,10 +119,11 @@ Partial Friend Class frmResultGraph
 					xx1 = 0
 					yy1 = 0
 				End If
-				' A negative value in percent mode jumps to the error exit.
+				' A negative value in percent mode ends the drawing with its own message.
 				If (graph_percent = 1) And (a0 < 0) Then
 					g_message = "パーセント表示では負の値は扱えません。"
-					GoTo ErrHandler
+					disp_vline = 1
+					Exit Function
 				End If
 				mypen.Color = gr_color(col Mod 16)
 				mybrush.Color = gr_color(col Mod 16)
@@ -242,7 +243,6 @@ Partial Friend Class frmResultGraph
 		
 ErrHandler: 
 		disp_vline = 1
-		' This replaces any message set before the jump, including the negative-value one.
 		g_message = "横棒グラフの描画に問題があります。(disp_vline)"
 		Exit Function
 	End Function
@@ -586,7 +586,8 @@ ErrHandler:
 				datamin = a0 + g_resgraphdata(row + 1, col + 1)
 				If (graph_percent = 1) And (g_resgraphdata(row + 1, col + 1) < 0) Then
 					g_message = "パーセント表示では負の値は扱えません。"
-					GoTo ErrHandler
+					disp_hbar2 = 1
+					Exit Function
 				End If
 				' Each segment runs from the running total to the total plus this value. gmin and
 				' Abs keep the width positive when a value is negative.
