@@ -801,8 +801,8 @@ ErrHandler:
 			Exit Sub
 		End If
 
-		' Only names that pass one of these four checks are written. Any other name returns
-		' without saving or showing a message.
+		' Only names that pass one of these four checks are written. Any other name is not saved
+		' and gives a warning.
 		If buf <> "" Then
 			If UCase(SRight(buf, 3)) = "JPG" Then
 				pctGraph.Image.Save(buf, System.Drawing.Imaging.ImageFormat.Jpeg)
@@ -812,6 +812,8 @@ ErrHandler:
 				pctGraph.Image.Save(buf, System.Drawing.Imaging.ImageFormat.Bmp)
 			ElseIf UCase(SRight(buf, 3)) = "PNG" Then
 				pctGraph.Image.Save(buf, System.Drawing.Imaging.ImageFormat.Png)
+			Else
+				MsgBox(buf & "に書き込めません", MsgBoxStyle.Exclamation)
 			End If
 		End If
 		Exit Sub
