@@ -738,10 +738,8 @@ gerrcheck:
                 If grdData.SelectedCells(i).ColumnIndex > xx Then xx = grdData.SelectedCells(i).ColumnIndex
             Next
             'delete
-            For i As Integer = y To yy
-                For j As Integer = x To xx
-                    grdData.Item(j, i).Value = ""
-                Next
+            For i As Integer = 0 To cc - 1
+                grdData.SelectedCells(i).Value = ""
             Next
             g_rowcoldisp = 1
             g_togmode = 1
