@@ -307,7 +307,7 @@ Err_cmdPaste:
     Private Sub grdData_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles grdData.KeyDown
         'Delキーの押されたときを認識して,
         On Error GoTo err_Renamed
-        ' Delete blanks column 0 for every row between the first and last selected cells.
+        ' Delete blanks every selected cell of column 0.
         If e.KeyCode = Keys.Delete Then
             Dim i, Y As Integer
             Dim MaxRow, MaxCol As Integer
@@ -327,10 +327,8 @@ Err_cmdPaste:
             EdCol = 0
             ' g_togmode stays 0 only while the cells are being blanked.
             g_togmode = 0
-            For Y = BgRow To EdRow
-                For i = BgCol To EdCol
-                    grdData.Item(i, Y).Value = ""
-                Next
+            For i = 0 To MaxRow
+                grdData.SelectedCells(i).Value = ""
             Next
             g_togmode = 1
             grdData.CurrentCell = grdData.Item(BgCol, BgRow)
