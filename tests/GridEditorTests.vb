@@ -273,18 +273,13 @@ Public Class GridEditorTests
                     App.Answers.Enqueue(DialogResult.Yes)
                     g.MEA_RAdd.PerformClick()
                     Assert.Equal(AsText(Small) & " / c,7,8", Shown())
-                End Sub)
-        Assert.Equal({"範囲を拡張して貼り付けますか？", "最初の行を列名として貼り付けますか？", "最初の列を行名として貼り付けますか？"}, App.Messages.Where(Function(m) m.StartsWith("範囲") OrElse m.StartsWith("最初")).ToArray())
-    End Sub
-
-    <Fact>
-    Public Sub PasteTakesALastCellEndingInAQuoteMark()
-        App.Run(Sub()
+                    ' A last cell ending in a quote mark is taken as it is.
                     App.TypeSheet(Small) : SelectCells(0, 0, 0, 0)
                     My.Computer.Clipboard.SetText("p" & vbTab & "5""")
                     g.M_E_Paste.PerformClick()
                     Assert.Equal(",x,y / a,p,5"" / b,3,4", Shown())
                 End Sub)
+        Assert.Equal({"範囲を拡張して貼り付けますか？", "最初の行を列名として貼り付けますか？", "最初の列を行名として貼り付けますか？"}, App.Messages.Where(Function(m) m.StartsWith("範囲") OrElse m.StartsWith("最初")).ToArray())
     End Sub
 
     <Fact>
@@ -453,12 +448,7 @@ Public Class GridEditorTests
                     g_frmCalc.cmdOutput.PerformClick()
                     Assert.Equal(",x,y / a,1,10.000 / b,4,40.000 / c,7,70.000", Shown())
                     g_frmCalc.Close()
-                End Sub)
-    End Sub
-
-    <Fact>
-    Public Sub ComplexCalculationWritesATable()
-        App.Run(Sub()
+                    ' Complex numbers: i is the imaginary unit.
                     App.TypeSheet({{"", "x"}, {"a", "1"}, {"b", "4"}})
                     g_frmGridEdit.M_T_Calc.PerformClick()
                     g_frmCalc.rdbComplex.Checked = True
@@ -499,6 +489,16 @@ Public Class GridEditorTests
     <Fact>
     Public Sub SearchFindsTheCellAndReplaceAndBulkReplaceChangeIt()
         Dim found = ""
+        ' Replaces, in the selected cells, whole cells or (part) every place of what in a cell by by.
+        Dim replace = Sub(row0 As Integer, col0 As Integer, row1 As Integer, col1 As Integer, part As Boolean, what As String, by As String)
+                          g.MTS_Replace.PerformClick()
+                          SelectCells(row0, col0, row1, col1)
+                          If part Then g_frmReplace.optMode2.Checked = True
+                          g_frmReplace.txtRep1.Text = what
+                          g_frmReplace.txtRep2.Text = by
+                          g_frmReplace.cmdOK.PerformClick()
+                          g_frmReplace.Close()
+                      End Sub
         App.Run(Sub()
                     App.TypeSheet({{"", "fruit", "n"}, {"a", "apple", "4"}, {"b", "pear", "8"}, {"c", "apple", "4"}})
                     g.MTS_Search.PerformClick()
@@ -508,12 +508,7 @@ Public Class GridEditorTests
                     g_frmSearch.cmdOK.PerformClick()
                     found = g.grdData.CurrentCell.RowIndex & "," & g.grdData.CurrentCell.ColumnIndex
                     g_frmSearch.Close()
-                    g.MTS_Replace.PerformClick()
-                    SelectCells(0, 1, 2, 1)
-                    g_frmReplace.txtRep1.Text = "4"
-                    g_frmReplace.txtRep2.Text = "40"
-                    g_frmReplace.cmdOK.PerformClick()
-                    g_frmReplace.Close()
+                    replace(0, 1, 2, 1, False, "4", "40")
                     Assert.Equal(",fruit,n / a,apple,40 / b,pear,8 / c,apple,40", Shown())
                     g.MTS_AReplace.PerformClick()
                     App.ChooseVariables(1)
@@ -529,6 +524,10 @@ Public Class GridEditorTests
                     g_frmAReplace.cmdReplace.PerformClick()
                     g_frmAReplace.Close()
                     Assert.Equal(",fruit,n / a,A,40 / b,P,8 / c,A,40", Shown())
+                    ' A part replaced by a longer text that holds it changes each place once.
+                    App.TypeSheet({{"", "w"}, {"a", "aba"}, {"b", "c"}})
+                    replace(0, 0, 1, 0, True, "a", "aa")
+                    Assert.Equal(",w / a,aabaa / b,c", Shown())
                 End Sub)
         Assert.Equal("1,1", found)
         ' Searching with only one cell selected is the harmless mistake this part's code checks.
@@ -536,45 +535,22 @@ Public Class GridEditorTests
     End Sub
 
     <Fact>
-    Public Sub PartReplaceByALongerTextHoldingItChangesEachPlaceOnce()
-        App.Run(Sub()
-                    App.TypeSheet({{"", "w"}, {"a", "aba"}, {"b", "c"}})
-                    g.MTS_Replace.PerformClick()
-                    SelectCells(0, 0, 1, 0)
-                    g_frmReplace.optMode2.Checked = True
-                    g_frmReplace.txtRep1.Text = "a"
-                    g_frmReplace.txtRep2.Text = "aa"
-                    g_frmReplace.cmdOK.PerformClick()
-                    g_frmReplace.Close()
-                    Assert.Equal(",w / a,aabaa / b,c", Shown())
-                End Sub)
-    End Sub
-
-    <Fact>
     Public Sub KeyJoinMatchesRowsOfTwoColumnGroupsByKey()
+        ' Joins the groups k1,v1 and k2,v2 of the sheet by their keys; the result table as text.
+        Dim join = Function(sheet As String(,)) As String
+                       App.TypeSheet(sheet)
+                       g_frmGridEdit.MT_Join.PerformClick()
+                       App.ChooseVariables(1, 2, 3, 4)
+                       g_frmJoinData.cmdSet.PerformClick()
+                       g_frmJoinData.txtNVar.Text = "2,2"
+                       g_frmJoinData.cmdOutput.PerformClick()
+                       g_frmJoinData.Close()
+                       Return ResultGrid()
+                   End Function
         App.Run(Sub()
-                    App.TypeSheet({{"", "k1", "v1", "k2", "v2"}, {"a", "1", "p", "2", "x"}, {"b", "2", "q", "3", "y"}, {"c", "3", "r", "4", "z"}})
-                    g_frmGridEdit.MT_Join.PerformClick()
-                    App.ChooseVariables(1, 2, 3, 4)
-                    g_frmJoinData.cmdSet.PerformClick()
-                    g_frmJoinData.txtNVar.Text = "2,2"
-                    g_frmJoinData.cmdOutput.PerformClick()
-                    g_frmJoinData.Close()
-                    Assert.Equal("キー,v1,v2 / 1:1,p, / 2:2,q,x / 3:3,r,y / 4:4,,z", ResultGrid())
-                End Sub)
-    End Sub
-
-    <Fact>
-    Public Sub KeyJoinMatchesNumericKeysWrittenDifferently()
-        App.Run(Sub()
-                    App.TypeSheet({{"", "k1", "v1", "k2", "v2"}, {"a", "1.0", "p", "2", "x"}, {"b", "2", "q", "1", "y"}})
-                    g_frmGridEdit.MT_Join.PerformClick()
-                    App.ChooseVariables(1, 2, 3, 4)
-                    g_frmJoinData.cmdSet.PerformClick()
-                    g_frmJoinData.txtNVar.Text = "2,2"
-                    g_frmJoinData.cmdOutput.PerformClick()
-                    g_frmJoinData.Close()
-                    Assert.Equal("キー,v1,v2 / 1:1,p,y / 2:2,q,x", ResultGrid())
+                    Assert.Equal("キー,v1,v2 / 1:1,p, / 2:2,q,x / 3:3,r,y / 4:4,,z", join({{"", "k1", "v1", "k2", "v2"}, {"a", "1", "p", "2", "x"}, {"b", "2", "q", "3", "y"}, {"c", "3", "r", "4", "z"}}))
+                    ' Numeric keys written differently (1.0 and 1) are the same key.
+                    Assert.Equal("キー,v1,v2 / 1:1,p,y / 2:2,q,x", join({{"", "k1", "v1", "k2", "v2"}, {"a", "1.0", "p", "2", "x"}, {"b", "2", "q", "1", "y"}}))
                 End Sub)
     End Sub
 
