@@ -14,28 +14,24 @@ Public Class ORDecisionTests
 
     <Fact>
     Public Sub LinearProgrammingSolvesTheTextbookProblem()
+        Dim solve = Sub(rows As String())
+                        App.Run(Sub()
+                                    Sheet(rows)
+                                    App.Menu("M_A_O_LP").PerformClick()
+                                    g_frmLinear.cmdResult.PerformClick()
+                                End Sub)
+                    End Sub
         ' max 3x + 5y, x <= 4, 2y <= 12, 3x + 2y <= 18: x = 2, y = 6, z = 36, dual prices 0, 1.5, 1.
-        App.Run(Sub()
-                    Sheet(",x,y,comp,rhs", "obj,3,5,0,MAX", "c1,1,0,<=,4", "c2,0,2,<=,12", "c3,3,2,<=,18")
-                    App.Menu("M_A_O_LP").PerformClick()
-                    g_frmLinear.cmdResult.PerformClick()
-                End Sub)
+        solve({",x,y,comp,rhs", "obj,3,5,0,MAX", "c1,1,0,<=,4", "c2,0,2,<=,12", "c3,3,2,<=,18"})
         Assert.Equal(36, Cell(0, 1), 3)
         Assert.Equal(2, Cell(2, 0), 3)
         Assert.Equal(6, Cell(3, 0), 3)
         Assert.Equal(1.5, Cell(6, 1), 3)
         App.Run(Sub() g_frmLinear.cmdDual.PerformClick())
         Assert.Equal("MIN", App.ResultCell(0, 4))
-    End Sub
-
-    <Fact>
-    Public Sub LinearProgrammingShowsEachRowsOwnSlackAfterAnEqualityRow()
-        ' max 3x + 5y, x = 2, 2y <= 12, 3x + 2y <= 20: x = 2, y = 6; row 2 is tight, row 3 has slack 2.
-        App.Run(Sub()
-                    Sheet(",x,y,comp,rhs", "obj,3,5,0,MAX", "c1,1,0,=,2", "c2,0,2,<=,12", "c3,3,2,<=,20")
-                    App.Menu("M_A_O_LP").PerformClick()
-                    g_frmLinear.cmdResult.PerformClick()
-                End Sub)
+        ' Each row shows its own slack after an equality row. max 3x + 5y, x = 2, 2y <= 12,
+        ' 3x + 2y <= 20: x = 2, y = 6; row 2 is tight, row 3 has slack 2.
+        solve({",x,y,comp,rhs", "obj,3,5,0,MAX", "c1,1,0,=,2", "c2,0,2,<=,12", "c3,3,2,<=,20"})
         Assert.Equal(36, Cell(0, 1), 3)
         Assert.Equal({0.0, 0.0, 2.0}, {Cell(5, 0), Cell(6, 0), Cell(7, 0)})
     End Sub
@@ -80,17 +76,10 @@ Public Class ORDecisionTests
                 End Sub)
         Assert.Matches("待ち数平均　 = [0-9.]+ +理論値 = 2\.2500", App.ResultText())
         Assert.Matches("窓口空き確率 = [0-9.]+ +理論値 = 0\.250", App.ResultText())
-    End Sub
-
-    <Fact>
-    Public Sub QueueShowsTheTheoreticalValuesOfTwoWindowsWithALimitedLine()
-        ' M/M/2 with one waiting place (K = 3), arrival 3, service 4: rho = 0.375, a = 0.75,
+        ' The same rates at two windows with one waiting place (M/M/2, K = 3): rho = 0.375, a = 0.75,
         ' P0 = 1 / (1 + 0.75 + 0.28125 + 0.28125 * 0.375) = 0.4680, Lq = P0 * 0.28125 * 0.375 = 0.0494,
         ' idle = 1 - P0 * 0.28125 * 1.375 = 0.819.
         App.Run(Sub()
-                    App.Menu("M_A_O_Queue").PerformClick()
-                    g_frmQueue.rdArrival2.Checked = True
-                    g_frmQueue.rdService2.Checked = True
                     g_frmQueue.txtWin.Text = "2"
                     g_frmQueue.chkQmax.Checked = True
                     g_frmQueue.txtQmax.Text = "1"
@@ -115,12 +104,8 @@ Public Class ORDecisionTests
         Assert.True(n > 0)
         Assert.Equal(total / n, avg, 2)
         Assert.Equal("在庫シミュレーション結果", g_resgraphcaption)
-    End Sub
-
-    <Fact>
-    Public Sub InventoryFromFileTakesTheDailyFiguresAsTheyAre()
-        ' Item A on page 2 ships -, 1.5, 2.5, 3.5 a day: 3 figures, least 1.5 (shown as 2), mean
-        ' 7.5 / 3 = 2.5.
+        ' From a file the daily figures are taken as they are: item A on page 2 ships -, 1.5, 2.5, 3.5
+        ' a day: 3 figures, least 1.5 (shown as 2), mean 7.5 / 3 = 2.5.
         App.Run(Sub()
                     Sheet(",A", "発注量（定量）,50", "発注間隔（定期）,7", "欠品危険率(%),5", "調達日数平均,3", "調達日数偏差,1", "調達危険率(%),5")
                     App.Dialogs.Enqueue(Sub(f)
@@ -158,29 +143,22 @@ Public Class ORDecisionTests
 
     <Fact>
     Public Sub NashFindsThePrisonersDilemmaEquilibrium()
+        Dim solve = Sub(rows As String())
+                        App.Run(Sub()
+                                    Sheet(rows)
+                                    App.Menu("MAO_Nash").PerformClick()
+                                    g_frmNash.cmdSetMat.PerformClick()
+                                    g_frmNash.cmbMat2.Text = "B"
+                                    g_frmNash.cmdDAns.PerformClick()
+                                End Sub)
+                    End Sub
         ' A = [[3,0],[5,1]], B = [[3,5],[0,1]]: the only pure equilibrium is (row 2, column 2).
-        App.Run(Sub()
-                    Sheet(",c1,c2,c3,c4,c5", "r1,A=,3,0,,", "r2,,5,1,,", "r3,,,,,", "r4,B=,3,5,,", "r5,,0,1,,")
-                    App.Menu("MAO_Nash").PerformClick()
-                    g_frmNash.cmdSetMat.PerformClick()
-                    g_frmNash.cmbMat2.Text = "B"
-                    g_frmNash.cmdDAns.PerformClick()
-                End Sub)
+        solve({",c1,c2,c3,c4,c5", "r1,A=,3,0,,", "r2,,5,1,,", "r3,,,,,", "r4,B=,3,5,,", "r5,,0,1,,"})
         Assert.Equal("(1) , (1)", App.ResultCell(1, 1))
         Assert.Equal("3 , 3", App.ResultCell(0, 0))
-    End Sub
-
-    <Fact>
-    Public Sub NashComparesPayoffsWithoutRounding()
-        ' A's first column holds 2.6 and 2.9: only 2.9 is Player1's best reply there, so 2.6 is not
-        ' bracketed (rounded to 3 it was, as 3 is not below 2.9).
-        App.Run(Sub()
-                    Sheet(",c1,c2,c3,c4,c5", "r1,A=,2.6,0,,", "r2,,2.9,1,,", "r3,,,,,", "r4,B=,3,5,,", "r5,,0,1,,")
-                    App.Menu("MAO_Nash").PerformClick()
-                    g_frmNash.cmdSetMat.PerformClick()
-                    g_frmNash.cmbMat2.Text = "B"
-                    g_frmNash.cmdDAns.PerformClick()
-                End Sub)
+        ' Payoffs are compared without rounding. A's first column holds 2.6 and 2.9: only 2.9 is
+        ' Player1's best reply there, so 2.6 is not bracketed (rounded to 3 it was, as 3 is not below 2.9).
+        solve({",c1,c2,c3,c4,c5", "r1,A=,2.6,0,,", "r2,,2.9,1,,", "r3,,,,,", "r4,B=,3,5,,", "r5,,0,1,,"})
         Assert.Equal("2.6 , 3", App.ResultCell(0, 0))
         Assert.Equal("(2.9) , 0", App.ResultCell(1, 0))
     End Sub
@@ -203,29 +181,23 @@ Public Class ORDecisionTests
 
     <Fact>
     Public Sub AnomalyDetectionScoresByTheNormalModel()
+        Dim detect = Sub(rows As String(), columns As Integer(), method As Action)
+                         App.Run(Sub()
+                                     Sheet(rows)
+                                     App.Menu("MAOC_ADetection").PerformClick()
+                                     App.ChooseVariables(columns)
+                                     g_frmADetection.cmdSet.PerformClick()
+                                     method()
+                                 End Sub)
+                     End Sub
         ' mean 6.25, variance (divided by n) 11.4375: x = 4 scores 2.25^2 / 11.4375 = 0.443.
-        App.Run(Sub()
-                    Sheet(",x", "1,4", "2,5", "3,6", "4,5", "5,5", "6,4", "7,6", "8,15")
-                    App.Menu("MAOC_ADetection").PerformClick()
-                    App.ChooseVariables(1)
-                    g_frmADetection.cmdSet.PerformClick()
-                    g_frmADetection.cmdNDetect.PerformClick()
-                End Sub)
+        detect({",x", "1,4", "2,5", "3,6", "4,5", "5,5", "6,4", "7,6", "8,15"}, {1}, Sub() g_frmADetection.cmdNDetect.PerformClick())
         Assert.Equal(0.443, Cell(0, 0), 3)
         Assert.Equal(6.694, Cell(7, 0), 3)
-    End Sub
-
-    <Fact>
-    Public Sub AnomalyDetectionRidgeScoresARowThatTheReferenceLacks()
-        ' y = 2x + 1 exactly; the 4th row has no w, so the reference (complete rows of the page) holds
-        ' 5 rows while the selection of y and x holds 6. Ridge with the smallest eta predicts x = 4 as 9.
-        App.Run(Sub()
-                    Sheet(",y,x,w", "1,3,1,0", "2,5,2,1", "3,7,3,0", "4,9,4,", "5,11,5,1", "6,13,6,0")
-                    App.Menu("MAOC_ADetection").PerformClick()
-                    App.ChooseVariables(1, 2)
-                    g_frmADetection.cmdSet.PerformClick()
-                    g_frmADetection.cmdRidge.PerformClick()
-                End Sub)
+        ' Ridge scores a row that the reference lacks. y = 2x + 1 exactly; the 4th row has no w, so the
+        ' reference (complete rows of the page) holds 5 rows while the selection of y and x holds 6.
+        ' Ridge with the smallest eta predicts x = 4 as 9.
+        detect({",y,x,w", "1,3,1,0", "2,5,2,1", "3,7,3,0", "4,9,4,", "5,11,5,1", "6,13,6,0"}, {1, 2}, Sub() g_frmADetection.cmdRidge.PerformClick())
         Assert.Empty(App.Messages.Where(Function(m) Not m.Contains("保存しますか")))
         Assert.Equal(9, Cell(3, 0), 3)
         Assert.Equal(9, Cell(3, 1), 3)
@@ -279,17 +251,9 @@ Public Class ORDecisionTests
                 End Sub)
         Assert.Equal("0.5043", App.ResultCell(1, 1))
         Assert.Equal("0.5000", App.ResultCell(1, 0))
-    End Sub
-
-    <Fact>
-    Public Sub KSIMGraphsAPeriodThatTheIntervalDoesNotDivide()
-        ' Period 10 in steps of 0.35 gives 28 steps; with interval 1 the graph takes every third
-        ' step, rows 0, 3, ..., 27: ten rows.
+        ' A period that the interval does not divide is still graphed: period 10 in steps of 0.35 gives
+        ' 28 steps; with interval 1 the graph takes every third step, rows 0, 3, ..., 27: ten rows.
         App.Run(Sub()
-                    Sheet(",x1,x2", "init,0.5,0.5", "x1,0,0.5", "x2,0,0")
-                    App.Menu("M_A_E_KSIM").PerformClick()
-                    App.ChooseVariables(1, 2)
-                    g_frmKSIM.cmdSet.PerformClick()
                     g_frmKSIM.txtDt.Text = "0.35"
                     g_frmKSIM.cmdRun.PerformClick()
                 End Sub)
