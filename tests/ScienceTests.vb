@@ -19,11 +19,14 @@ Public Class ScienceTests
 
     <Fact>
     Public Sub InterpolationFillsTheTimeStepsLinearlyAndWithTheNaturalCubicSpline()
+        Dim open = Sub(sheet As String(,), columns As Integer())
+                       App.TypeSheet(sheet)
+                       g_frmMDIAnalysis.MA_Interpolation.PerformClick()
+                       App.ChooseVariables(columns)
+                       g_frmInterpolation.cmdSet.PerformClick()
+                   End Sub
         App.Run(Sub()
-                    App.TypeSheet(New String(,) {{"", "t", "y"}, {"1", "0", "0"}, {"2", "1", "1"}, {"3", "2", "4"}, {"4", "3", "9"}})
-                    g_frmMDIAnalysis.MA_Interpolation.PerformClick()
-                    App.ChooseVariables(1, 2)
-                    g_frmInterpolation.cmdSet.PerformClick()
+                    open(New String(,) {{"", "t", "y"}, {"1", "0", "0"}, {"2", "1", "1"}, {"3", "2", "4"}, {"4", "3", "9"}}, {1, 2})
                     g_frmInterpolation.txtDev.Text = "0.5"
                     g_frmInterpolation.cmdRun.PerformClick()
                     ' t = 1.5 lies halfway between (1, 1) and (2, 4): 2.5.
@@ -34,15 +37,9 @@ Public Class ScienceTests
                     ' and S(1.5) = 0.1 + 0.3 + 1.8 = 2.2.
                     Assert.Equal({"0.3500", "2.2000"}, {App.ResultCell(1, 1), App.ResultCell(3, 1)})
                 End Sub)
-    End Sub
-
-    <Fact>
-    Public Sub InterpolationStartsOnTheFirstTimeAndCapsASignalThatStartsLater()
+        ' The grid starts on the first time, and a signal that starts later is capped at the maximum.
         App.Run(Sub()
-                    App.TypeSheet(New String(,) {{"", "t", "a", "b"}, {"1", "1.1", "1", ""}, {"2", "1.2", "2", "5"}, {"3", "1.3", "3", "6"}, {"4", "1.4", "4", "7"}})
-                    g_frmMDIAnalysis.MA_Interpolation.PerformClick()
-                    App.ChooseVariables(1, 2, 3)
-                    g_frmInterpolation.cmdSet.PerformClick()
+                    open(New String(,) {{"", "t", "a", "b"}, {"1", "1.1", "1", ""}, {"2", "1.2", "2", "5"}, {"3", "1.3", "3", "6"}, {"4", "1.4", "4", "7"}}, {1, 2, 3})
                     g_frmInterpolation.txtMax.Text = "5.5"
                     g_frmInterpolation.cmdRun.PerformClick()
                     ' step 0.1: the grid starts on the first time 1.1, where b has no data yet; b's 6 at 1.3 is capped at 5.5
@@ -204,10 +201,7 @@ Public Class ScienceTests
                     Assert.Equal("地球", CStr(g_3Dgraphdata(500, 0)))
                     Assert.Equal({0.0, 1.0, 1.0, 0.0}, {Math.Round(Cell3D(500, 6), 3), Math.Round(Cell3D(500, 7), 3), Math.Round(Cell3D(2000, 6), 3), Math.Round(Cell3D(2000, 7), 3)})
                 End Sub)
-    End Sub
-
-    <Fact>
-    Public Sub PlanetAnimationPlaysTwoRecordedIntervals()
+        ' Animated, with two recorded intervals.
         App.Run(Sub()
                     g_frmMDIAnalysis.M_A_E_P_Planet.PerformClick()
                     g_frmPlanet.chkAnim.Checked = True
@@ -228,25 +222,25 @@ Public Class ScienceTests
 
     <Fact>
     Public Sub MotionOfPointMassesFollowsTheOscillator()
+        ' Runs the simulation without animation, after the given settings (if any), and lists its data.
+        Dim simulate = Sub(settings As Action)
+                           g_frmMDIAnalysis.M_A_E_P_MotionEq.PerformClick()
+                           g_frmMotionEq.chkAnim.Checked = False
+                           If settings IsNot Nothing Then settings()
+                           g_frmMotionEq.cmdAnim.PerformClick()
+                           g_frmMotionEq.cmdData.PerformClick()
+                       End Sub
         App.Run(Sub()
-                    g_frmMDIAnalysis.M_A_E_P_MotionEq.PerformClick()
-                    g_frmMotionEq.chkAnim.Checked = False
-                    g_frmMotionEq.cmdAnim.PerformClick()
-                    g_frmMotionEq.cmdData.PerformClick()
+                    simulate(Nothing)
                     ' ax = -x from x = 2.5 at rest: x = 2.5 cos t, vx = -2.5 sin t; at t = 3.14: -2.5000, -0.0040.
                     Assert.Equal({"3.1400", "-2.5000", "-0.0040"}, {App.ResultCell(157, 0), App.ResultCell(157, 1), App.ResultCell(157, 2)})
                 End Sub)
-    End Sub
-
-    <Fact>
-    Public Sub MotionOfPointMassesRunsWithFewerThanTwentySteps()
+        ' Fewer than twenty steps.
         App.Run(Sub()
-                    g_frmMDIAnalysis.M_A_E_P_MotionEq.PerformClick()
-                    g_frmMotionEq.chkAnim.Checked = False
-                    g_frmMotionEq.txtEnd.Text = "0.1"
-                    g_frmMotionEq.txtDiv.Text = "10"
-                    g_frmMotionEq.cmdAnim.PerformClick()
-                    g_frmMotionEq.cmdData.PerformClick()
+                    simulate(Sub()
+                                 g_frmMotionEq.txtEnd.Text = "0.1"
+                                 g_frmMotionEq.txtDiv.Text = "10"
+                             End Sub)
                     ' 10 steps of 0.01: at t = 0.1, x = 2.5 cos 0.1 = 2.4875 and vx = -2.5 sin 0.1 = -0.2496.
                     Assert.Equal({"0.1000", "2.4875", "-0.2496"}, {App.ResultCell(5, 0), App.ResultCell(5, 1), App.ResultCell(5, 2)})
                 End Sub)
@@ -300,17 +294,22 @@ Public Class ScienceTests
 
     <Fact>
     Public Sub GeometricSimulationRunsTheTypedProgram()
+        ' Types the program and plays it until a new view has opened and more() no longer holds.
+        Dim play = Function(program As String, more As Func(Of frmPSimulation, Boolean)) As frmPSimulation
+                       g_frmMDIAnalysis.M_A_E_P_PSimulation.PerformClick()
+                       Dim p = g_frmPSimulation
+                       p.txtProg.Text = program
+                       Dim before = g_frmView3D
+                       p.cmdRep.PerformClick()
+                       ' The program is read in the background; the first tick after that opens a new view.
+                       Dim limit = DateTime.Now.AddSeconds(20)
+                       Do While (g_frmView3D Is Nothing OrElse g_frmView3D Is before OrElse more(p)) AndAlso DateTime.Now < limit
+                           Application.DoEvents()
+                       Loop
+                       Return p
+                   End Function
         App.Run(Sub()
-                    g_frmMDIAnalysis.M_A_E_P_PSimulation.PerformClick()
-                    Dim p = g_frmPSimulation
-                    p.txtProg.Text = "axis" & vbCrLf & "ball (cos(time), sin(time), 0), 0.2, 255" & vbCrLf & "tri (0,0,0)-(1,0,0)-(0,1,0), 65280, 1"
-                    Dim before = g_frmView3D
-                    p.cmdRep.PerformClick()
-                    ' The program is read in the background; the first tick after that opens a new view.
-                    Dim limit = DateTime.Now.AddSeconds(20)
-                    Do While (g_frmView3D Is Nothing OrElse g_frmView3D Is before) AndAlso DateTime.Now < limit
-                        Application.DoEvents()
-                    Loop
+                    Dim p = play("axis" & vbCrLf & "ball (cos(time), sin(time), 0), 0.2, 255" & vbCrLf & "tri (0,0,0)-(1,0,0)-(0,1,0), 65280, 1", Function(sim) False)
                     ' At time 0 the ball stands at (cos 0, sin 0, 0) = (1, 0, 0) with radius 0.2; the triangle
                     ' keeps its three corners.
                     Assert.Equal(2, g_3Dgraphrow)
@@ -319,21 +318,9 @@ Public Class ScienceTests
                     Assert.True(g_frmView3D.Visible)
                     p.cmdStop.PerformClick()
                 End Sub)
-    End Sub
-
-    <Fact>
-    Public Sub GeometricSimulationMovesAHeavyParticleAtItsVelocity()
         App.Run(Sub()
-                    g_frmMDIAnalysis.M_A_E_P_PSimulation.PerformClick()
-                    Dim p = g_frmPSimulation
                     ' Mass 2, at the origin with velocity (1, 0, 0) and no force: x = t.
-                    p.txtProg.Text = "particle P,2,0,0,0,0,1,0,0" & vbCrLf & "ball (XP,YP,ZP), 0.2, 255"
-                    Dim before = g_frmView3D
-                    p.cmdRep.PerformClick()
-                    Dim limit = DateTime.Now.AddSeconds(20)
-                    Do While (g_frmView3D Is Nothing OrElse g_frmView3D Is before OrElse CDbl(App.Member(p, "tim")) < 0.5) AndAlso DateTime.Now < limit
-                        Application.DoEvents()
-                    Loop
+                    Dim p = play("particle P,2,0,0,0,0,1,0,0" & vbCrLf & "ball (XP,YP,ZP), 0.2, 255", Function(sim) CDbl(App.Member(sim, "tim")) < 0.5)
                     p.cmdStop.PerformClick()
                     ' Each tick moves the ball to where the particle is at the new time.
                     Assert.Equal(CDbl(App.Member(p, "tim")), Cell3D(1, 3), 6)
@@ -342,15 +329,19 @@ Public Class ScienceTests
 
     <Fact>
     Public Sub MeasurementAnalysisDrawsTheSignalAndReportsTheDataBetweenTheCursors()
-        Dim cells(40, 2) As String
-        cells(0, 1) = "t" : cells(0, 2) = "y"
-        For r = 1 To 40 : cells(r, 0) = CStr(r) : cells(r, 1) = CStr((r - 1) / 2) : cells(r, 2) = CStr((r - 1) Mod 5) : Next
+        ' Types n samples t = 0, 0.5, 1, ... with y(r) in rows r = 1 to n, and draws them.
+        Dim draw = Sub(n As Integer, y As Func(Of Integer, Integer))
+                       Dim cells(n, 2) As String
+                       cells(0, 1) = "t" : cells(0, 2) = "y"
+                       For r = 1 To n : cells(r, 0) = CStr(r) : cells(r, 1) = CStr((r - 1) / 2) : cells(r, 2) = CStr(y(r)) : Next
+                       App.TypeSheet(cells)
+                       g_frmMDIAnalysis.MA_Signal.PerformClick()
+                       App.ChooseVariables(1, 2)
+                       g_frmMGraph.cmdSet.PerformClick()
+                       g_frmMGraph.cmdGraph.PerformClick()
+                   End Sub
         App.Run(Sub()
-                    App.TypeSheet(cells)
-                    g_frmMDIAnalysis.MA_Signal.PerformClick()
-                    App.ChooseVariables(1, 2)
-                    g_frmMGraph.cmdSet.PerformClick()
-                    g_frmMGraph.cmdGraph.PerformClick()
+                    draw(40, Function(r) (r - 1) Mod 5)
                     ' Times 0, 0.5, ..., 19.5: a sampling period of 0.5 and all 40 samples shown.
                     Assert.Equal("標本周期：0.50000", g_frmMGraph.lblPeriod.Text.Trim())
                     Assert.Equal("40", g_frmMGraph.txtDispNo.Text)
@@ -365,20 +356,9 @@ Public Class ScienceTests
                     ' mean 40/21 = 1.9048, population sd sqrt(120/21 - (40/21)^2) = 1.4444.
                     Assert.Equal({"5", "15", "10.0000", "21", "0", "4", "1.9048", "1.4444"}, Enumerable.Range(0, 8).Select(Function(r) App.ResultCell(r, 0)).ToArray())
                 End Sub)
-    End Sub
-
-    <Fact>
-    Public Sub MeasurementAnalysisDrawsAShortSignal()
-        Dim cells(10, 2) As String
-        cells(0, 1) = "t" : cells(0, 2) = "y"
-        For r = 1 To 10 : cells(r, 0) = CStr(r) : cells(r, 1) = CStr((r - 1) / 2) : cells(r, 2) = CStr(r Mod 3) : Next
         Dim shown = ""
         App.Run(Sub()
-                    App.TypeSheet(cells)
-                    g_frmMDIAnalysis.MA_Signal.PerformClick()
-                    App.ChooseVariables(1, 2)
-                    g_frmMGraph.cmdSet.PerformClick()
-                    g_frmMGraph.cmdGraph.PerformClick()
+                    draw(10, Function(r) r Mod 3)
                     shown = g_frmMGraph.txtDispNo.Text
                 End Sub)
         ' ten samples, fewer than the 21 that the time-axis check reads, are drawn all the same
