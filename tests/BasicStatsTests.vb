@@ -495,30 +495,24 @@ Public Class BasicStatsTests
 
     <Fact>
     Public Sub SummaryGraphIsDrawn()
-        App.Run(Sub()
-                    App.TypeSheet(Columns({"x", "y"}, {"1", "2"}, {"2", "4"}, {"3", "5"}))
-                    g_frmMDIAnalysis.MASG_SGraph2D.PerformClick()
-                    App.ChooseVariables(1, 2)
-                    g_frmSt_Graph.cmdSet.PerformClick()
-                    g_frmSt_Graph.cmdGraph.PerformClick()
-                End Sub)
+        ' types the sheet, chooses the columns and draws the graph (of the kind given, or the first)
+        Dim draw = Sub(sheet As String(,), columns As Integer(), kind As String)
+                       App.TypeSheet(sheet)
+                       g_frmMDIAnalysis.MASG_SGraph2D.PerformClick()
+                       App.ChooseVariables(columns)
+                       g_frmSt_Graph.cmdSet.PerformClick()
+                       If kind IsNot Nothing Then g_frmSt_Graph.cmbGraph.Text = kind
+                       g_frmSt_Graph.cmdGraph.PerformClick()
+                   End Sub
+        App.Run(Sub() draw(Columns({"x", "y"}, {"1", "2"}, {"2", "4"}, {"3", "5"}), {1, 2}, Nothing))
         Assert.All(App.Messages, Sub(m) Assert.Equal("編集中のグリッドデータを保存しますか？", m))
         ' record 3 of x, y drawn at (3, 5)
         Assert.Equal({"x", "y", "3", "5"}, {CStr(g_resgraphdata(0, 1)), CStr(g_resgraphdata(0, 2)), CStr(g_resgraphdata(3, 1)), CStr(g_resgraphdata(3, 2))})
-    End Sub
-
-    <Fact>
-    Public Sub BarGraphOnALogAxisLeavesOutAZero()
+        ' a bar graph on a log axis: the 0 has no logarithm, its bar is left out and the other two are drawn
         App.Run(Sub()
-                    App.TypeSheet(Columns({"x"}, {"10"}, {"0"}, {"100"}))
-                    g_frmMDIAnalysis.MASG_SGraph2D.PerformClick()
-                    App.ChooseVariables(1)
-                    g_frmSt_Graph.cmdSet.PerformClick()
-                    g_frmSt_Graph.cmbGraph.Text = "棒グラフ"
-                    g_frmSt_Graph.cmdGraph.PerformClick()
+                    draw(Columns({"x"}, {"10"}, {"0"}, {"100"}), {1}, "棒グラフ")
                     g_frmResultGraph.M_S_Log.PerformClick()
                 End Sub)
-        ' the 0 has no logarithm: its bar is left out and the other two are drawn
         Assert.All(App.Messages, Sub(m) Assert.Equal("編集中のグリッドデータを保存しますか？", m))
     End Sub
 
@@ -559,29 +553,26 @@ Public Class BasicStatsTests
 
     <Fact>
     Public Sub DistributionFitGivesTheSampleStatistics()
+        ' types the column x and sets it as the job's variable
+        Dim load = Sub(values As String())
+                       App.TypeSheet(Column("x", values))
+                       g_frmMDIAnalysis.MASU_DistFit.PerformClick()
+                       App.ChooseVariables(1)
+                       g_frmDistFit.cmdSet.PerformClick()
+                   End Sub
         App.Run(Sub()
-                    App.TypeSheet(Column("x", "4", "6", "5", "7", "8"))
-                    g_frmMDIAnalysis.MASU_DistFit.PerformClick()
-                    App.ChooseVariables(1)
-                    g_frmDistFit.cmdSet.PerformClick()
+                    load({"4", "6", "5", "7", "8"})
                     g_frmDistFit.cmdStat.PerformClick()
                 End Sub)
         ' mean 6, variance over n 10/5 = 2
         Assert.Equal("6.000", App.ResultCell(2, 0))
         Assert.Equal("2.000", App.ResultCell(3, 0))
-    End Sub
-
-    <Fact>
-    Public Sub DistributionFitEstimatesTheLogNormalSigma()
+        ' the log-normal estimate: ln x = 0, 2.3026, 4.6052: m = 2.3026, s = sqrt(2 * 2.3026^2 / 3) = 1.8800
         App.Run(Sub()
-                    App.TypeSheet(Column("x", "1", "10", "100"))
-                    g_frmMDIAnalysis.MASU_DistFit.PerformClick()
-                    App.ChooseVariables(1)
-                    g_frmDistFit.cmdSet.PerformClick()
+                    load({"1", "10", "100"})
                     g_frmDistFit.cmbSample.Text = "対数正規分布"
                     g_frmDistFit.BtnLHE.PerformClick()
                 End Sub)
-        ' ln x = 0, 2.3026, 4.6052: m = 2.3026, s = sqrt(2 * 2.3026^2 / 3) = 1.8800
         Assert.Equal(2.3026, Double.Parse(g_frmDistFit.txtParam1.Text), 3)
         Assert.Equal(1.88, Double.Parse(g_frmDistFit.txtParam2.Text), 3)
     End Sub
@@ -614,10 +605,7 @@ Public Class BasicStatsTests
         Assert.Equal("0.000", App.ResultCell(2, 0))
         Assert.Equal("18.000", App.ResultCell(3, 0))
         Assert.Equal("4.243", App.ResultCell(4, 0))
-    End Sub
-
-    <Fact>
-    Public Sub McmcChainRepeatsItsPointWhenAProposalIsRejected()
+        ' a chain of 40 draws written to the grid
         Dim draws(39) As String
         App.Run(Sub()
                     App.TypeSheet(Column("x", Enumerable.Repeat("0", 40).ToArray()))

@@ -55,15 +55,19 @@ Public Class GraphsAndEditorsTests
     Public Sub GraphicEditorTakesTheGridSavesOpensAndGivesItBack()
         Dim file = Path.Combine(Dir, "g.txt"), image = Path.Combine(Dir, "g.png")
         Dim back = "", shown As Size, differs = 0
+        ' types the sheet, has the editor take it from the grid and saves the diagram as this file
+        Dim drawAndSave = Sub(cells As String(,), saveAs As String)
+                              App.TypeSheet(cells)
+                              g_frmMDIAnalysis.M_O_Graphic.PerformClick()
+                              g_frmGraphEdit.M_E_fromGrid.PerformClick()
+                              App.PickFile(g_frmGraphEdit.SaveFileDialog1, saveAs)
+                              g_frmGraphEdit.M_F_Save.PerformClick()
+                          End Sub
         App.Run(Sub()
-                    App.TypeSheet(New String(,) {
+                    drawAndSave(New String(,) {
                         {"", "A", "B", "種類", "順番", "Left", "Top", "Width", "Height", "Value"},
                         {"A", "", "p;22;0;0;1;0.5", "1", "0", "10", "20", "60", "30", ""},
-                        {"B", "", "", "2", "1", "200", "20", "60", "30", ""}})
-                    g_frmMDIAnalysis.M_O_Graphic.PerformClick()
-                    g_frmGraphEdit.M_E_fromGrid.PerformClick()
-                    App.PickFile(g_frmGraphEdit.SaveFileDialog1, file)
-                    g_frmGraphEdit.M_F_Save.PerformClick()
+                        {"B", "", "", "2", "1", "200", "20", "60", "30", ""}}, file)
                     App.PickFile(g_frmGraphEdit.SaveFileDialog1, image)
                     g_frmGraphEdit.M_F_GSave.PerformClick()
                     shown = g_frmGraphEdit.pctGraph.Image.Size
@@ -86,20 +90,13 @@ Public Class GraphsAndEditorsTests
         End Using
         ' コピー gives the drawing that was saved
         Assert.Equal(0, differs)
-    End Sub
-
-    <Fact>
-    Public Sub GraphicEditorOverwritesItsOwnFileAfterAFileItCannotRead()
-        Dim file = Path.Combine(Dir, "own.txt"), other = Path.Combine(Dir, "other.txt")
+        ' after a file it cannot read, 上書き保存 writes the diagram back to its own file
+        Dim own = Path.Combine(Dir, "own.txt"), other = Path.Combine(Dir, "other.txt")
         IO.File.WriteAllLines(other, {"2,1,1", "notes"})
         App.Run(Sub()
-                    App.TypeSheet(New String(,) {
+                    drawAndSave(New String(,) {
                         {"", "A", "種類", "順番", "Left", "Top", "Width", "Height", "Value"},
-                        {"A", "", "1", "0", "10", "20", "60", "30", ""}})
-                    g_frmMDIAnalysis.M_O_Graphic.PerformClick()
-                    g_frmGraphEdit.M_E_fromGrid.PerformClick()
-                    App.PickFile(g_frmGraphEdit.SaveFileDialog1, file)
-                    g_frmGraphEdit.M_F_Save.PerformClick()
+                        {"A", "", "1", "0", "10", "20", "60", "30", ""}}, own)
                     App.PickFile(g_frmGraphEdit.OpenFileDialog1, other)
                     g_frmGraphEdit.M_F_Open.PerformClick()
                     g_frmGraphEdit.M_F_ASave.PerformClick()
@@ -107,7 +104,7 @@ Public Class GraphsAndEditorsTests
         Assert.Contains(other & "を読めません", App.Messages)
         ' 上書き保存 writes the diagram back to its own file and leaves the unreadable one as it was
         Assert.Equal({"2,1,1", "notes"}, IO.File.ReadAllLines(other))
-        Assert.Equal("1,1,8", IO.File.ReadAllLines(file, System.Text.Encoding.Default)(0))
+        Assert.Equal("1,1,8", IO.File.ReadAllLines(own, System.Text.Encoding.Default)(0))
     End Sub
 
     <Fact>

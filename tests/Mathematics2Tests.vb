@@ -112,27 +112,23 @@ Public Class Mathematics2Tests
 
     <Fact>
     Public Sub DifferentialEquationSolutionAtOne()
+        ' opens the job, loads the equation, solves it and shows the solution
+        Dim solve = Sub(equation As String)
+                        g_frmMDIAnalysis.M_A_T_DiffEq.PerformClick()
+                        g_frmDiffEq.txtEquation.Text = equation
+                        g_frmDiffEq.cmdLoad.PerformClick()
+                        g_frmDiffEq.cmdISolve.PerformClick()
+                        g_frmDiffEq.cmdIDisp.PerformClick()
+                    End Sub
         App.Run(Sub()
-                    g_frmMDIAnalysis.M_A_T_DiffEq.PerformClick()
-                    g_frmDiffEq.txtEquation.Text = "dif1(y,x)+y-sin(x)=0" & vbCrLf & "@y=5"
-                    g_frmDiffEq.cmdLoad.PerformClick()
-                    g_frmDiffEq.cmdISolve.PerformClick()
-                    g_frmDiffEq.cmdIDisp.PerformClick()
+                    solve("dif1(y,x)+y-sin(x)=0" & vbCrLf & "@y=5")
                     ' y' + y = sin x, y(0) = 5: y = (sin x - cos x)/2 + 5.5 e^-x, y(1) = 0.1506 + 2.0233 = 2.1739 (x = 1 is sample 101 of 0..10)
                     Assert.Equal(1.0, CDbl(g_resgraphdata(101, 1)), 6)
                     Assert.Equal(2.1739, CDbl(g_resgraphdata(101, 2)), 4)
                 End Sub)
         Assert.Empty(App.Messages)
-    End Sub
-
-    <Fact>
-    Public Sub DifferentialEquationWithoutAStartConditionStartsAtZero()
         App.Run(Sub()
-                    g_frmMDIAnalysis.M_A_T_DiffEq.PerformClick()
-                    g_frmDiffEq.txtEquation.Text = "dif1(y,x)-1=0"
-                    g_frmDiffEq.cmdLoad.PerformClick()
-                    g_frmDiffEq.cmdISolve.PerformClick()
-                    g_frmDiffEq.cmdIDisp.PerformClick()
+                    solve("dif1(y,x)-1=0")
                     ' no @ line: y starts at 0, and y' = 1 gives y(1) = 1 (sample 101 of 0..10)
                     Assert.Equal(1.0, CDbl(g_resgraphdata(101, 2)), 6)
                 End Sub)
@@ -163,11 +159,15 @@ Public Class Mathematics2Tests
 
     <Fact>
     Public Sub SpaceParametricIntegralGivesTheHelixLength()
+        ' opens the job and types the three coordinates and the range of u, from 0
+        Dim enter = Sub(integrand As String, maxU As String)
+                        g_frmMDIAnalysis.MATI_IntegralR3D.PerformClick()
+                        g_frmIntegralR3D.txtIntegrand.Text = integrand
+                        g_frmIntegralR3D.txtMin1.Text = "0"
+                        g_frmIntegralR3D.txtMax1.Text = maxU
+                    End Sub
         App.Run(Sub()
-                    g_frmMDIAnalysis.MATI_IntegralR3D.PerformClick()
-                    g_frmIntegralR3D.txtIntegrand.Text = "cos(u)" & vbCrLf & "sin(u)" & vbCrLf & "u"
-                    g_frmIntegralR3D.txtMin1.Text = "0"
-                    g_frmIntegralR3D.txtMax1.Text = "2*pi"
+                    enter("cos(u)" & vbCrLf & "sin(u)" & vbCrLf & "u", "2*pi")
                     g_frmIntegralR3D.rdbdl.Checked = True
                     g_frmIntegralR3D.cmdCalc.PerformClick()
                     ' one turn of the helix (cos u, sin u, u): 2*pi*sqrt(2) = 8.8858
@@ -178,15 +178,8 @@ Public Class Mathematics2Tests
                     Assert.True(g_frmView3D.Visible)
                 End Sub)
         Assert.Empty(App.Messages)
-    End Sub
-
-    <Fact>
-    Public Sub SpaceParametricVolumeCountsASurfaceThroughTheOrigin()
         App.Run(Sub()
-                    g_frmMDIAnalysis.MATI_IntegralR3D.PerformClick()
-                    g_frmIntegralR3D.txtIntegrand.Text = "sin(u)*cos(v)" & vbCrLf & "sin(u)*sin(v)" & vbCrLf & "1-cos(u)"
-                    g_frmIntegralR3D.txtMin1.Text = "0"
-                    g_frmIntegralR3D.txtMax1.Text = "pi"
+                    enter("sin(u)*cos(v)" & vbCrLf & "sin(u)*sin(v)" & vbCrLf & "1-cos(u)", "pi")
                     g_frmIntegralR3D.txtMin2.Text = "0"
                     g_frmIntegralR3D.txtMax2.Text = "2*pi"
                     g_frmIntegralR3D.rdbdv.Checked = True

@@ -27,24 +27,19 @@ Public Class MathematicsTests
 
     <Fact>
     Public Sub SimpleCalculationEvaluatesTheTypedExpression()
+        ' opens the job, types the expression, calculates and gives the result shown
+        Dim calc = Function(expression As String)
+                       g_frmMDIAnalysis.M_A_T_ECalc.PerformClick()
+                       g_frmECalc.txtCalc.Text = expression
+                       g_frmECalc.cmdCalc.PerformClick()
+                       Return Val(g_frmECalc.txtResult.Text)
+                   End Function
         App.Run(Sub()
-                    g_frmMDIAnalysis.M_A_T_ECalc.PerformClick()
-                    g_frmECalc.txtCalc.Text = "2^10+16^0.5"
-                    g_frmECalc.cmdCalc.PerformClick()
                     ' 1024 + 4
-                    Assert.Equal(1028.0, Val(g_frmECalc.txtResult.Text))
+                    Assert.Equal(1028.0, calc("2^10+16^0.5"))
                 End Sub)
-    End Sub
-
-    <Fact>
-    Public Sub SimpleCalculationSubtractsAfterANumberInENotation()
-        App.Run(Sub()
-                    g_frmMDIAnalysis.M_A_T_ECalc.PerformClick()
-                    g_frmECalc.txtCalc.Text = "(1.5E-3-1)*1000"
-                    g_frmECalc.cmdCalc.PerformClick()
-                    ' (0.0015 - 1) * 1000
-                    Assert.Equal(-998.5, Val(g_frmECalc.txtResult.Text))
-                End Sub)
+        ' a minus after a number in E notation subtracts: (0.0015 - 1) * 1000
+        App.Run(Sub() Assert.Equal(-998.5, calc("(1.5E-3-1)*1000")))
     End Sub
 
     <Fact>

@@ -115,20 +115,15 @@ Public Class MultivariateTests
 
     <Fact>
     Public Sub MultidimensionalScalingRebuildsTheDistances()
-        RunJob(Triangle, Function() g_frmMDIAnalysis.MAMC_MDScaling, Function() g_frmMDScaling, {1, 2, 3}, "cmdMDS")
+        Dim scale = Sub(cells As String(,)) RunJob(cells, Function() g_frmMDIAnalysis.MAMC_MDScaling, Function() g_frmMDScaling, {1, 2, 3}, "cmdMDS")
         Dim d = Function(p As String, q As String) Math.Sqrt((Num(p, 0) - Num(q, 0)) ^ 2 + (Num(p, 1) - Num(q, 1)) ^ 2)
+        scale(Triangle)
         Assert.Equal(3.0, d("A", "B"), 2)
         Assert.Equal(4.0, d("A", "C"), 2)
         Assert.Equal(5.0, d("B", "C"), 2)
-    End Sub
-
-    <Fact>
-    Public Sub MultidimensionalScalingAveragesUnequalMirrorCells()
         ' A-B is given as 2 above the diagonal and 4 below it: their mean 3 is used (not "24" / 2 = 12),
         ' so the triangle 3, 4, 5 comes back.
-        Dim cells = New String(,) {{"", "A", "B", "C"}, {"A", "0", "2", "4"}, {"B", "4", "0", "5"}, {"C", "4", "5", "0"}}
-        RunJob(cells, Function() g_frmMDIAnalysis.MAMC_MDScaling, Function() g_frmMDScaling, {1, 2, 3}, "cmdMDS")
-        Dim d = Function(p As String, q As String) Math.Sqrt((Num(p, 0) - Num(q, 0)) ^ 2 + (Num(p, 1) - Num(q, 1)) ^ 2)
+        scale(New String(,) {{"", "A", "B", "C"}, {"A", "0", "2", "4"}, {"B", "4", "0", "5"}, {"C", "4", "5", "0"}})
         Assert.Equal(3.0, d("A", "B"), 2)
     End Sub
 

@@ -61,36 +61,31 @@ Public Class StructureAndDecisionTests
 
     <Fact>
     Public Sub DecisionTreeChoosesTheBetterExpectedValue()
+        ' types the tree as a sheet and runs the job on the grid
+        Dim decide = Sub(rows As String())
+                         App.Run(Sub()
+                                     Sheet(rows)
+                                     App.Menu("M_A_E_DTree").PerformClick()
+                                     g_frmDTree.rdbGrid.Checked = True
+                                     g_frmDTree.cmdRun.PerformClick()
+                                 End Sub)
+                     End Sub
         ' D chooses between the chance node C (0.3 * 100 + 0.7 * 0 = 30) and the constant 20: C, 30.
-        App.Run(Sub()
-                    Sheet(",D,C,K1,K2,K3,flag,c7,c8,c9,c10,c11,value",
-                          "D,,a;0,,,b;0,6,,,,,,",
-                          "C,,,p;0.3,q;0.7,,17,,,,,,",
-                          "100,,,,,,9,,,,,,",
-                          "0,,,,,,9,,,,,,",
-                          "20,,,,,,9,,,,,,")
-                    App.Menu("M_A_E_DTree").PerformClick()
-                    g_frmDTree.rdbGrid.Checked = True
-                    g_frmDTree.cmdRun.PerformClick()
-                End Sub)
+        decide({",D,C,K1,K2,K3,flag,c7,c8,c9,c10,c11,value",
+                "D,,a;0,,,b;0,6,,,,,,",
+                "C,,,p;0.3,q;0.7,,17,,,,,,",
+                "100,,,,,,9,,,,,,",
+                "0,,,,,,9,,,,,,",
+                "20,,,,,,9,,,,,,"})
         Assert.Empty(Problems())
         Assert.Contains("C: 30.000 を選択。", App.ResultText())
-    End Sub
-
-    <Fact>
-    Public Sub DecisionTreeReportsAChildThatCannotBeEvaluated()
         ' E's only option leads to the row 30, whose flag cell is empty, so E cannot be evaluated:
         ' the run stops with a message instead of taking E as worth 0 and choosing 20 for D.
-        App.Run(Sub()
-                    Sheet(",D,E,K1,K2,flag,c6,c7,c8,c9,c10,value",
-                          "D,,a;0,b;0,,6,,,,,,",
-                          "E,,,,c;50,6,,,,,,",
-                          "20,,,,,9,,,,,,",
-                          "30,,,,,,,,,,,")
-                    App.Menu("M_A_E_DTree").PerformClick()
-                    g_frmDTree.rdbGrid.Checked = True
-                    g_frmDTree.cmdRun.PerformClick()
-                End Sub)
+        decide({",D,E,K1,K2,flag,c6,c7,c8,c9,c10,value",
+                "D,,a;0,b;0,,6,,,,,,",
+                "E,,,,c;50,6,,,,,,",
+                "20,,,,,9,,,,,,",
+                "30,,,,,,,,,,,"})
         Assert.Contains("値の設定ができません。", Problems())
     End Sub
 
