@@ -882,8 +882,7 @@ ErrorHandler:
     Public Function comb(ByVal n As Integer, ByVal r As Integer) As Double
         On Error GoTo ErrorHandler
 
-        Dim tmp, tmp1, tmp2 As Double
-        Dim n_r As Integer
+        Dim tmp As Double
         Dim i As Integer
 
 
@@ -894,17 +893,6 @@ ErrorHandler:
             tmp = 1
             For i = 1 To r
                 tmp = tmp * (n - r + i) / i
-            Next i
-
-            tmp1 = 1
-            For i = 1 To r
-                tmp1 = tmp1 * i
-            Next i
-
-            n_r = n - r
-            tmp2 = 1
-            For i = 1 To n_r
-                tmp1 = tmp1 * i
             Next i
             comb = tmp
         End If
