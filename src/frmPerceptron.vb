@@ -1151,12 +1151,6 @@ catchError:
 
         Exit Sub
 
-catchError:
-
-        Timer1.Stop()
-
-        MsgBox(g_message, MsgBoxStyle.Exclamation)
-
     End Sub
 
 End Class
