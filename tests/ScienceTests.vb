@@ -300,6 +300,9 @@ Public Class ScienceTests
                        Dim p = g_frmPSimulation
                        p.txtProg.Text = program
                        Dim before = g_frmView3D
+                       ' Ticks a second apart, so that a slow first tick (it opens the view) is not followed by
+                       ' a second one before the loop below sees the view.
+                       p.Timer1.Interval = 1000
                        p.cmdRep.PerformClick()
                        ' The program is read in the background; the first tick after that opens a new view.
                        Dim limit = DateTime.Now.AddSeconds(20)
