@@ -135,7 +135,8 @@ Partial Friend Class frmResultGraph
                 ' already on the image when it jumps out.
                 If percentdata(i, j) < 0 Then
                     g_message = "このグラフでは負の値は扱えません。"
-                    GoTo Err_Renamed
+                    disp_hbar3 = 1
+                    Exit Function
                 End If
 
                 '階級左
@@ -339,9 +340,8 @@ Err_Renamed:
                 'fillpie用
                 gimage.FillPie(mybrush, mygx, mygy, mygw, mygh, mygas, mygaw)
                 gimage.DrawPie(mypen, mygx, mygy, mygw, mygh, mygas, mygaw)
+                mw0 = mw0 + mw
             End If
-
-            mw0 = mw0 + mw
         Next
 
         '項目名と数値の描画
