@@ -71,7 +71,7 @@ Partial Friend Class frmResultGraph
                 ydiv = graph_double(5)
                 ' A zero ydiv makes this division infinite or NaN, CInt then overflows, and the
                 ' error path returns 1.
-                ynd = CInt((ymax - ymin) / ydiv)
+                ynd = CInt((ylast - yfirst) / ydiv)
             End If
         ElseIf Stat.gs_axismode = 1 Then
             yfirst = Stat.gs_first(1)
