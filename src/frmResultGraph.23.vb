@@ -32,6 +32,7 @@ Partial Friend Class frmResultGraph
         On Error GoTo ErrorHandler
         Dim xpos#, ypos#, xpos1#, ypos1#, xpos2#, ypos2#
         Dim xstepx#
+        Dim xorg#, yorg#
         Dim ip%
 
 
@@ -172,14 +173,14 @@ Partial Friend Class frmResultGraph
                         ' Each filled triangle joins the origin to two consecutive points, so
                         ' together they shade the area swept from the origin. The fill is drawn
                         ' before the axes and curves, which then paint over it.
-                        xpos1 = 100 + (0 - ifirst) / (ilast - ifirst) * 800
-                        ypos1 = 900 - (0 - jfirst) / (jlast - jfirst) * 800
+                        xorg = 100 + (0 - ifirst) / (ilast - ifirst) * 800
+                        yorg = 900 - (0 - jfirst) / (jlast - jfirst) * 800
                         xpos = 100 + (xnow - ifirst) / (ilast - ifirst) * 800
                         ypos = 900 - (ynow - jfirst) / (jlast - jfirst) * 800
                         xpos2 = 100 + (xnext - ifirst) / (ilast - ifirst) * 800
                         ypos2 = 900 - (ynext - jfirst) / (jlast - jfirst) * 800
-                        mygx = xpos1 * xratio
-                        mygy = ypos1 * yratio
+                        mygx = xorg * xratio
+                        mygy = yorg * yratio
                         mygx1 = xpos * xratio
                         mygy1 = ypos * yratio
                         mygx2 = xpos2 * xratio
@@ -342,15 +343,19 @@ nextj:
             Next
         Else
             '点の場合
+            For i = 0 To g_resgraphcol - 2 Step 2
             For j = 0 To g_resgraphrow - 1
-                xnow = g_resgraphdata(j + 1, 1)
-                ynow = g_resgraphdata(j + 1, 2)
+                xnow = g_resgraphdata(j + 1, i + 1)
+                ynow = g_resgraphdata(j + 1, i + 2)
+                If CStr(xnow) <> "" And CStr(ynow) <> "" Then
                 xpos = 100 + (xnow - ifirst) / (ilast - ifirst) * 800
                 ypos = 900 - (ynow - jfirst) / (jlast - jfirst) * 800
                 mygx1 = xpos * xratio
                 mygy1 = ypos * yratio
                 ' A 1×1 rectangle serves as a single dot.
                 gimage.DrawRectangle(mypen, mygx1, mygy1, 1.0!, 1.0!)
+                End If
+            Next
             Next
 
 
