@@ -272,7 +272,7 @@ Partial Friend Class frmResultGraph
 			
 			pixel = (width - 100) / xdecp
 			
-			For k = 1 To g_resgraphrow - 1
+			For k = 1 To g_resgraphrow
 				xd1 = g_resgraphdata(k, 1)
 				xd2 = g_resgraphdata(k, 3)
 				yd1 = g_resgraphdata(k, 2)
@@ -295,7 +295,7 @@ Partial Friend Class frmResultGraph
 		Else
 			mypen.Width = 1
 			pixel = (width - 100) / xdecp
-			For k = 1 To g_resgraphrow - 1
+			For k = 1 To g_resgraphrow
 				xd1 = g_resgraphdata(k, 1)
 				xd2 = g_resgraphdata(k, 3)
 				yd1 = g_resgraphdata(k, 2)
