@@ -60,7 +60,7 @@ Partial Friend Class frmResultGraph
 		
 		For kx = 0 To g_resgraphrow - 1
 			'UPGRADE_WARNING: g_resgraphdata にはカスタム初期値があります。 's41232F34-B9D4-4036-B9FE-6C2CEBB8D1EE' をクリックしてください。
-			If CStr(g_resgraphdata(kx + 1, 1)) <> "" Then
+			If CStr(myArray(kx + 1, 1)) <> "" Then
 				x1 = CDbl(myArray(kx + 1, 1))
 				x2 = CDbl(myArray(kx + 1, 1))
 				Exit For
@@ -554,12 +554,14 @@ Partial Friend Class frmResultGraph
 			End If
 			mypen.Width = 1
 		End If
+		myFormat.Dispose()
 		disp_line = 0
 		Exit Function
 ' Every runtime error, a failed scale and fewer than two categories end here with 1 and g_message
 ' set.
 disp_line_Error: 
 		disp_line = 1
+		myFormat.Dispose()
 		g_message = "折れ線グラフの描画に問題があります。(disp_line)"
 	End Function
 End Class
