@@ -254,9 +254,7 @@ Partial Friend Class frmResultGraph
                                 expy0 = y2
 
                                 If graph_point = 1 Then
-                                    If ((mn Mod graph_pwidth) = 0) Then
-                                        Call plotpoint(mn - 1, yy2 * xratio, y2 * yratio)
-                                    End If
+                                    Call plotpoint(mn - 1, yy2 * xratio, y2 * yratio)
                                 End If
                             Else
                                 ' A first cell that has a value but is followed by an empty one is
