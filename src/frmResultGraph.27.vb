@@ -141,7 +141,7 @@ Partial Friend Class frmResultGraph
             Ys = Ys - 100
             'ますの大きさ変更
             For i = 0 To g_resgraphcol - 1
-                Ls_checkmark(i) = gs_context_origin(i)
+                Ls_checkmark(i) = gs_context_origin(If(i < leftno, 0, 1))
             Next
             Yt = Ys
         End If
@@ -149,6 +149,7 @@ Partial Friend Class frmResultGraph
         ' With zero or one category there is no spacing to divide by, so the function returns 0
         ' before anything is drawn.
         If Lt <= 1 Then
+            myfmt.Dispose()
             Exit Function
         End If
 
@@ -241,7 +242,7 @@ Partial Friend Class frmResultGraph
                         px = segXt
                         py = segYt
                         '選択軸のデータが無く、次のデータがある場合
-                    ElseIf CStr(S1data) = "" And CStr(S2data) <> "" And dcol = 1 Then
+                    ElseIf CStr(S1data) = "" And CStr(S2data) <> "" And grow = 1 Then
                         If gs_context_origin(i) = gs_end_axis(i) Then
                             segYt = Ys
                         Else
@@ -418,8 +419,10 @@ Partial Friend Class frmResultGraph
         End If
 
 ' This exit keeps a successful run from falling into the error handler.
+myfmt.Dispose()
 Exit Function
 ErrorHandler:
+    If myfmt IsNot Nothing Then myfmt.Dispose()
     disp_line2value = 1
     g_message = "2値折れ線グラフの描画に問題があります。(disp_line2value)"
 End Function
