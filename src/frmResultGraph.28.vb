@@ -16,7 +16,7 @@ Partial Friend Class frmResultGraph
 		Dim xitem1 As Double
 		Dim yval1, yval2 As Object
 		Dim xx1, xx2, xxp As Double
-		Dim emyval1 As Double
+		Dim emyval1 As Object
 		Dim xpos As Double
 		Dim myfp As New System.Drawing.StringFormat
 		
@@ -144,7 +144,7 @@ Partial Friend Class frmResultGraph
 						' y3 is value minus error and y4 value plus error, e.g. range 0 to 100,
 						' value 50, error 10: y1 500, y3 580, y4 420.
 						y3 = yval - (yval1 - emyval1 - yfirst) / (ylast - yfirst) * (yval - 100)
-						y4 = yval - (yval1 + emyval1 - yfirst) / (ylast - yfirst) * (yval - 100)
+						y4 = yval - (yval1 + CDbl(emyval1) - yfirst) / (ylast - yfirst) * (yval - 100)
 					End If
 					
 					mypen.Color = gr_color(i Mod 16)
@@ -386,11 +386,13 @@ Partial Friend Class frmResultGraph
 			mypen.Width = 1
 		End If
 		
+		myfp.Dispose()
 		disp_line_err = 0
 		Exit Function
 		
 ' Any runtime error in this function also ends here, returning 1 with g_message set.
 ERR_disp_line_err: 
+		myfp.Dispose()
 		disp_line_err = 1
 		g_message = "誤差付き折れ線グラフの描画に問題があります。(disp_line_err)"
 		Exit Function
