@@ -199,6 +199,9 @@ Partial Friend Class frmResultGraph
                     yvalue = 900 - (y2nd - yfirst) / (ylast - yfirst) * 800
                     mygx1 = xstart1 * xratio : mygy1 = yvalue1 * yratio
                     mygx2 = xend * xratio : mygy2 = yvalue * yratio
+                    If graph_ucldisc = 0 Or ucldisc(k) = 0 Then
+                        gimage.DrawLine(mypen, mygx1, mygy1, mygx2, mygy2)
+                    End If
                     If graph_point = 1 Then
                         plotpoint(0, xend * xratio, yvalue * yratio)
                     End If
@@ -418,11 +421,13 @@ errdisp_qcchart:
             mygx = 915 * xratio : mygy = gy * yratio - myfont.Height / 2
             gimage.DrawString(Format(i * 10, "") & "%", myfont, mysbrush, mygx, mygy)
         Next i
+        sf.Dispose()
 		Exit Function
 		
 errdisp_bar: 
 		disp_pareto = 1
         g_message = "棒グラフの描画に問題があります。(disp_bar)"
+        If sf IsNot Nothing Then sf.Dispose()
 		
 	End Function
 End Class
