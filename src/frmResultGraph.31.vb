@@ -290,11 +290,13 @@ Partial Friend Class frmResultGraph
 		Next j
 		' The shared pen is set back to black after the blue boxes.
 		mypen.Color = System.Drawing.Color.Black
+		sf.Dispose()
 		disp_box = 0
 		Exit Function
 		'エラートラップ
 
 L1: 
+		If Not sf Is Nothing Then sf.Dispose()
 		disp_box = 1
 		Exit Function
 	End Function
@@ -502,7 +504,7 @@ L1:
 				End If
 			End If
 		Else
-			If g_graphtype = 9 Or g_graphtype = 10 Or g_graphtype = 22 Then
+			If g_graphtype = 9 Or g_graphtype = 10 Or g_graphtype = 16 Or g_graphtype = 22 Then
 				gs_first(0) = yfirst
 				gs_last(0) = ylast_ - 2 * g_err0
 				gs_width(0) = ydiv
