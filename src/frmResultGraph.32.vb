@@ -275,7 +275,7 @@ LocalErr:
     End Function
 
     ''' <summary>
-    ''' Double-click on an item opens the text box for it. Setting seditmode to 1 blocks all other
+    ''' Double-click on a text item opens the text box for it. Setting seditmode to 1 blocks all other
     ''' mouse handlers until textkeydown commits.
     ''' </summary>
     Private Sub mdclick(x As Integer, y As Integer)
@@ -284,7 +284,7 @@ LocalErr:
 
         If seditmode >= 1 Then Exit Sub
         n = chkvar(x, y)
-        If n >= 0 Then
+        If n >= 0 AndAlso vdata(n).mode = 1 Then
             citem = n
             Call changevarstr(n)
             txtInput.Focus()
@@ -926,9 +926,9 @@ StopProc:
         Dim sarea As String, sw As Single
         Dim gx, gy, iwid, iht, boxwidth As Single
         sarea = vdata(no).sname
-        sw = gtextwidth(sarea, vdata(no).font.Size)
 
         If vdata(no).mode = 1 Then
+            sw = gtextwidth(sarea, vdata(no).font.Size)
             mybrush.Color = System.Drawing.Color.White
             mypen.Color = g_color(vdata(no).cno)
             gx = vdata(no).cx
