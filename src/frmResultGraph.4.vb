@@ -656,11 +656,13 @@ ErrorHandler:
             End If
         Next loop2
         mypen.Color = g_color(SLATECOLOR.cLetter)
+        sf_local.Dispose()
         disp_dendro = 0
         Exit Function
         '
 ErrorHandler:
         disp_dendro = 1
+        sf_local.Dispose()
         g_message = "デンドログラムの表示に問題があります。(disp_dendro)"
     End Function
 
