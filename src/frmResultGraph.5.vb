@@ -218,6 +218,7 @@ Partial Friend Class frmResultGraph
                     mygy1 = pnty * yratio
                     mygx2 = CType(gxr(1), Double) * xratio
                     mygy2 = CType(gxrs(1), Double) * yratio
+                    gimage.DrawLine(mypen, mygx1, mygy1, mygx2, mygy2)
                     If graph_point = 1 Then
                         Call plotpoint(ia, gxr(1) * xratio, gxrs(1) * yratio)
                     End If
