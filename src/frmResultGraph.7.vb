@@ -476,8 +476,8 @@ Partial Friend Class frmResultGraph
             ' Residual variance with n - 2 degrees of freedom; it is meaningful only with more
             ' than two rows.
             ssum = ssum / (g_resgraphrow - 2)
-            ' The x variance is rescaled from division by n to division by n - 1.
-            valx = bdata(j, 0) * g_resgraphrow / (g_resgraphrow - 1)
+            ' The x variance times n gives the sum of squared deviations of x.
+            valx = bdata(j, 0) * g_resgraphrow
 
             For ip = 0 To 1
                 ' ip = 0 draws the upper band and ip = 1 the lower, through the sign 1 - 2 * ip. i
