@@ -498,7 +498,7 @@ Partial Friend Class frmResultGraph
 				' Residual variance uses n - 2 degrees of freedom, so the band needs at least
 				' three rows.
 				c_unbias = c_unbias / (g_resgraphrow - 2)
-				c_st = avr(ix, 0) * (g_resgraphrow) / (g_resgraphrow - 1)
+				c_st = avr(ix, 0) * (g_resgraphrow)
 				For istudent = 0 To 1
 					For isd = 0 To regconf_div
 						If isd = 0 Then
