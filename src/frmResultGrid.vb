@@ -188,8 +188,9 @@ gerror:
         Dim wstring As String
         Dim cc As Integer
         cc = grdData.SelectedCells.Count
-        If cc < 0 Then
+        If cc < 1 Then
             g_message = "出力範囲を指定して下さい。"
+            g_rowcoldisp = 1
             GoTo gmessage
         End If
         ' The copied block is the bounding rectangle of all selected cells, so unselected cells
@@ -329,6 +330,8 @@ gerror:
             ' Refills the text after the last page so the next print starts from the top.
             StrPrint = gridtotext(grdData)
         End If
+        myStrngFormat.Dispose()
+        myFont.Dispose()
     End Sub
 
     Private Sub M_F_PSetup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles M_F_PSetup.Click
@@ -571,6 +574,10 @@ gerror:
     Private Sub M_E_SEditor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles M_E_SEditor.Click
         '全貼付と同じ
         Dim ret As Integer
+        If IsNothing(g_frmGridEdit) Then
+            MsgBox("グリッドエディタが開かれていません。")
+            Exit Sub
+        End If
         grdData.EndEdit()
         ret = CInt(MsgBox("エディターの現在ページに表示データを貼り付けます。", MsgBoxStyle.OkCancel))
         If ret = MsgBoxResult.Cancel Then
@@ -722,8 +729,10 @@ gerrcheck:
             g_togmode = 0
             Dim cc As Integer
             cc = grdData.SelectedCells.Count
-            If cc < 0 Then
+            If cc < 1 Then
                 g_message = "範囲を指定して下さい。"
+                g_rowcoldisp = 1
+                g_togmode = 1
                 GoTo gerror
             End If
             Dim y As Integer, x As Integer, yy As Integer, xx As Integer
@@ -771,6 +780,7 @@ gerror:
         pcol = grdData.SelectedCells.Count - 1
         If pcol < 0 Then
             g_message = "出力範囲を指定して下さい。"
+            MsgBox(g_message, MsgBoxStyle.Exclamation)
             GoTo gerror
         End If
         Dim sy As Integer, ey As Integer, sx As Integer, ex As Integer
