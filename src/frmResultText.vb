@@ -136,6 +136,7 @@ Friend Class frmResultText
             e.HasMorePages = False
             StrPrint = txtData.Text
         End If
+        font.Dispose()
 
     End Sub
 
