@@ -130,8 +130,8 @@ Public Class frmRisk
                 samenum = 0
                 For r = 0 To toprow - 1
                     If CStr(g_grid(gnum, c + 1, r + 1)) <> "" Then
-                        If (g_grid(gnum, r + 1, toprow + 1) >= 13 And g_grid(gnum, r + 1, toprow + 1) < 16) _
-                                Or (g_grid(gnum, r + 1, toprow + 1) >= 110 And g_grid(gnum, r + 1, toprow + 1) < 111) Then
+                        If (g_grid(gnum, r + 1, toprow + 1) >= 13 And g_grid(gnum, r + 1, toprow + 1) <= 16) _
+                                Or (g_grid(gnum, r + 1, toprow + 1) >= 110 And g_grid(gnum, r + 1, toprow + 1) <= 111) Then
                             samenum = -1
                             Exit For
                         End If
@@ -599,8 +599,9 @@ ErrorExit:
             End If
         Next c
         Exit Function
-' Any run-time error lands here, and the function returns the Double default of 0.
+' Any run-time error lands here and is raised again to the caller.
 ErrorHandler:
+        Err.Raise(Err.Number, Err.Source, Err.Description)
     End Function
 
     ''' <summary>
@@ -1359,6 +1360,10 @@ ErrorExit:
             ' Custom edges start at txtStart and step by txtWidth until one reaches max. Example:
             ' start 0, width 2, max 7 gives edges 0, 2, 4, 6, 8 and four bins. txtWidth must be
             ' positive or this loop does not end.
+            If divwidth <= 0 Then
+                g_message = "分割幅には正の値を指定して下さい。"
+                GoTo ErrorExit
+            End If
             devision = 0
             divpos = tran
             Do While divpos < max
