@@ -544,18 +544,18 @@ errhand:
             ReDim dd(nrough)
             For d = 0 To gs_recnumber(0) - 1
                 If d = 0 Then
-                    dd(nd) = gs_data(d, c)
+                    dd(nd) = gs_data(d, multino + c)
                     nd = nd + 1
                 Else
                     f = 0
                     For i = 0 To nd - 1
-                        If dd(i) = gs_data(d, c) Then
+                        If dd(i) = gs_data(d, multino + c) Then
                             f = 1
                             Exit For
                         End If
                     Next
                     If f = 0 Then
-                        dd(nd) = gs_data(d, c)
+                        dd(nd) = gs_data(d, multino + c)
                         nd = nd + 1
                     End If
                 End If
@@ -1146,7 +1146,7 @@ errhand:
         ' Row 0 and column 0 are headers. Data go at +1, and ReDim bounds equal the counts.
         ReDim g_resgriddata(g_resgridrow, g_resgridcol)
         Dim s As String
-        s = gs_varname(nitem) & ": " & dclass(ni)
+        s = gs_varname(0) & ": " & dclass(ni)
         For i = 0 To nrule - 1
             g_resgriddata(i + 1, 0) = rsort(rname(sw(i)))
         Next
