@@ -331,12 +331,12 @@ Err1:
                 fexp1 = "(" & SLeft(st1, j - 1) & ")"
                 vsym1 = Mid$(st1, j + 1)
                 k1 = change_string(fexp1, vsym1, "(" & vsym1 & ")")
-                k2 = change_string(fexp1, vsym1, "(" & vsym1 & "+DT/2*(" & k1 & "))")
-                k2 = change_string(k2, "COUNT", "(COUNT+0.5)")
-                k3 = change_string(fexp1, vsym1, "(" & vsym1 & "+DT/2*(" & k2 & "))")
-                k3 = change_string(k3, "COUNT", "(COUNT+0.5)")
-                k4 = change_string(fexp1, vsym1, "(" & vsym1 & "+DT*(" & k3 & "))")
-                k4 = change_string(k4, "COUNT", "(COUNT+1)")
+                k2 = change_string(fexp1, "COUNT", "(COUNT+0.5)")
+                k2 = change_string(k2, vsym1, "(" & vsym1 & "+DT/2*(" & k1 & "))")
+                k3 = change_string(fexp1, "COUNT", "(COUNT+0.5)")
+                k3 = change_string(k3, vsym1, "(" & vsym1 & "+DT/2*(" & k2 & "))")
+                k4 = change_string(fexp1, "COUNT", "(COUNT+1)")
+                k4 = change_string(k4, vsym1, "(" & vsym1 & "+DT*(" & k3 & "))")
             End If
             k4exp = "((" & k1 & "+2*" & k2 & "+2*" & k3 & "+" & k4 & ")*DT/6)"
             set_rk4 = change_string(st, rk4sym, k4exp)
@@ -462,19 +462,19 @@ Err1:
                 End If
                 If adata(no, i) = 1 And dbox(i).cat = 0 Then
                     If dd >= 0 Then
-                        If dbox(i).pvalue + dd < dbox(i).dmax Then
+                        If dbox(i).pvalue + dd > dbox(i).dmax Then
                             If dbox(i).pvalue <= dbox(i).dmax Then
                                 maxv = dbox(i).dmax - dbox(i).pvalue
                             Else
                                 maxv = 0
                             End If
-                        Else
-                            If dbox(i).pvalue + dd < dbox(i).dmin Then
-                                If dbox(i).pvalue >= dbox(i).dmin Then
-                                    maxv = -dbox(i).pvalue + dbox(i).dmin
-                                Else
-                                    maxv = 0
-                                End If
+                        End If
+                    Else
+                        If dbox(i).pvalue + dd < dbox(i).dmin Then
+                            If dbox(i).pvalue >= dbox(i).dmin Then
+                                maxv = -dbox(i).pvalue + dbox(i).dmin
+                            Else
+                                maxv = 0
                             End If
                         End If
                     End If
@@ -563,7 +563,7 @@ Err0:
                                 dbk = get_value(j)
                                 If dbk = -9.99999999E+99 Then
                                     MsgBox("数式エラー:" & errstr)
-                                    Exit Function
+                                    sdsimulation = 1 : Exit Function
                                 Else
                                     sign = sign + dbk
                                 End If
@@ -583,7 +583,7 @@ Err0:
                                 dbk = get_value(j)
                                 If dbk = -9.99999999E+99 Then
                                     MsgBox("数式エラー:" & errstr)
-                                    Exit Function
+                                    sdsimulation = 1 : Exit Function
                                 Else
                                     sign = sign + get_value(j)
                                 End If
@@ -916,6 +916,7 @@ Err1:
                     ' Nested node labels produce "）（", which is merged into "・".
                     tes = change_string(tes, "）（", "・")
                 Else
+                    markstr = 0
                     po1 = InStr(1, tmp, ";")
                     If po1 > 0 Then
                         tmp = SRight(tmp, Len(tmp) - po1)
