@@ -722,7 +722,7 @@ ker:
                             If i <> j And s1 <> "" And s1 = s2 Then
                                 ee(i, j) = setsign(s1)
                             Else
-                                ee(i, j) = "+$" & Format(outvar(i) + 1, "") & "," & Format(outvar(j) + 1, "")
+                                ee(i, j) = "+$" & Format(Math.Min(outvar(i), outvar(j)) + 1, "") & "," & Format(Math.Max(outvar(i), outvar(j)) + 1, "")
                             End If
                         End If
                     Else
