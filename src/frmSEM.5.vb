@@ -154,7 +154,7 @@ Partial Public Class frmSEM
 				Next 
 			Next 
 		ElseIf rdbData3.Checked = True Then 
-			For i = 0 To obsvarno - 1
+			For i = 0 To outvarno - 1
 				For k = 0 To g_colnumber(VB.Val(txtDataPage.Text) - 1) - 1
 					If g_grid(l, 0, k + 1) = outvarname(i) Then
 						cola(i) = k
@@ -668,8 +668,8 @@ Err_Renamed:
 		
 		On Error GoTo Err_Renamed
 		difpol = ""
-		strw = st
-		strg = st
+		strw = st & "+"
+		strg = st & "+"
 		
 		strg = change_string(strg, "+", "@")
 		strg = change_string(strg, "-", "@")
