@@ -40,10 +40,10 @@ Partial Public Class frmSEM
         For i = 0 To obsvarno - 1
             plexp = plusstr(plexp, ff(i, i)) 'Fm=trace(rr*zz)
         Next
-        ' The trace of rr*zz is multiplied by detexp and divided by detstr. The log terms below
+        ' The trace of rr*zz is multiplied by the square of detexp and divided by detstr. The log terms below
         ' then subtract the log of the data determinant and obsvarno. The result goes only into
         ' minfstr.
-        plexp = "(" & delsign(plexp) & ")*(" & delsign(detexp) & ")" & "/(" & delsign(detstr) & ")" 'Fmの計算
+        plexp = "(" & delsign(plexp) & ")*(" & delsign(detexp) & ")^2" & "/(" & delsign(detstr) & ")" 'Fmの計算
         mnexp = "log(" & delsign(detstr) & ")" 'Fpを対数に
         mnexp = mnexp & "-" & "2*" & Format(obsvarno, "") & "*" & "log(" & delsign(detexp) & ")" 'Fmを対数にする
         mnexp = mnexp & "-" & "log(" & Format(det, "") & ")" & "-" & Format(obsvarno, "") 'データの対数を引く
@@ -325,6 +325,9 @@ err_:
             GoTo err_
         End If
         r = set_beebmat()
+        If r = 1 Then
+            GoTo err_
+        End If
         r = stvarno
         c = stvarno
         g_resgridrow = r
@@ -472,7 +475,7 @@ err_:
         df = indepeqno - paramno
         If df < 0 Then
             If MsgBox("モデルが識別されません。df=" & Format(df, "") & " 終了しますか？", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                Exit Function
+                Return 1
             End If
         End If
         i = 0
