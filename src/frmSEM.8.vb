@@ -612,6 +612,8 @@ ErrorHandler:
 					fx2 = Rnd
 					If fx2 < beta_ratio Then
 						varaccept = 1
+						prevestvar(j) = kouho
+						alpha = beta
 						'前半のMCMCav回では採択回数を調べない
 						If loopcount >= MCMCav Then
 							accept_total(j) = accept_total(j) + 1
