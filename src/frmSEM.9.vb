@@ -169,10 +169,10 @@ Partial Public Class frmSEM
 						RSet(Format(pvalue, g_dec), 10)
 				Call resprint(g_resbuf)
 				If pvalue < 0.05 Then
-					g_resbuf = "  Ｐ＜0.05より、構成されたモデルは正しい。"
+					g_resbuf = "  Ｐ＜0.05より、構成されたモデルは正しくない。"
 					Call resprint(g_resbuf)
 				Else
-					g_resbuf = "　Ｐ≧0.05より、構成されたモデルは正しくない。"
+					g_resbuf = "　Ｐ≧0.05より、構成されたモデルは正しい。"
 					Call resprint(g_resbuf)
 				End If
 			Else
