@@ -99,7 +99,7 @@ Partial Class frmSMatch
         '
         'cmdUseData
         '
-        Me.cmdUseData.AccessibleRole = System.Windows.Forms.AccessibleRole.Sound
+        Me.cmdUseData.AccessibleRole = System.Windows.Forms.AccessibleRole.PushButton
         Me.cmdUseData.Location = New System.Drawing.Point(173, 91)
         Me.cmdUseData.Name = "cmdUseData"
         Me.cmdUseData.Size = New System.Drawing.Size(114, 23)
