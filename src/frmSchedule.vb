@@ -432,7 +432,7 @@ errorhandle:
                     If j <> i Then
                         cn = 0
                         For k = 0 To ln - 1
-                            If tdata(j, ls(k)) = "@pdum" Or tdata(i, k) = "@dum" Then
+                            If tdata(j, ls(k)) = "@pdum" Or tdata(j, ls(k)) = "@dum" Then
                                 cn = cn + 1
                             End If
                         Next k
@@ -1410,6 +1410,8 @@ errorhandle:
         Dim dt2() As String
         Dim tskorder() As Integer
 
+        g_message = "データの内容に問題があります。"
+
         If rdbTList.Checked = True Then
 
             ret = set_task()
@@ -1525,6 +1527,7 @@ errorhandle:
         Exit Sub
 
 errorhandle:
+        MsgBox(g_message)
 
     End Sub
 
@@ -1860,6 +1863,8 @@ errorhandle:
         Dim ds As Integer
         Dim tskorder() As Integer
 
+        g_message = "データの内容に問題があります。"
+
         If rdbTList.Checked = True Then
             ret = set_task()
             If ret = 1 Then
@@ -1986,6 +1991,7 @@ errorhandle:
         Exit Sub
 
 errorhandle:
+        MsgBox(g_message)
 
     End Sub
 
