@@ -10,7 +10,8 @@ Friend Class frmSearch
 	''' </summary>
 	Dim startrow%, endrow%, startcol%, endcol%
 	''' <summary>
-	''' This is the last match, which Next resumes after. The column is 0 in row-name mode.
+	''' This is the last match, which Next resumes after, or the cell just before the range when
+	''' the search found nothing. The column is 0 in row-name mode after a match.
 	''' </summary>
 	Dim currentrow%, currentcol%
 
@@ -148,6 +149,8 @@ Friend Class frmSearch
 			Next icol
 		Next irow
 		If hiti = 0 Then
+			currentrow = startrow
+			currentcol = startcol - direc
 			MsgBox("検索文字列が見つかりません。", MsgBoxStyle.Exclamation)
 		End If
 
@@ -174,7 +177,7 @@ L1:
 		End If
 
 		' A stored range that is larger than the current page's row or column count is refused.
-		If endcol > g_colnumber(g_currentpage) Or startrow > g_rownumber(g_currentpage) Then
+		If endcol > g_colnumber(g_currentpage) Or larger(startrow, endrow) > g_rownumber(g_currentpage) Then
 			g_message = "範囲を再設定して検索から始めて下さい。"
 			GoTo L0
 		End If
