@@ -30,9 +30,9 @@ Public Class frmSelImage
 		
 		If g_maximage > 0 Then
 			For i = 0 To g_maximage - 1
-				' These are the same Bitmap objects held in g_image, not copies; cmdOK puts new
-				' copies into g_image before it disposes these.
-				sbmp(i) = g_image(i)
+				' Each entry is a copy of the bitmap held in g_image; cmdOK disposes the g_image
+				' bitmaps before it puts new copies there.
+				sbmp(i) = New Bitmap(g_image(i))
 				lstname(i) = g_lstname(i)
 			Next 
 		End If
@@ -67,12 +67,15 @@ Public Class frmSelImage
         If dir <> "" And maxvar < 10 Then
             point = InStrRev(dir, "\")
             s = SRight(dir, Len(dir) - point)
-            lstVar.Items.Add((s))
 
 
             ' sbmp must be filled before SelectedIndex is set, because the selection handler reads
             ' sbmp at the new index.
             sbmp(maxvar) = Image.FromFile(dir)
+            lstVar.Items.Add((s))
+            If Not IsNothing(pctFile.Image) Then
+                pctFile.Image.Dispose()
+            End If
             pctFile.Image = New Bitmap(sbmp(maxvar))
             lstVar.SelectedIndex = maxvar
             lstname(maxvar) = s
@@ -116,6 +119,7 @@ L0:
 				' arrays still line up.
 				lstVar.SelectedIndex = pnt - 1
 				lstVar.Items.RemoveAt(pnt)
+                pctFile.Image.Dispose()
                 pctFile.Image = New Bitmap(sbmp(pnt - 1))
             Else
 				If pnt = 0 And pnt = lstVar.Items.Count - 1 Then
@@ -265,6 +269,9 @@ L0:
 	
 	Private Sub cmdOK_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdOK.Click
 		Dim i As Integer
+		For i = 0 To g_maximage - 1
+			g_image(i).Dispose()
+		Next
 		g_maximage = maxvar
 		For i = 0 To maxvar - 1
 			' Copies go to g_image because each sbmp entry is disposed right after.
