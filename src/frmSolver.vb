@@ -176,7 +176,7 @@ Public Class frmSolver
                 GoTo ErrorHandler
             End If
             ReDim Preserve ans2(nans1 - 1, nans - 1)
-            Dim xtemp(nans1 - 1), ftemp(nans1 - 1) As Double
+            Dim xtemp(nans1 - 1), ftemp(nvar - 1) As Double
             ReDim p(nvar - 1, nans - 1)
             k = 0
             For j = 0 To nans - 1
@@ -303,7 +303,7 @@ Public Class frmSolver
                 GoTo ErrorHandler
             End If
             ReDim Preserve cans2(nans1 - 1, nans - 1)
-            Dim xtemp(nans1 - 1), ftemp(nans1 - 1) As complex
+            Dim xtemp(nans1 - 1), ftemp(nvar - 1) As complex
             ReDim cp(nvar - 1, nans - 1)
             k = 0
             For j = 0 To nans - 1
