@@ -33,7 +33,7 @@ Partial Public Class frmStReset
         ' One entry per variable and lag from 0 to ts_maxlag, e.g. max lag 2 and 3 variables give
         ' 9 entries. Mode 1 gives one entry per variable.
         varnumber = (nresult + 1) * gs_varnumber
-        If varnumber <= 1 Then
+        If varnumber < 1 Then
             MsgBox("選択された説明変数がなければ使えません。", MsgBoxStyle.Exclamation)
             Me.Close()
             Exit Sub
@@ -174,9 +174,9 @@ L0:
             ReDim g_frmETSeries.ts_lag(ic - 1)
             For ia = 0 To ic - 1
                 iname = lstVar.Items(ia)
-                ' The variable index is read from the first two characters, so it depends on the
-                ' two-digit prefix written in Load.
-                g_frmETSeries.ts_var(ia) = CInt(Val(SLeft(iname, 2)))
+                ' The variable index is read from the digits before the first "-", so it depends on
+                ' the numeric prefix written in Load.
+                g_frmETSeries.ts_var(ia) = CInt(Val(SLeft(iname, InStr(iname, "-") - 1)))
                 ' The last underscore is used because a variable name may itself contain "_". For
                 ' example, "03-a_b_2" gives variable 3 and lag 2.
                 irn = InStrRev(iname, "_", , vbTextCompare)
