@@ -344,7 +344,7 @@ Partial Friend Class frmSt_Correl
 								Else
 									' The probability shown is f times the stored one-sided value,
 									' matching the one- or two-sided choice in the header.
-									g_resgriddata((3 * j + 1) * (num + 1) + i + 2, k + 1) = Format(f * pc(j, i, k), "")
+									g_resgriddata((3 * j + 1) * (num + 1) + i + 2, k + 1) = IIf(pc(j, i, k) = -9.99999999E+99, "", Format(f * pc(j, i, k), ""))
 								End If
 							Next k
 						Next i
@@ -454,7 +454,7 @@ Partial Friend Class frmSt_Correl
 			If gs_pvarnumber < 2 Then
 				g_message = "変数を２つ以上選んで下さい。"
 				GoTo ErrorHandler
-			ElseIf gs_varnumber = 2 Then 
+			ElseIf gs_pvarnumber = 2 Then 
 				'データ作成関数の呼び出し
 				i = stat_makedata(4)
 				If i = 1 Then GoTo ErrorHandler
