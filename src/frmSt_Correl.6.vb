@@ -344,7 +344,7 @@ Partial Friend Class frmSt_Correl
                                 If j = k Then
                                     g_resgriddata((3 * i + 1) * (vlen + 1) + j + 2, k + 1) = ""
                                 Else
-                                    g_resgriddata((3 * i + 1) * (vlen + 1) + j + 2, k + 1) = Format(tbuf * pbuf(i, j, k), "")
+                                    g_resgriddata((3 * i + 1) * (vlen + 1) + j + 2, k + 1) = IIf(pbuf(i, j, k) = -9.99999999E+99, "", Format(tbuf * pbuf(i, j, k), ""))
                                 End If
                             Next k
                         Next j
@@ -440,7 +440,7 @@ Partial Friend Class frmSt_Correl
                 g_message = "変数を２つ以上選んで下さい。"
                 GoTo ErrorHandle
             End If
-            If gs_varnumber = 2 Then
+            If gs_pvarnumber = 2 Then
                 errcode = stat_makedata(4)
                 If errcode = 1 Then GoTo ErrorHandle
 
