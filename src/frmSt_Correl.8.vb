@@ -295,14 +295,14 @@ Partial Friend Class frmSt_Correl
 
                     End If
 
-                    ' Blank lines separate groups but are not printed after the last one.
-                    If catno < category - 1 Then
-                        msg = ""
-                        resprint(msg)
-                        msg = ""
-                        resprint(msg)
-                    End If
+                End If
 
+                ' Blank lines separate groups but are not printed after the last one.
+                If catno < category - 1 Then
+                    msg = ""
+                    resprint(msg)
+                    msg = ""
+                    resprint(msg)
                 End If
 
             Next
