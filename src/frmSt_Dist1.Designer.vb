@@ -630,7 +630,7 @@ Partial Class frmSt_Dist1
         Me.Line1.BackColor = System.Drawing.SystemColors.WindowText
         Me.Line1.Location = New System.Drawing.Point(16, 126)
         Me.Line1.Name = "Line1"
-        Me.Line1.Size = New System.Drawing.Size(376, 0)
+        Me.Line1.Size = New System.Drawing.Size(376, 1)
         Me.Line1.TabIndex = 51
         '
         'Label12
