@@ -226,6 +226,9 @@ ERR_cmdFvtop_Click:
                     GoTo ERR_cmdNptov_Click
                 End If
                 norm = Mutil.vnorm_dist(pnorm)
+                If norm = -9.99999999E+99 Then
+                    GoTo ERR_cmdNptov_Click
+                End If
                 ' The standard value is scaled back to the entered distribution, e.g. z 1.5 with
                 ' mean 10 and dev 2 gives 13.
                 norm = mean + norm * dev
