@@ -59,6 +59,10 @@ L0:
 				' Option Compare Text makes this name match ignore case.
 				If CStr(gs_catname(0, nn)) = txtCat.Text Then Exit For
 			Next nn
+			If nn > gs_cat((0)) - 1 Then
+				g_message = "指定されたカテゴリがありません。"
+				GoTo L1
+			End If
 			
 			denomi = gs_recnumber((0))
 			'denomiを分割表上の値でなくレコード数にしていた
@@ -83,6 +87,10 @@ L0:
 				numerator = CInt(Val(SLeft(catset_text, slash - 1)))
 				denom = CInt(Val(SRight(catset_text, Len(catset_text) - slash)))
 				ratioi = numerator / denom
+				If Not (ratioi >= 0 And ratioi <= 1) Then
+					g_message = "標本比率は 0 から 1 までです。"
+					GoTo L1
+				End If
 			Else
 				If Val(txtRatio.Text) < 0 Or Val(txtRatio.Text) > 1 Then
 					g_message = "標本比率は 0 から 1 までです。"
