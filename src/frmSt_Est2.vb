@@ -30,7 +30,7 @@ Friend Class frmSt_Est2
 		Dim flag As Integer
 		Dim str1 As String
         Dim i_cnt As Integer
-        Dim ire As Short
+        Dim ire As Integer
 		
 		On Error GoTo L1
 		
