@@ -177,11 +177,15 @@ PrimaryErrHandler:
                 gs_var(0) = Val(txtVar1.Text)
             ElseIf txtStdev1.Text <> "" Then
                 gs_var(0) = Val(txtStdev1.Text) ^ 2
+            Else
+                GoTo ParaErrHandler
             End If
             If txtVar2.Text <> "" Then
                 gs_var(1) = Val(txtVar2.Text)
             ElseIf txtStdev2.Text <> "" Then
                 gs_var(1) = Val(txtStdev2.Text) ^ 2
+            Else
+                GoTo ParaErrHandler
             End If
             gs_varname(0) = "群1"
             gs_varname(1) = "群2"
@@ -289,6 +293,10 @@ PrimaryErrHandler:
 
             ' The first half of the variables is paired with the second half. Example: 6 variables
             ' give l = 3 and the pairs (0,3), (1,4) and (2,5).
+            If gs_varnumber Mod 2 <> 0 Then
+                g_message = "群の数が違います。"
+                GoTo TestErrHandler
+            End If
             l = CInt(gs_varnumber / 2)
 
             ReDim m1(l - 1)
