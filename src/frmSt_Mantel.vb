@@ -259,7 +259,7 @@ errorhandler:
             tau(i) = catdata(i).data(1, 1) * catdata(i).data(0, 0) / catdata(i).data(0, 1) / catdata(i).data(1, 0)
             ' Per-stratum z is sqrt(N - 1)(ad - bc)/sqrt(r0·r1·c0·c1). Example table 10, 5 / 5, 10
             ' (N = 30, all margins 15): sqrt(29)·75/225 ≈ 1.795.
-            zv = (catdata(i).tdata - 1) ^ 0.5 * (catdata(i).data(0, 0) * catdata(i).data(1, 1) - catdata(i).data(0, 1) * catdata(i).data(1, 0)) / (catdata(i).rdata(0) * catdata(i).rdata(1) * catdata(i).cdata(0) * catdata(i).cdata(1)) ^ 0.5
+            zv = (catdata(i).tdata - 1) ^ 0.5 * (CDbl(catdata(i).data(0, 0)) * catdata(i).data(1, 1) - CDbl(catdata(i).data(0, 1)) * catdata(i).data(1, 0)) / (CDbl(catdata(i).rdata(0)) * catdata(i).rdata(1) * catdata(i).cdata(0) * catdata(i).cdata(1)) ^ 0.5
             ' pnorm_dist is used as a one-sided tail probability here and below. It is printed as
             ' is for one-sided output and doubled for two-sided output.
             pr(i) = Mutil.pnorm_dist(System.Math.Abs(zv))
@@ -279,7 +279,7 @@ errorhandler:
             ' Null mean and hypergeometric variance of n11, summed across strata, with no
             ' continuity correction. The example table gives mean 7.5, variance 15⁴/(900·29) ≈
             ' 1.94 and v ≈ 1.795, matching its single-stratum z.
-            varn11 = varn11 + catdata(i).rdata(1) * catdata(i).rdata(0) _
+            varn11 = varn11 + CDbl(catdata(i).rdata(1)) * catdata(i).rdata(0) _
                  * catdata(i).cdata(1) * catdata(i).cdata(0) / (catdata(i).tdata ^ 2) / (catdata(i).tdata - 1)
         Next
         v = (n - meann11) / varn11 ^ 0.5
@@ -603,14 +603,14 @@ errorhandler:
                     GoTo errorhandler
                 End If
                 odds(i).odds = (catdata(i).data(0, 0) * catdata(i).data(1, 1)) / (catdata(i).data(0, 1) * catdata(i).data(1, 0))
-                Dim chi As Double = (catdata(i).tdata - 1) ^ 0.5 * (catdata(i).data(0, 0) * catdata(i).data(1, 1) _
-                        - catdata(i).data(0, 1) * catdata(i).data(1, 0)) / _
-                        (catdata(i).rdata(0) * catdata(i).rdata(1) * catdata(i).cdata(0) * catdata(i).cdata(1)) ^ 0.5
+                Dim chi As Double = (catdata(i).tdata - 1) ^ 0.5 * (CDbl(catdata(i).data(0, 0)) * catdata(i).data(1, 1) _
+                        - CDbl(catdata(i).data(0, 1)) * catdata(i).data(1, 0)) / _
+                        (CDbl(catdata(i).rdata(0)) * catdata(i).rdata(1) * catdata(i).cdata(0) * catdata(i).cdata(1)) ^ 0.5
                 Dim m As Double = Mutil.pnorm_dist(Math.Abs(chi))
                 If m < 0.5 Then
-                    odds(i).pr = 2 * m
+                    odds(i).pr = m
                 Else
-                    odds(i).pr = 1.0#
+                    odds(i).pr = 0.5#
                 End If
                 ' With |chi| in the exponent, the larger exponent gives the upper bound only when
                 ' the odds ratio is at least 1. Below 1 the exponents are swapped to keep omin <=
@@ -636,9 +636,9 @@ errorhandler:
                     GoTo errorhandler
                 End If
                 odds(i).odds = (catdata(i).data(0, 0) * catdata(i).data(1, 1)) / (catdata(i).data(0, 1) * catdata(i).data(1, 0))
-                Dim chi As Double = (catdata(i).tdata - 1) ^ 0.5 * (catdata(i).data(0, 0) * catdata(i).data(1, 1) _
-                        - catdata(i).data(0, 1) * catdata(i).data(1, 0)) / _
-                        (catdata(i).rdata(0) * catdata(i).rdata(1) * catdata(i).cdata(0) * catdata(i).cdata(1)) ^ 0.5
+                Dim chi As Double = (catdata(i).tdata - 1) ^ 0.5 * (CDbl(catdata(i).data(0, 0)) * catdata(i).data(1, 1) _
+                        - CDbl(catdata(i).data(0, 1)) * catdata(i).data(1, 0)) / _
+                        (CDbl(catdata(i).rdata(0)) * catdata(i).rdata(1) * catdata(i).cdata(0) * catdata(i).cdata(1)) ^ 0.5
                 Dim m As Double = Mutil.pnorm_dist(Math.Abs(chi))
                 ' In this branch pr holds the one-sided value, and the grid doubles it for
                 ' two-sided output.
