@@ -23,7 +23,8 @@ Public Class frmSt_NLinear
 
     Dim npar As Integer
     ''' <summary>
-    ''' Becomes 1 after an iterative fit of model 5 or 6 and is not reset afterwards.
+    ''' Becomes 1 after an iterative fit of model 5 or 6 and returns to 0 when set_regvar replaces
+    ''' breg and yreg.
     ''' </summary>
     Dim solvedata As Integer
 
@@ -226,7 +227,7 @@ Public Class frmSt_NLinear
         ' order.
         strformula = txtResult.Text
         If selmodel = 1 Then
-            For i = 0 To npar - 1
+            For i = npar - 1 To 0 Step -1
                 strformula = change_string(strformula, "a" + Format(i, ""), "(" + Format(breg(i), "") + ")")
             Next i
         ElseIf selmodel = 0 Or selmodel = 2 Or selmodel = 3 Or selmodel = 4 Then
@@ -424,6 +425,7 @@ err_Renamed:
             Next k
         Next j
 
+        solvedata = 0
         ReDim breg(varnumber - 1)
         For i = 0 To varnumber - 1
             breg(i) = S10_hat(i)
