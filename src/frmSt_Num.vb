@@ -48,8 +48,8 @@ Friend Class frmSt_Num
         resprint("　比率範囲(±d)　 " & Format(halfd, g_dec))
         resprint("　有意水準(a)　　 " & Format(alpha, "0.000"))
         resprint("　公式：n≧Z(a/2)^2*p*(1-p)/d^2")
-        ' Format "0" rounds to the nearest whole number, so 384.16 prints as 384.
-        resprint("　必要標本数(n)   " & Format(samp, "0"))
+        ' The result is rounded up to the next whole number, so 384.16 prints as 385.
+        resprint("　必要標本数(n)   " & Format(Math.Ceiling(samp), "0"))
         g_restextcaption = "標本数の決定"
         ' Only one result window is kept: any earlier one is disposed before its replacement is
         ' created and stored in g_frmResultText.
