@@ -140,6 +140,7 @@ errflag:
                 Else If txtStdev.Text <> "" Then
                 	gs_var(0) = (Val(txtStdev.Text) ^ 2)
                 End If
+                If gs_var(0) <= 0 Then GoTo errdata
 
                 ' -1 matches neither branch at 502, so no variable-name line is printed for typed
                 ' input.
