@@ -49,7 +49,7 @@ Friend Class frmSt_Q3
 		
 		IntRtn = stat_makedata(selectdata)
 		If IntRtn = 1 Then
-			Exit Sub
+			GoTo ErrorHandler
 		End If
 
 		IntRtn = stat_primary()
