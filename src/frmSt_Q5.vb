@@ -44,8 +44,7 @@ ErrHandler:
     End Sub
 
     ''' <summary>
-    ''' No ranking is done here; gs_mean for entries 0 and 1 is printed as rank sums, so the values
-    ''' come from whatever computation ran last.
+    ''' The data are ranked here first; gs_mean for entries 0 and 1 is then printed as rank sums.
     ''' </summary>
     Private Sub cmdRank_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdRank.Click
         On Error GoTo ErrHandler
@@ -59,6 +58,14 @@ ErrHandler:
         ElseIf optData2.Checked = True Then
             s = 3
         End If
+
+        r = stat_makedata(s) : If r = 1 Then GoTo ErrHandler
+        If s = 0 And gs_pvarnumber > 2 Then
+            r = stat_multisetrank() : If r = 1 Then GoTo ErrHandler
+        Else
+            r = stat_setrank() : If r = 1 Then GoTo ErrHandler
+        End If
+        r = stat_primary() : If r = 1 Then GoTo ErrHandler
 
         result = "順位和の計算" : resprint(result)
         result = "" : resprint(result)
