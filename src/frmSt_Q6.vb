@@ -82,6 +82,9 @@ L1:
 				Else
 					ret = stat_setcorrdata(1)
 				End If
+				If ret = 1 Then
+					GoTo L3
+				End If
 				ret = stat_mean()
 				If ret = 1 Then
 					GoTo L1
