@@ -65,6 +65,7 @@ L1:
 
 			stemp = 0
 			ret = stat_setsigrank(stemp, 0)
+			If ret = 1 Then GoTo L1
 		End If
 		n = gs_no(0) + gs_no(1)
 		' The smaller of the two rank sums is the statistic passed to pswil_dist.
@@ -134,6 +135,7 @@ L1:
 				Else
 					ret = stat_setcorrdata(1)
 				End If
+				If ret = 1 Then GoTo L2
 				ret = stat_mean()
                 ' A failure after the pairs are set up jumps to L0, which shows a fixed message
                 ' instead of g_message.
