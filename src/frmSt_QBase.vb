@@ -524,7 +524,7 @@ ErrorHandler:
                 gs_pvardata(0) = 1
             Else
                 'UPGRADE_WARNING: オブジェクト gpvarnumber の既定プロパティを解決できませんでした。 詳細については、'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"' をクリックしてください。
-                If gs_pvarnumber < 0 Then
+                If gs_pvarnumber < 1 Then
                     'UPGRADE_WARNING: オブジェクト g_message の既定プロパティを解決できませんでした。 詳細については、'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"' をクリックしてください。
                     g_message = "変数を選んで下さい。"
                     GoTo ErrorHandler
@@ -595,8 +595,9 @@ ErrorHandler:
         Dim tmp As String
         tmp = ""
         If datarec = -1 Then
-            ' In "すべて" mode the caption uses the header of the second picked column.
-            tmp = g_grid(g_currentpage, 0, gs_pvardata(1))
+            ' In "すべて" mode the caption uses the header of the second picked column, or of the
+            ' only one when just one is picked.
+            tmp = g_grid(g_currentpage, 0, gs_pvardata(Math.Min(1, UBound(gs_pvardata))))
         Else
             If optData1.Checked Then
                 If g_grid(g_currentpage, 0, gs_pvardata(0)) = "" Then
@@ -837,12 +838,11 @@ ErrorHandler:
         Next
         fmean = 0
         fstd = 0
-        ' With one record the mean stays 0. With two records the deviation stays 0, so the
-        ' theoretical column is flat at the mean.
-        If nodata > 1 Then
+        ' With one record the deviation stays 0, so the theoretical column is flat at the mean.
+        If nodata > 0 Then
             fmean = indata / nodata
         End If
-        If nodata > 2 Then
+        If nodata > 1 Then
             fstd = (fsquarerange / (nodata - 1) - fmean ^ 2 * nodata / (nodata - 1)) ^ 0.5
 		End If
 
@@ -1620,8 +1620,9 @@ ErrorHandler:
 
         Exit Sub
 
-' Validation failures set g_message but leave without showing it.
+' Validation failures set g_message and show it before leaving.
 ErrorHandler:
+        MsgBox(g_message, MsgBoxStyle.Exclamation)
         Exit Sub
     End Sub
 
@@ -1691,7 +1692,7 @@ ErrorHandler:
             'UPGRADE_WARNING: オブジェクト gs_vardata() の既定プロパティを解決できません。 詳細については、'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"' をクリックしてください。
             If optData1.Checked Then
                 'UPGRADE_WARNING: オブジェクト cmdbVar.Text の既定プロパティを解決できません。 詳細については、'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"' をクリックしてください。
-                If InStr(cmbVar.Text, gs_varname(indivi)) > 0 Then
+                If cmbVar.Text = VB.Format(gs_vardata(0), "000") & "-" & gs_varname(indivi) Then
                     mindata = indivi
                     Exit For
                 ElseIf cmbVar.Text = "すべて" Then
@@ -1699,7 +1700,7 @@ ErrorHandler:
                 End If
             Else
                 'UPGRADE_WARNING: オブジェクト cmdbVar.Text の既定プロパティを解決できません。 詳細については、'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"' をクリックしてください。
-                If InStr(cmbVar.Text, "var" & VB.Format(gs_vardata(indivi))) > 0 Then
+                If cmbVar.Text = VB.Format(gs_vardata(indivi), "000") & "-" & gs_varname(indivi) Then
                     mindata = indivi
                     Exit For
                 ElseIf cmbVar.Text = "すべて" Then
