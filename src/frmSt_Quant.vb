@@ -502,6 +502,9 @@ Err_BarMATSub2_Click:
         Else
             ret = stat_setcorrdata(1)
         End If
+        If ret = RET_ERROR Then
+            GoTo Err_cmdAuto2_Click
+        End If
 
         ' One sw value per variable, each computed on that variable's own gs_recnumber(j) rows.
         ReDim sw(gs_varnumber - 1)
