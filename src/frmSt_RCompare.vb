@@ -208,8 +208,8 @@ Err_Renamed:
                 Next
                 ' The residual variance sumres2 / (n - 2) needs at least three rows; with two, the
                 ' divisor is zero.
-                rstat(x2).ta = Abs(rstat(x2).a) / (sumres2 / (n - 2) / (n - 1) / cpstat(x2).vx2) ^ 0.5#
-                rstat(x2).tb = Abs(rstat(x2).b) / (sumres2 / (n - 2) * (1 / n + (cpstat(x2).mx ^ 2) / (n - 1) / (cpstat(x2).vx2))) ^ 0.5#
+                rstat(x2).ta = Abs(rstat(x2).a) / (sumres2 / (n - 2) / n / cpstat(x2).vx2) ^ 0.5#
+                rstat(x2).tb = Abs(rstat(x2).b) / (sumres2 / (n - 2) * (1 / n + (cpstat(x2).mx ^ 2) / n / (cpstat(x2).vx2))) ^ 0.5#
                 ' With one predictor the F for the slope equals its t squared, on 1 and n - 2
                 ' degrees of freedom.
                 rstat(x2).f = (rstat(x2).ta) ^ 2
@@ -230,8 +230,8 @@ Err_Renamed:
                 rstat(x2).psw = psw_data(n, res)
 
                 'aとbの信頼区間を求める
-                rstat(x2).atvar = sumres2 / (n - 2) / (cpstat(x2).vx2 * (n - 1))
-                rstat(x2).btvar = sumres2 / (n - 2) * (1 / n + (cpstat(x2).mx ^ 2) / (cpstat(x2).vx2 * (n - 1)))
+                rstat(x2).atvar = sumres2 / (n - 2) / (cpstat(x2).vx2 * n)
+                rstat(x2).btvar = sumres2 / (n - 2) * (1 / n + (cpstat(x2).mx ^ 2) / (cpstat(x2).vx2 * n))
 
                 'ａの偏差wiを求め、それに伴う分散var(a)を求める｡"Kutnerより"
 
@@ -244,12 +244,12 @@ Err_Renamed:
                 sw2l = 0
                 ReDim w(n - 1)
                 For x1 = 0 To n - 1
-                    w(x1) = 1 - ((cpstat(x2).mx * gs_data(x1, 2 * x2)) / (cpstat(x2).vx2 * (n - 1) / n + cpstat(x2).mx ^ 2))
-                    sumressq = sumressq + (gs_data(x1, 2 * x2) - cpstat(x2).mx) ^ 2 * res(x1) ^ 2
+                    w(x1) = 1 - ((cpstat(x2).mx * gs_data(x1, 2 * x2 + 1)) / (cpstat(x2).vx2 + cpstat(x2).mx ^ 2))
+                    sumressq = sumressq + (gs_data(x1, 2 * x2 + 1) - cpstat(x2).mx) ^ 2 * res(x1) ^ 2
                     sw2u = sw2u + w(x1) ^ 2 * res(x1) ^ 2
                     sw2l = sw2l + w(x1) ^ 2
                 Next
-                rstat(x2).avar = sumressq / (n - 2) / ((cpstat(x2).vx2 * (n - 1) / n) ^ 2) / n
+                rstat(x2).avar = sumressq / (n - 2) / (cpstat(x2).vx2 ^ 2) / n
                 rstat(x2).bvar = (sw2u / (n - 2)) / ((sw2l / n) ^ 2) / n
             End If
         Next
@@ -262,7 +262,7 @@ err_Renamed:
 
     ''' <summary>
     ''' Fits column 0 (y) on column 1 (x) for the two-variable layout and stores the results in the
-    ''' class fields. It needs gs_mean and gs_var from stat_mean and more than one row in gs_no(0).
+    ''' class fields. It needs gs_mean and gs_var from stat_mean and more than two rows in gs_no(0).
     ''' Otherwise g_message is set and 1 returned.
     ''' </summary>
     Private Function set_reg1() As Integer
@@ -271,7 +271,7 @@ err_Renamed:
 
         Dim gs_n As Integer
         gs_n = gs_no(0)
-        If gs_n <= 1 Then
+        If gs_n <= 2 Then
             g_message = "データ数が少なすぎます。"
             GoTo err_Renamed
         Else
