@@ -530,7 +530,7 @@ Err1:
         On Error GoTo Err1
         Dim gno2 As Integer
         gno2 = gno
-        If gno2 <= 1 Then
+        If gno2 <= 2 Then
             g_message = "データ数が少なすぎます。"
             GoTo Err1
         End If
