@@ -98,8 +98,8 @@ Partial Friend Class frmStm_Anova
 
                     ' Int floors nu before it is used as a degree of freedom; for example, 17.8
                     ' becomes 17.
-                    m = vf_dist(i - 1, CInt(Int(nu)), 0.025)
-                    m1 = vf_dist(CInt(Int(nu)), i - 1, 0.025)
+                    m = vf_dist(CInt(Int(nu)), i - 1, 0.025)
+                    m1 = vf_dist(i - 1, CInt(Int(nu)), 0.025)
 
                     icc2u = i * (m * icby - icbe) / (adiv * icbm + (adiv * i - adiv - i) * icbe + i * m * icby)
                     icc2l = i * (icby - m1 * icbe) / (m1 * (adiv * icbm + (adiv * i - adiv - i) * icbe) + i * icby)
@@ -337,7 +337,11 @@ Partial Friend Class frmStm_Anova
         s = "　不偏分散　　" & Format(mse, g_dec)
         resprint(s)
 
-        g_restextcaption = "１元配置信頼性分析"
+        If iccmode = 1 Then
+            g_restextcaption = "１元配置信頼性分析"
+        Else
+            g_restextcaption = "繰り返しのない２元配置分散分析"
+        End If
         If Not IsNothing(g_frmResultText) Then g_frmResultText.Dispose()
         g_frmResultText = New frmResultText
 
