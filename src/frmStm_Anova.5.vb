@@ -210,7 +210,11 @@ errtrap:
 				resprint("Ｐ≧αより、群間の分散に差があるといえない。（等分散性ありとみなす）")
 			End If
 			
-            g_restextcaption = "Bartlettの検定"
+            If chkFTest.Checked = True And ivarnumber = 2 Then
+                g_restextcaption = "F検定"
+            Else
+                g_restextcaption = "Bartlettの検定"
+            End If
 			If Not IsNothing(g_frmResultText) Then g_frmResultText.Dispose()
 			g_frmResultText = New frmResultText
 		ElseIf optData1.Checked = True And ignumber >= 2 Then 
