@@ -347,6 +347,9 @@ ErrorHandler:
                     GoTo ErrorHandler
                 End If
                 i = disp_anova2b()
+                If i = 1 Then
+                    GoTo ErrorHandler
+                End If
             Else
                 ' Equal cell counts go to set_var2, unequal counts to set_varreg, and -1 stops
                 ' with the message chk_eqno set.
@@ -469,7 +472,7 @@ ErrorHandler:
         '1群ずつにデータを格納する
         ck = 0
         For wj = 0 To gs_recnumber(0) - 1
-            If CStr(gs_data(wj, 0)) <> "" And CStr(gs_data(wj, 1) <> "") And CStr(gs_data(wj, l + 2)) <> "" Then
+            If CStr(gs_data(wj, 0)) <> "" And CStr(gs_data(wj, 1)) <> "" And CStr(gs_data(wj, l + 2)) <> "" Then
                 gsdata(ck, 0) = gs_data(wj, 0)
                 gsdata(ck, 1) = gs_data(wj, 1)
                 gsdata(ck, 2) = gs_data(wj, l + 2)
