@@ -105,7 +105,7 @@ Friend Class frmStm_Can
 	'[output] ival()    :n次の正準相関係数(固有値)
 	'         ivector(,) :(n,i)成分はi次の正準相関のための正準ベクトルのn成分
 	Private Function set_canonical(ByVal mode As Integer) As Integer
-		' Expects txtNo to hold a group-1 size between 1 and gs_varnumber - 1, and gs_covar or
+		' Refuses a group-1 size in txtNo outside 1 to gs_varnumber - 1. Expects gs_covar or
 		' gs_correl to be filled. Returns 0 on success, or 1 with g_message set. When mode is
 		' above 0, only the coefficients are computed; scores, loadings, contributions and
 		' redundancies are left as they were.
@@ -123,6 +123,10 @@ Friend Class frmStm_Can
 		Dim temp3(,), temp4(,), rdata(,) As Double
 		
 		pn = CInt(Val(txtNo.Text))
+		If (pn <= 0) Or (pn >= gs_varnumber) Then
+			g_message = "第１変数の数の入力値に問題があります。"
+			Return 1
+		End If
 		' The smaller group is always the one decomposed, so the eigenproblem is n1 by n1 with n1
 		' = min(pn, gs_varnumber - pn). A tie counts as vcase 0.
 		If pn <= gs_varnumber - pn Then
@@ -775,10 +779,10 @@ ErrorHandler:
 		ret = set_canonical(mode)
 		If ret = 1 Then GoTo ErrorHandler
 		
-		' The combo text is a three-character prefix followed by the axis number, so the fourth
-		' character is the number, and only one digit is read. The designer default "正準量1" lets
+		' The combo text is a three-character prefix followed by the axis number, so the number
+		' starts at the fourth character and runs to the end. The designer default "正準量1" lets
 		' this work before cmdAxis_Click fills the list.
-		ci = CInt(Val(Mid(cmbCan.Text, 4, 1)))
+		ci = CInt(Val(Mid(cmbCan.Text, 4)))
 		g_resgraphcaption = "散布図　正準量" & Format(ci, "") & "-2 /正準量" & Format(ci, "") & "-1"
 		g_graphtype = 1
 		' Plots every record, whereas cmdCanData_Click lays scores out over the sheet rows.
@@ -878,6 +882,10 @@ ErrorHandler:
 		End If
 		ret = set_canonical(mode)
 		If ret = 1 Then GoTo ErrorHandler
+		If mode > 0 Then
+			g_message = "データから以外計算できません。"
+			GoTo ErrorHandler
+		End If
 		' Each group gets two extra rows, one for its label and one for its contribution. With
 		' vnum1 = 2 and vnum2 = 3, the last row index is 9.
 		g_resgridrow = vnum1 + vnum2 + 2 + 2
@@ -958,6 +966,10 @@ ErrorHandler:
 		End If
 		ret = set_canonical(mode)
 		If ret = 1 Then GoTo ErrorHandler
+		If mode > 0 Then
+			g_message = "データから以外計算できません。"
+			GoTo ErrorHandler
+		End If
 		g_resgridrow = vnum1 + vnum2 + 4
 		g_resgridcol = canmax
 		ReDim g_resgriddata(g_resgridrow, g_resgridcol)
