@@ -727,6 +727,10 @@ L0:
         End If
     End Sub
 
+    Private Sub optDist0_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optDist0.CheckedChanged
+        Call dist_changed(0)
+    End Sub
+
     Private Sub optDist1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optDist1.CheckedChanged
         Call dist_changed(0)
     End Sub
@@ -740,47 +744,47 @@ L0:
     End Sub
 
     Private Sub optCat1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optCat1.CheckedChanged
-        Call dist_changed(0)
+        Call dist_changed(1)
     End Sub
 
     Private Sub optCat2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optCat2.CheckedChanged
-        Call dist_changed(0)
+        Call dist_changed(1)
     End Sub
 
     Private Sub optCat3_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optCat3.CheckedChanged
-        Call dist_changed(0)
+        Call dist_changed(1)
     End Sub
 
     Private Sub optCat4_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optCat4.CheckedChanged
-        Call dist_changed(0)
+        Call dist_changed(1)
     End Sub
 
     Private Sub optVDist1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optVDist1.CheckedChanged
-        Call dist_changed(0)
+        Call dist_changed(1)
     End Sub
 
     Private Sub optVDist2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optVDist2.CheckedChanged
-        Call dist_changed(0)
+        Call dist_changed(1)
     End Sub
 
     Private Sub optVDist3_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optVDist3.CheckedChanged
-        Call dist_changed(0)
+        Call dist_changed(1)
     End Sub
 
     Private Sub optVDist4_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optVDist4.CheckedChanged
-        Call dist_changed(0)
+        Call dist_changed(1)
     End Sub
 
     Private Sub optVCat1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optVCat1.CheckedChanged
-        Call dist_changed(0)
+        Call dist_changed(1)
     End Sub
 
     Private Sub optVCat2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optVCat2.CheckedChanged
-        Call dist_changed(0)
+        Call dist_changed(1)
     End Sub
 
     Private Sub optVCat3_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optVCat3.CheckedChanged
-        Call dist_changed(0)
+        Call dist_changed(1)
     End Sub
 
     Private Sub frmStm_Cluster_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Click
