@@ -162,13 +162,14 @@ ErrorHandler:
         Dim sumi As Double
         Dim sumin As Double
 
-        ' A row or column whose total is zero gives Infinity here, because Double division does
-        ' not raise. An empty category therefore puts Infinity or NaN into f instead of reaching
-        ' ErrorHandler.
+        ' A row or column whose total is zero would give Infinity here, because Double division
+        ' does not raise. An empty category is therefore sent to ErrorHandler before dividing.
         For i = 0 To rcat - 1
+            If rtotal(i) = 0 Then GoTo ErrorHandler
             r(i) = 1 / Math.Sqrt(rtotal(i))
         Next i
         For j = 0 To ccat - 1
+            If ctotal(j) = 0 Then GoTo ErrorHandler
             c(j) = 1 / ctotal(j)
         Next j
 
@@ -330,7 +331,7 @@ ErrorHandler:
         msg = set_total()
 
         If msg = 1 Then
-            Exit Sub
+            GoTo ErrorHandler
         End If
 
         ' With one variable the table has a single 度数 column and no 合計 column.
@@ -619,7 +620,8 @@ ErrorHandler:
 
             If gs_pvarnumber <> 1 And gs_pvarnumber <> 2 Then
                 g_message = "変数を１つか２つ選んで下さい。"
-                GoTo ErrorHandler
+                set_data = 1
+                Exit Function
             End If
 
             var = 4
