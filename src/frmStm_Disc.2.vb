@@ -362,7 +362,7 @@ ErrorHandler:
         If sigma1 ^ 2 + sigmast ^ 2 = 5 Then
             sigmat = 1
         ElseIf sigma1 ^ 2 + sigmast ^ 2 > 5 Then
-            sigmat = (sigma1 ^ 2 * sigmast ^ 2 - 4) / (sigma1 ^ 2 + sigmast ^ 2 - 5) ^ 0.5
+            sigmat = ((sigma1 ^ 2 * sigmast ^ 2 - 4) / (sigma1 ^ 2 + sigmast ^ 2 - 5)) ^ 0.5
         Else
             sigmat = 1
         End If
@@ -372,9 +372,9 @@ ErrorHandler:
 
         ldf1 = sigma1 * sigmast
         ' ldf1 and ldf2 are Integer, so these values are rounded to a whole number on assignment.
-        ' For p = 2, g = 3, N = 30: sigmat = 2, sigma3 = 26.5, ldf1 = 4, and ldf2 = 53.85 rounds
-        ' to 54.
-        ldf2 = sigma3 * sigmat + 1 - sigma1 * sigmast / sigma3
+        ' For p = 2, g = 3, N = 30: sigmat = 2, sigma3 = 26.5, ldf1 = 4, and ldf2 = 53 + 1 - 2 =
+        ' 52.
+        ldf2 = sigma3 * sigmat + 1 - sigma1 * sigmast / 2
 
         ' Converts Wilks' lambda to an F value. A lambda of 1 gives 0, and a lambda of 0 gives
         ' Infinity.
