@@ -513,7 +513,7 @@ ErrorHandler:
 		If gs_category = 2 Then
 			g_resgriddata(0, ndisc + 2) = "判別群"
 		End If
-		nstep1 = g_rownumber(g_currentpage)
+		nstep1 = g_rownumber(g_currentpage) - gs_estnumber
 		If optData1.Checked Then
 			For j = 0 To g_rownumber(g_currentpage) - 1
 				g_resgriddata(j + 1, 0) = g_grid(g_currentpage, j + 1, 0)
