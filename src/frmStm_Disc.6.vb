@@ -31,7 +31,7 @@ Partial Friend Class frmStm_Disc
             gs_category = CInt(Val(txtGroup.Text))
             ' In the grouped layout the selected variables are split evenly among the groups: 6
             ' variables and 3 groups give 2 each, while 7 is rejected.
-            If gs_pvarnumber Mod gs_category <> 0 Then
+            If gs_category = 0 OrElse gs_pvarnumber Mod gs_category <> 0 Then
                 g_message = "変数の数のエラーです。"
                 GoTo ERR_PROC
             End If
@@ -287,12 +287,12 @@ Partial Friend Class frmStm_Disc
         ' Reversal runs after standardization, so it flips the sign of the final values.
         If chkRevx.Checked Then
             For i = 0 To g_resgraphrow - 1
-                g_resgraphdata(i + 1, 2) = -g_resgraphdata(i + 1, 2)
+                If CStr(g_resgraphdata(i + 1, 2)) <> "" Then g_resgraphdata(i + 1, 2) = -g_resgraphdata(i + 1, 2)
             Next
         End If
         If chkRevy.Checked Then
             For i = 0 To g_resgraphrow - 1
-                g_resgraphdata(i + 1, 3) = -g_resgraphdata(i + 1, 3)
+                If CStr(g_resgraphdata(i + 1, 3)) <> "" Then g_resgraphdata(i + 1, 3) = -g_resgraphdata(i + 1, 3)
             Next
         End If
         g_graphtype = 15
@@ -446,7 +446,6 @@ ERR_PROC:
                         Next category
                         g_resgriddata(i + 1, gs_category + 1) = gs_catname1(posval(i))
                     End If
-                    g_resgriddata(i + 1, gs_category + 1) = gs_catname1(posval(i))
                 End If
             Next i
         Else
