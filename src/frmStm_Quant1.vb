@@ -116,7 +116,7 @@ Dim rd2, rf2 As Double
         '分類名をアルファベットの小さい順に並び替える
         For i = 1 To maxitem
             ReDim tmpname(nitem(i - 1)), warray(nitem(i - 1))
-            For ic = 0 To nitem(i - 1)
+            For ic = 0 To nitem(i - 1) - 1
                 tmpname(ic) = catname(i - 1, ic)
             Next
 
@@ -124,7 +124,7 @@ Dim rd2, rf2 As Double
             ' set_quant1 drops the first category of every item after the first.
             call_flag = Mutil.str_bubble_sort(nitem(i - 1), tmpname, warray, 0)
             If call_flag = 1 Then GoTo L0
-            For ic = 0 To nitem(i - 1)
+            For ic = 0 To nitem(i - 1) - 1
                 catname(i - 1, ic) = tmpname(ic)
             Next
         Next
@@ -532,6 +532,13 @@ L0:
         Exit Sub
 
 L1:
+        If ncat > 0 Then
+            ReDim Stat.gs_pvardata(ncat - 1)
+            Stat.gs_pvarnumber = ncat
+            For i = 0 To ncat - 1
+                Stat.gs_pvardata(i) = tcols(i)
+            Next
+        End If
         MsgBox(Main.g_message, MsgBoxStyle.Exclamation)
 
     End Sub
@@ -1005,6 +1012,7 @@ L1:
         On Error GoTo L1
 
         Dim j, jc, ir, jf, ic As Integer
+        Dim nf As Integer
         Dim sg() As String
         Dim rc() As Object
         Dim v() As Double
@@ -1043,7 +1051,7 @@ L1:
 
         jf = Main.g_rownumber(Main.g_currentpage)
         ReDim sg(jf - 1), rc(jf - 1), v(jf - 1)
-        ReDim vt(Stat.gs_estnumber - 1, jf - 1)
+        ReDim vt(Stat.gs_estnumber - 1, Stat.gs_varnumber - 1)
 
         j = 0
 
@@ -1072,9 +1080,11 @@ L1:
                 For jc = 0 To Stat.gs_estnumber - 1
                     vt(jc, 0) = Stat.gs_estdata(jc, 0)
                     For j = 0 To maxitem - 1
+                        nf = 0
                         For ic = 0 To nitem(j) - 1
                             If Stat.gs_estdata(jc, j + 1) = catname(j, ic) Then
                                 vt(jc, titem(j) + ic) = 1
+                                nf = 1
                             Else
                                 If CStr(Stat.gs_estdata(jc, j + 1)) <> "" Then
                                     vt(jc, titem(j) + ic) = 0
@@ -1083,6 +1093,7 @@ L1:
                                 End If
                             End If
                         Next
+                        If nf = 0 Then vt(jc, titem(j)) = ""
                     Next
                 Next
                 ReDim Stat.gs_estdata(Stat.gs_estnumber - 1, Stat.gs_varnumber - 1)
