@@ -84,12 +84,12 @@ Friend Class frmStm_Quant2
         For i = 1 To maxitem
             ReDim catname2(nitem(i - 1))
             ReDim indx(nitem(i - 1))
-            For j = 0 To nitem(i - 1)
+            For j = 0 To nitem(i - 1) - 1
                 catname2(j) = catname(i - 1, j)
             Next
             flag = str_bubble_sort(nitem(i - 1), catname2, indx, 0)
             If flag = 1 Then GoTo L1
-            For j = 0 To nitem(i - 1)
+            For j = 0 To nitem(i - 1) - 1
                 catname(i - 1, j) = catname2(j)
             Next
         Next
@@ -517,6 +517,10 @@ L1:
             titem(i) = titem(i - 1) + nitem(i - 1)
         Next i
         gs_varnumber = titem(maxitem - 1) + nitem(maxitem - 1)
+        ReDim varname(maxitem - 1)
+        For i = 0 To maxitem - 1
+            varname(i) = CStr(i + 1)
+        Next i
         from_g01 = 0
         Exit Function
 L0:
