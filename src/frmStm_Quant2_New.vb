@@ -148,7 +148,7 @@ Public Class frmStm_Quant2_New
         For j = 1 To maxitem
             ReDim s1(nitem(j - 1))
             ReDim e(nitem(j - 1))
-            For k = 0 To nitem(j - 1)
+            For k = 0 To nitem(j - 1) - 1
                 s1(k) = catname(j - 1, k)
             Next k
 
@@ -157,7 +157,7 @@ Public Class frmStm_Quant2_New
                 GoTo L1
             End If
 
-            For k = 0 To nitem(j - 1)
+            For k = 0 To nitem(j - 1) - 1
                 catname(j - 1, k) = s1(k)
             Next k
 
@@ -1333,6 +1333,10 @@ L0:
         Next i
 
         Stat.gs_varnumber = titem(maxitem - 1) + nitem(maxitem - 1)
+        ReDim varname(maxitem - 1)
+        For i = 0 To maxitem - 1
+            varname(i) = CStr(i + 1)
+        Next i
 
         from_g01 = 0
         Exit Function
@@ -2184,7 +2188,7 @@ L1:
         g_resgriddata(0, Stat.gs_category + 2) = "判別群"
 
         If optData1.Checked = True Then
-            For i = 0 To g_rownumber(g_currentpage) - 1
+            For i = 0 To nrec - 1
                 g_resgriddata(i + 1, 0) = g_grid(g_currentpage, i + 1, 0)
                 If Stat.g_varselect(i) = 1 Or i >= nrec Then
                     g_resgriddata(i + 1, 1) = g_grid(g_currentpage, i + 1, Stat.gs_vardata(0))
@@ -2294,7 +2298,7 @@ L1:
         org_varnumber = Stat.gs_varnumber
 
         If Stat.gs_varnumber < Stat.gs_category Then
-            ndisc = Stat.gs_pvarnumber
+            ndisc = Stat.gs_varnumber
         Else
             ndisc = Stat.gs_category - 1
             g_resgridcol = Stat.gs_varnumber + 1
@@ -2981,7 +2985,7 @@ L0:
                 ReDim g_resgriddata(g_resgridrow, g_resgridcol)
                 g_resgriddata(0, 1) = "所属群"
                 For j = 0 To Stat.gs_category - 1
-                    g_resgriddata(0, j + 2) = "判別得点" & Format((j), "")
+                    g_resgriddata(0, j + 2) = "判別得点" & Format((j + 1), "")
                 Next j
                 g_resgriddata(0, Stat.gs_category + 2) = "判別群"
             End If
