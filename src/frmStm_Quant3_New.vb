@@ -58,6 +58,7 @@ Public Class frmStm_Quant3_New
 		On Error GoTo ErrorHandler
 		If gs_pvarnumber < 2 Then
 			g_message = "変数を選んで下さい。"
+			Return 1
 		Else
 			Dim a As Integer 'calc
 			Dim sw As Integer 'calc
