@@ -139,10 +139,15 @@ Public Class frmStm_Quant4
 		If dimension > gs_varnumber - 1 Then dimension = gs_varnumber - 1
 		Dim ii As Integer
 		' Every row of t sums to zero, so the all-ones vector is an eigenvector with eigenvalue 0.
-		' Skipping zero eigenvalues drops that trivial solution and keeps n-1 axes.
+		' Skipping the eigenvalue nearest zero drops that trivial solution and keeps n-1 axes.
+		Dim jz As Integer
+		jz = 0
+		For j = 0 To gs_varnumber - 1
+			If Math.Abs(vall(j)) < Math.Abs(vall(jz)) Then jz = j
+		Next j
 		ii = 0 '固有ベクトル問題は最も大きい固有値を排除
 		For j = 0 To gs_varnumber - 1
-			If vall(j) <> 0 Then
+			If j <> jz Then
 				xval(ii) = vall(j)
 				For i = 0 To gs_varnumber - 1
 					xvec(i, ii) = vecl(i, j)
@@ -211,8 +216,9 @@ L1:
 		g_resgriddata(gs_varnumber + 3, 0) = "ed順位相関"
 		For k = 0 To dimension - 1
 			g_resgriddata(gs_varnumber + 2, k + 1) = Format(gratio(k), "0.000")
-			' The last dimension column leaves its rank correlation blank.
-			If k < dimension - 1 Then
+			' Each dimension column shows its rank correlation, except the one that uses all n-1 axes:
+			' there every pair of points is sqrt(2) apart, so the ranks carry nothing.
+			If k < gs_varnumber - 2 Then
 				g_resgriddata(gs_varnumber + 3, k + 1) = Format(rcorr(k), "0.000")
 			Else
 				g_resgriddata(gs_varnumber + 3, k + 1) = ""
