@@ -58,13 +58,15 @@ Partial Friend Class frmStm_Reg
             If Not ss(estno + i) < 0 Then
                 v(estno + i) = cregdata(ss(estno + i), 0).b
                 For j = 1 To varno - 1
-                    If CStr(gs_estdata(i, j)) = "" Then
+                    If CStr(gs_estdata(i, j + 1)) = "" Then
                         v(estno + i) = -9.99999999E+99
                         Exit For
                     Else
                         v(estno + i) = v(estno + i) + cregdata(ss(estno + i), j).b * gs_estdata(i, j + 1)
                     End If
                 Next j
+            Else
+                v(estno + i) = -9.99999999E+99
             End If
             s(estno + i) = gs_estrecname(i)
             w(estno + i) = gs_estdata(i, 1)
