@@ -288,7 +288,7 @@ catcherr: '2008/12/30
 
             '予測値による標準化残差
             For j = 0 To recn(i) - 1
-                cstzan(i, j) = (gs_data(j, pVari * i) - cyreg(i, j)) / (cev(i) / (recn(i) - pVari - 1)) ^ 0.5
+                cstzan(i, j) = (gs_data(j, pVari * i) - cyreg(i, j)) / (cev(i) / (recn(i) - pVari)) ^ 0.5
             Next j
 
             'レバレッジの計算
