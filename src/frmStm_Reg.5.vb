@@ -110,7 +110,7 @@ Partial Friend Class frmStm_Reg
         ReDim stzan(n - 1)
 
         For i = 0 To n - 1
-            stzan(i) = (Stat.gs_data(i, 0) - yreg(i)) / (ev / (n - Stat.gs_varnumber - 1)) ^ 0.5
+            stzan(i) = (Stat.gs_data(i, 0) - yreg(i)) / (ev / (n - Stat.gs_varnumber)) ^ 0.5
         Next
 
         ReDim lev(n - 1)
