@@ -190,7 +190,7 @@ Partial Friend Class frmStm_Reg
         ReDim stzan(irec - 1)
 
         For i = 0 To irec - 1
-            stzan(i) = (gs_data(i, 0) - yreg(i)) / (ev / (irec - gs_varnumber - 1)) ^ 0.5
+            stzan(i) = (gs_data(i, 0) - yreg(i)) / (ev / (irec - gs_varnumber)) ^ 0.5
         Next i
 
         'stzanの残差を返せるようにしておく
