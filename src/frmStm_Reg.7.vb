@@ -248,10 +248,10 @@ catherr:
         g_resgriddata(0, 3) = "標準誤差"
         g_resgriddata(0, 4) = "z統計量"
         g_resgriddata(0, 5) = "確率値"
-        ' Unlike the other screens, the level is rounded to a whole percent, so 0.05 shows as
-        ' "95%".
-        g_resgriddata(0, 6) = Format((1 - gs_sigvalue) * 100, "0") & "%下限"
-        g_resgriddata(0, 7) = Format((1 - gs_sigvalue) * 100, "0") & "%上限"
+        ' As on the other screens, the level is shown to one decimal, so 0.05 shows as
+        ' "95.0%".
+        g_resgriddata(0, 6) = Format((1 - gs_sigvalue) * 100, "0.0") & "%下限"
+        g_resgriddata(0, 7) = Format((1 - gs_sigvalue) * 100, "0.0") & "%上限"
         g_resgriddata(0, 8) = "相関係数"
         g_resgriddata(0, 9) = "偏相関係数"
         For i = 0 To category - 1
