@@ -201,7 +201,7 @@ Partial Friend Class frmStm_Reg
                         n1 = recno - (selno - 1) - 1
 
                         '   有意水準
-                        fval_t = (yreg0(m_1) ^ 2) * (recno - 1) / (cov0(m_1 - 1, m_1 - 1) * ev / (recno - selno - 1))
+                        fval_t = (yreg0(m_1) ^ 2) * (recno - 1) / (cov0(m_1 - 1, m_1 - 1) * ev / (recno - selno))
 
                         i1 = n0
                         j1 = n1
@@ -340,7 +340,7 @@ Partial Friend Class frmStm_Reg
                 pvall0 = 1.0E+30
                 For i_1 = 1 To selno - 1
                     '   有意水準
-                    fval_t = (yreg0(i_1) ^ 2) * (recno - 1) / (cov0(i_1 - 1, i_1 - 1) * ev / (recno - selno - 1))
+                    fval_t = (yreg0(i_1) ^ 2) * (recno - 1) / (cov0(i_1 - 1, i_1 - 1) * ev / (recno - selno))
 
                     j1 = n0
                     i1 = n1
