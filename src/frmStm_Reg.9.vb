@@ -430,6 +430,8 @@ ErrorHandler:
                 zyreg(jj + i) = zyreg(jj + i) + regdata(j).b * gs_estdata(i, j)
             Next j
             zdat(jj + i) = gs_estdata(i, 0)
+            zstzan(jj + i) = -9.99999999E+99
+            zlev(jj + i) = -9.99999999E+99
         Next i
 
         'グリッドヘッダー
