@@ -358,7 +358,7 @@ err_:
             '*     予測値の設定                                     *
             yreg(rmax + i) = breg(0)
             For j = 1 To ts_varnumber - 1
-                If (cmbAModel.Text = amodel(3) Or cmbAModel.Text = amodel(4)) Then
+                If (mode = 0 And (cmbAModel.Text = amodel(3) Or cmbAModel.Text = amodel(4))) Or (mode = 1 And (cmbAmpModel.Text = ampmodel(1) Or cmbAmpModel.Text = ampmodel(2))) Then
                     ' In the two log-x models the x column holds logs. Exp recovers the original
                     ' x, the forecast steps in original units, and then the value is logged again.
                     xd = Exp(ts_data(ts_recnumber - 1, 1)) - Exp(ts_data(ts_recnumber - 2, 1))
