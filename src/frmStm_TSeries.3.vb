@@ -13,8 +13,8 @@ Partial Public Class frmStm_TSeries
         On Error GoTo Err_
         ' This default message is replaced by the handler text if a runtime error occurs.
         g_message = "処理できません。"
-        ' Degrees of freedom use gs_recnumber(0), not ts_recnumber.
-        Dim datanumber As Integer = gs_recnumber(0)
+        ' Degrees of freedom use ts_recnumber, the number of fitted rows.
+        Dim datanumber As Integer = ts_recnumber
         Dim i, j, k, l As Integer
         Dim signchar As String
         Dim dothtotal, mcorr, adjustr As Double
@@ -97,7 +97,7 @@ Partial Public Class frmStm_TSeries
         Next i
         ' The intercept regdata(0).b is written last. A negative value carries its own minus sign
         ' from Format.
-        If regdata(0).b > 0.0# Then
+        If regdata(0).b >= 0.0# Then
             signchar = "+"
         Else
             signchar = ""
@@ -579,7 +579,7 @@ Err_:
         ' gdiv 1, still get a label. gdiv must be above 0, as cmdDataDisp_Click checks.
         If Math.Abs((x + 0.00000001) Mod gdiv) < 0.000001 Then
             ' Rounds the label to six decimals so float noise is not printed.
-            axplot = Format(CInt((x + 0.00000001) * 1000000) / 1000000, "")
+            axplot = Format(CLng((x + 0.00000001) * 1000000) / 1000000, "")
         Else
             axplot = ""
         End If
