@@ -42,8 +42,8 @@ Partial Public Class frmStm_TSeries
         End If
         For i = 0 To g_resgridrow - 1
             If gs_varnumber = 1 Then
-                ' Row labels here start at 0, while rep_tsline and rep_diffdata start them at 1.
-                g_resgriddata(i + 1, 0) = Format(i)
+                ' Row labels here start at 1, as in rep_tsline and rep_diffdata.
+                g_resgriddata(i + 1, 0) = Format(i + 1)
             Else
                 g_resgriddata(i + 1, 0) = gs_data(i, 1)
             End If
@@ -228,11 +228,11 @@ ErrorHandler: 'エラー発生時に処理を移す行番号 or ラベル
         If cmbAModel.Text = amodel(1) Then
             '----- 中心移動平均を求める（データ期間だけ計算）-----
             For j = 0 To marime - 1
-                ' dstart and dend end up set from the last window in the list. For a window of 5
-                ' they are 2 and rmax - 3.
-                dstart = amodels(j) \ 2
-                dend = rmax - 1 - amodels(j) \ 2
-                For i = dstart To dend
+                ' dstart and dend are set from the first window, the one copied into yreg. For a
+                ' window of 5 they are 2 and rmax - 3.
+                dstart = amodels(0) \ 2
+                dend = rmax - 1 - amodels(0) \ 2
+                For i = amodels(j) \ 2 To rmax - 1 - amodels(j) \ 2
                     ymmean(i, j) = mvmean2(i, amodels(j))
                 Next i
             Next j
@@ -373,6 +373,7 @@ ErrorHandler: 'エラー発生時に処理を移す行番号 or ラベル
         End If
         Exit Function
 ErrorHandler: 'エラー発生時に処理を移す行番号 or ラベル
+        mvmean2 = -9.99999999E+99
         g_message = "移動平均（中心）の計算に問題があります。(mvmean2)"
     End Function
     Private Function set_avdiff() As Integer
