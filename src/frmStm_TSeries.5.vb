@@ -69,12 +69,12 @@ Partial Public Class frmStm_TSeries
             '平均２乗誤差を計算する(予測を除く)。
             ermax = 0.0#
             ' The first points are skipped as warm-up. The divisor below counts the same terms: i
-            ' from dstart+5 to rmax-1 is rmax-dstart-5 terms.
-            For i = dstart + 5 To rmax - 1
+            ' from dstart+4 to rmax-1 is rmax-dstart-4 terms.
+            For i = dstart + 4 To rmax - 1
                 ermax = ermax + ((rdata(i) - yest(i)) ^ 2)
             Next
 
-            avres(k) = ermax / (rmax - dstart - 5)
+            avres(k) = ermax / (rmax - dstart - 4)
 
         Next
         Return 0
@@ -109,7 +109,7 @@ ErrorHandler:
         'データ数が十分かチェック
         If rmax < minres Then
             g_message = "データの個数は" & Format(minres, "") & "以上必要です。"
-            GoTo ErrorHandler
+            Return 1
         End If
 
         ReDim yest(nmax - 1)
@@ -467,7 +467,11 @@ ErrorHandler:
 
                 ' Worked example for k=1: amat is [[1,r],[r,1]], its inverse is
                 ' [[1,-r],[-r,1]]/(1-r²), and the result is r, the lag-1 autocorrelation.
-                parcorre(k) = -inv_amat(0, k) / ((inv_amat(k, k) * inv_amat(0, 0)) ^ 0.5)
+                If k = 0 Then
+                    parcorre(k) = 1.0#
+                Else
+                    parcorre(k) = -inv_amat(0, k) / ((inv_amat(k, k) * inv_amat(0, 0)) ^ 0.5)
+                End If
 
                 '分母が0または限りなく0に近い場合は終わる
                 If Math.Abs(inv_amat(k, k) * inv_amat(0, 0)) < 0.000000000001 Then GoTo ErrorHandler
