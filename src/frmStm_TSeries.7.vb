@@ -641,7 +641,7 @@ ERR_Renamed:
 		Next i
 		
 		For j = 1 To iparam
-			For i = j To rmax - 1
+			For i = j - 1 To rmax - 1
 				wdata(i) = ddata(i, j - 1)
 			Next i
 			For i = j To rmax - 1
