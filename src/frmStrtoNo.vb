@@ -52,7 +52,7 @@ hell:
         Dim m As Integer = gs_varnumber
         Dim n As Integer = gs_recnumber(0)
         ncategory = 0
-        ReDim category(n - 1)
+        ReDim category(n * m - 1)
 
         For j = 0 To m - 1
             For i = 0 To n - 1
