@@ -408,7 +408,7 @@ e_cmdResult1_Click:
         Exit Function
 
 e_init_data:
-        g_message = "初期設定ができませんでした。(init_data9"
+        If Err.Number <> 0 Then g_message = "初期設定ができませんでした。(init_data9"
         init_data = 1
         Exit Function
     End Function
