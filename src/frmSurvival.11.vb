@@ -76,6 +76,8 @@ Partial Public Class frmSurvival
             ReDim testdata(g_rownumber(k), nbvar - 1)
             ReDim w(g_rownumber(k) - 1)
             ReDim wpred(g_rownumber(k) - 1)
+            ReDim a(g_rownumber(k) - 1)
+            ReDim lz(g_rownumber(k) - 1)
             nss = 0
             For j = 1 To gs_varnumber - 1
                 For i = 1 To g_colnumber(k)
@@ -346,6 +348,7 @@ err_Renamed:
             Exit Function
         End If
         ReDim testdata(g_rownumber(k), nbvar - 1)
+        ReDim a(g_rownumber(k) - 1)
 
         nsele = 0
         For i = 0 To g_rownumber(k) - 1
@@ -408,16 +411,16 @@ err_Renamed:
                     For nj = 0 To igdiv
                         tt = aa1 * nj
                         ' With aparam below 1, tt ^ (aparam - 1) is infinite at tt = 0, so the
-                        ' first density and hazard point is infinite.
+                        ' first density and hazard point is infinite and is kept out of sd.
                         ud(nj, i) = aparam * tt ^ (aparam - 1) * Math.Exp(sumdata) * Math.Exp(-tt ^ aparam * Math.Exp(sumdata))
-                        If ud(nj, i) > sd Then sd = ud(nj, i)
+                        If ud(nj, i) > sd AndAlso Not Double.IsInfinity(ud(nj, i)) Then sd = ud(nj, i)
                     Next
                 ElseIf mode = 2 Then
                     'ハザード
                     For nj = 0 To igdiv
                         tt = aa1 * nj
                         ud(nj, i) = aparam * tt ^ (aparam - 1) * Math.Exp(sumdata)
-                        If ud(nj, i) > sd Then sd = ud(nj, i)
+                        If ud(nj, i) > sd AndAlso Not Double.IsInfinity(ud(nj, i)) Then sd = ud(nj, i)
                     Next
                 End If
             Next
@@ -444,7 +447,7 @@ err_Renamed:
                         ud(nj, i) = 0
                         For l = 0 To ndist - 1
                             ud(nj, i) = ud(nj, i) + mpparam(l) * maparam(l) * tt ^ (maparam(l) - 1) * Math.Exp(sumdata + mgparam(l)) * Math.Exp(-tt ^ maparam(l) * Math.Exp(sumdata + mgparam(l)))
-                            If ud(nj, i) > sd Then sd = ud(nj, i)
+                            If ud(nj, i) > sd AndAlso Not Double.IsInfinity(ud(nj, i)) Then sd = ud(nj, i)
                         Next
                     ElseIf mode = 2 Then
                         'ハザ－ド
@@ -461,7 +464,7 @@ err_Renamed:
                         ' The mixture hazard is the mixture density divided by the mixture
                         ' survival, not the weighted sum of the component hazards.
                         ud(nj, i) = tq / tp
-                        If ud(nj, i) > sd Then sd = ud(nj, i)
+                        If ud(nj, i) > sd AndAlso Not Double.IsInfinity(ud(nj, i)) Then sd = ud(nj, i)
                     End If
                 Next
             Next
