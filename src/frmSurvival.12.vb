@@ -339,8 +339,8 @@ ErrorHandler:
 			g_resgriddata(nbeta + 1, 1) = Format(aparam, "")
 			g_resgriddata(nbeta + 1, 2) = Format(avar ^ 0.5, "")
 			g_resgriddata(nbeta + 1, 3) = ""
-			g_resgriddata(nbeta + 1, 4) = Format(aparam - 1.96 * avar ^ 0.5, "")
-			g_resgriddata(nbeta + 1, 5) = Format(aparam + 1.96 * avar ^ 0.5, "")
+			g_resgriddata(nbeta + 1, 4) = Format(aparam - vnorm_dist(gs_sigvalue / 2) * avar ^ 0.5, "")
+			g_resgriddata(nbeta + 1, 5) = Format(aparam + vnorm_dist(gs_sigvalue / 2) * avar ^ 0.5, "")
 			g_resgriddata(nbeta + 1, 6) = ""
 			
 			g_resgriddata(nbeta + 2, 0) = "R"
