@@ -349,7 +349,8 @@ errlabel:
                                     temp2 += pparam(ii, k) * mlambda(ii, k) * Exp(-mlambda(ii, k) * tempst)
                                 Else    'weibull
                                     If tempst = 0 And mweiba(ii, k) <= 1 Then
-                                        temp2 = 0
+                                        temp2 = -9.99999999E+99
+                                        Exit For
                                     Else
                                         temp2 += pparam(ii, k) * mweiba(ii, k) / mweibb(ii, k) * (tempst / (mweibb(ii, k))) ^ (mweiba(ii, k) - 1) * Exp(-(tempst / (mweibb(ii, k))) ^ (mweiba(ii, k)))
                                     End If
@@ -357,7 +358,7 @@ errlabel:
                             Next
                             ' The mixture survival can underflow to zero at large t. The point is
                             ' then blanked instead of dividing by zero.
-                            If temp1 = 0 Then
+                            If temp1 = 0 Or temp2 = -9.99999999E+99 Then
                                 ax(j, ii) = -9.99999999E+99
                             Else
                                 ax(j, ii) = temp2 / temp1
