@@ -201,27 +201,27 @@ Partial Public Class frmSurvival
 
         For i = 0 To gs_varnumber - 1
             For k = 0 To ndist - 1
-                a(ndist * k, ndist * k) = 0
-                a(ndist * k, ndist * k + 1) = 0
-                a(ndist * k + 1, ndist * k) = 0
-                a(ndist * k + 1, ndist * k + 1) = 0
+                a(2 * k, 2 * k) = 0
+                a(2 * k, 2 * k + 1) = 0
+                a(2 * k + 1, 2 * k) = 0
+                a(2 * k + 1, 2 * k + 1) = 0
                 ' Matrix a is the same information re-expressed in shape m and scale b, with sr =
                 ' (t/b)^m, to obtain the variance of b.
                 cc = Math.Log(mweibb(i, k))
                 For j = 0 To gs_recnumber(i) - 1
                     bb = Math.Log(ts_data(j, i))
                     sr = (ts_data(j, i) ^ mweiba(i, k) * mweibb(i, k) ^ (-mweiba(i, k)))
-                    a(ndist * k, ndist * k) = a(ndist * k, ndist * k) + wwichi(j, i, k) * ((1 - ts_stop(j, i)) / (mweiba(i, k) ^ 2) + (bb - cc) ^ 2 * sr)
-                    a(ndist * k, ndist * k + 1) = a(ndist * k, ndist * k + 1) + wwichi(j, i, k) * ((1 - ts_stop(j, i)) - sr - mweiba(i, k) * (bb - cc) * sr) / mweibb(i, k)
-                    a(ndist * k + 1, ndist * k) = a(ndist * k + 1, ndist * k) + wwichi(j, i, k) * ((1 - ts_stop(j, i)) - sr - mweiba(i, k) * (bb - cc) * sr) / mweibb(i, k)
-                    a(ndist * k + 1, ndist * k + 1) = a(ndist * k + 1, ndist * k + 1) - wwichi(j, i, k) * ((1 - ts_stop(j, i)) - (mweiba(i, k) + 1) * sr) * mweiba(i, k) / (mweibb(i, k) ^ 2)
+                    a(2 * k, 2 * k) = a(2 * k, 2 * k) + wwichi(j, i, k) * ((1 - ts_stop(j, i)) / (mweiba(i, k) ^ 2) + (bb - cc) ^ 2 * sr)
+                    a(2 * k, 2 * k + 1) = a(2 * k, 2 * k + 1) + wwichi(j, i, k) * ((1 - ts_stop(j, i)) - sr - mweiba(i, k) * (bb - cc) * sr) / mweibb(i, k)
+                    a(2 * k + 1, 2 * k) = a(2 * k + 1, 2 * k) + wwichi(j, i, k) * ((1 - ts_stop(j, i)) - sr - mweiba(i, k) * (bb - cc) * sr) / mweibb(i, k)
+                    a(2 * k + 1, 2 * k + 1) = a(2 * k + 1, 2 * k + 1) - wwichi(j, i, k) * ((1 - ts_stop(j, i)) - (mweiba(i, k) + 1) * sr) * mweiba(i, k) / (mweibb(i, k) ^ 2)
                 Next
             Next
             det = Mutil.mat_inv(a, 2 * ndist, dd)
             If det = 0 Then GoTo L1
             For k = 0 To ndist - 1
-                w(i, k) = dd(ndist * k, ndist * k)
-                mwbvar(i, k) = dd(ndist * k + 1, ndist * k + 1)
+                w(i, k) = dd(2 * k, 2 * k)
+                mwbvar(i, k) = dd(2 * k + 1, 2 * k + 1)
             Next
         Next
 
@@ -482,10 +482,10 @@ L1:
         For i = 0 To ngroup - 1
 
             For k = 0 To ndist - 1
-                a(ndist * k, ndist * k) = 0
-                a(ndist * k, ndist * k + 1) = 0
-                a(ndist * k + 1, ndist * k) = 0
-                a(ndist * k + 1, ndist * k + 1) = 0
+                a(2 * k, 2 * k) = 0
+                a(2 * k, 2 * k + 1) = 0
+                a(2 * k + 1, 2 * k) = 0
+                a(2 * k + 1, 2 * k + 1) = 0
                 ' m = 0 would divide by zero below, so it is reported as a failure here as well.
                 If (mweiba(i, k) = 0) Then GoTo L1
                 cc = Math.Log(mweibb(i, k))
@@ -495,19 +495,19 @@ L1:
                     e3 = sdata2(j, i).dstop
                     bb = Math.Log(e1)
                     sr = (e1 ^ mweiba(i, k) * mweibb(i, k) ^ (-mweiba(i, k)))
-                    a(ndist * k, ndist * k) = a(ndist * k, ndist * k) + wwdd(j, i, k) * e2 / mweiba(i, k) ^ 2 + (wwdd(j, i, k) * e2 + wwcc(j, i, k) * e3) * (bb - cc) ^ 2 * sr
+                    a(2 * k, 2 * k) = a(2 * k, 2 * k) + wwdd(j, i, k) * e2 / mweiba(i, k) ^ 2 + (wwdd(j, i, k) * e2 + wwcc(j, i, k) * e3) * (bb - cc) ^ 2 * sr
 
-                    a(ndist * k, ndist * k + 1) = a(ndist * k, ndist * k + 1) + wwdd(j, i, k) * e2 / mweibb(i, k) - (wwdd(j, i, k) * e2 + wwcc(j, i, k) * e3) * (sr + mweiba(i, k) * (bb - cc) * sr) / mweibb(i, k)
+                    a(2 * k, 2 * k + 1) = a(2 * k, 2 * k + 1) + wwdd(j, i, k) * e2 / mweibb(i, k) - (wwdd(j, i, k) * e2 + wwcc(j, i, k) * e3) * (sr + mweiba(i, k) * (bb - cc) * sr) / mweibb(i, k)
 
-                    a(ndist * k + 1, ndist * k) = a(ndist * k + 1, ndist * k) + wwdd(j, i, k) * e2 / mweibb(i, k) - (wwdd(j, i, k) * e2 + wwcc(j, i, k) * e3) * (sr + mweiba(i, k) * (bb - cc) * sr) / mweibb(i, k)
-                    a(ndist * k + 1, ndist * k + 1) = a(ndist * k + 1, ndist * k + 1) - wwdd(j, i, k) * e2 * mweiba(i, k) / (mweibb(i, k) ^ 2) + (wwdd(j, i, k) * e2 + wwcc(j, i, k) * e3) * (mweiba(i, k) + 1) * sr * mweiba(i, k) / (mweibb(i, k) ^ 2)
+                    a(2 * k + 1, 2 * k) = a(2 * k + 1, 2 * k) + wwdd(j, i, k) * e2 / mweibb(i, k) - (wwdd(j, i, k) * e2 + wwcc(j, i, k) * e3) * (sr + mweiba(i, k) * (bb - cc) * sr) / mweibb(i, k)
+                    a(2 * k + 1, 2 * k + 1) = a(2 * k + 1, 2 * k + 1) - wwdd(j, i, k) * e2 * mweiba(i, k) / (mweibb(i, k) ^ 2) + (wwdd(j, i, k) * e2 + wwcc(j, i, k) * e3) * (mweiba(i, k) + 1) * sr * mweiba(i, k) / (mweibb(i, k) ^ 2)
                 Next
             Next
             det = Mutil.mat_inv(a, 2 * ndist, dd)
             If det = 0 Then GoTo L1
             For k = 0 To ndist - 1
-                w(i, k) = dd(ndist * k, ndist * k)
-                mwbvar(i, k) = dd(ndist * k + 1, ndist * k + 1)
+                w(i, k) = dd(2 * k, 2 * k)
+                mwbvar(i, k) = dd(2 * k + 1, 2 * k + 1)
             Next
         Next
 
