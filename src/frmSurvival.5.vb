@@ -240,7 +240,7 @@ L0:
             g_resgriddata(5 * i + 4, 4) = weibbeta(i) + 1.96 * wbetavar(i) ^ 0.5
             ' The least-squares β comes from b = exp(-β/a), so β = -a·ln(b). Example: a 2 and b
             ' 0.3679 give β 2. estwb must be above 0 for a finite value.
-            g_resgriddata(5 * i + 4, 5) = -weiba(i) * Math.Log(estwb(i))
+            g_resgriddata(5 * i + 4, 5) = -estwa(i) * Math.Log(estwb(i))
 
             g_resgriddata(5 * i + 5, 0) = "R・R^2"
             g_resgriddata(5 * i + 5, 1) = wcorrel(i)
@@ -527,10 +527,10 @@ L1:
             Next i
             ' talive(i) is the survival at the start of interval i, the product of ralive over the
             ' earlier intervals. Example: ralive 0.9 then 0.8 gives talive 1, 0.9, 0.72. Where
-            ' ralive(i) is not above 0, talive(i) is left as it stands.
+            ' ralive(i - 1) is not above 0, talive(i) is left as it stands.
             sdata2(0, j).talive = 1
             For i = 1 To ndiv - 1
-                If sdata2(i, j).ralive > 0 Then
+                If sdata2(i - 1, j).ralive > 0 Then
                     sdata2(i, j).talive = sdata2(i - 1, j).talive * sdata2(i - 1, j).ralive
                 End If
             Next i
@@ -543,7 +543,7 @@ L1:
                 For i2 = 0 To i - 1
                     wdouble = wdouble + sdata2(i2, j).death / sdata2(i2, j).alive / (sdata2(i2, j).alive - sdata2(i2, j).death)
                 Next i2
-                sdata2(i, j).sdalive = sdata2(i - 1, j).talive * wdouble ^ 0.5
+                sdata2(i, j).sdalive = sdata2(i, j).talive * wdouble ^ 0.5
             Next i
             For i = 0 To ndiv - 1
                 sdata2(i, j).meanlife = sdata2(i, j).talive * sdata2(i, j).tdev
