@@ -89,7 +89,7 @@ Partial Public Class frmSurvival
             '累積生存率の計算
             sdata2(0, j).talive = 1
             For i = 1 To ndiv - 1
-                If sdata2(i, j).ralive > 0 Then
+                If sdata2(i - 1, j).ralive > 0 Then
                     sdata2(i, j).talive = sdata2(i - 1, j).talive * sdata2(i - 1, j).ralive
                 End If
             Next i
@@ -103,7 +103,7 @@ Partial Public Class frmSurvival
                     ' alive count as n; it is scaled by the survival at the start of the interval.
                     rdev = rdev + sdata2(k, j).death / sdata2(k, j).alive / (sdata2(k, j).alive - sdata2(k, j).death)
                 Next k
-                sdata2(i, j).sdalive = sdata2(i - 1, j).talive * rdev ^ 0.5
+                sdata2(i, j).sdalive = sdata2(i, j).talive * rdev ^ 0.5
             Next i
 
             '平均余命の計算
@@ -492,7 +492,7 @@ LL:
                 For k = 0 To i - 1
                     rdev = rdev + sdata2(k, j).death / sdata2(k, j).alive / (sdata2(k, j).alive - sdata2(k, j).death)
                 Next k
-                sdata2(i, j).sdalive = sdata2(i - 1, j).talive * rdev ^ 0.5
+                sdata2(i, j).sdalive = sdata2(i, j).talive * rdev ^ 0.5
             Next i
         Next
 
