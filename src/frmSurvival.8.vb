@@ -496,8 +496,9 @@ ERROR_Renamed:
                     sum2 = sum2 + (Math.Log(sdata2(i, j).stime) - sumx1) * (Math.Log(sdata2(i, j).thazard) - sumx2)
                 End If
             Next i
-            ' α is the sum of squared deviations of ln t divided by their cross-product with ln Λ.
-            walpha(j) = sum1 / sum2
+            ' α is the cross-product of the deviations of ln t and ln Λ divided by the sum of
+            ' squared deviations of ln t.
+            walpha(j) = sum2 / sum1
             ' β is set so that Λ = (t/β)^α passes through the point of means, since ln Λ = α ln t
             ' − α ln β. With mean ln t = 1, mean ln Λ = −1 and α = 2, β = exp(1.5) ≈ 4.48, and
             ' (e/4.48)^2 ≈ e^−1.
