@@ -68,9 +68,10 @@ Public Class frmTextEdit
 		If g_teditchange = 1 Then
 			MsgBoxanswer = MsgBox("編集中のテキストデータを保存しますか？", MsgBoxStyle.YesNoCancel)
 			If MsgBoxanswer = MsgBoxResult.Yes Then
-				' The overwrite save asks its own OK/Cancel question. Opening goes on after it
-				' either way.
+				' The overwrite save asks its own OK/Cancel question. Opening goes on only if the
+				' text was saved.
 				M_F_ASave_Click(Me.M_F_ASave, New System.EventArgs)
+				If g_teditchange = 1 Then Exit Sub
 			ElseIf MsgBoxanswer = MsgBoxResult.Cancel Then
 				Exit Sub
 			End If
@@ -106,9 +107,12 @@ Public Class frmTextEdit
 		'編集中のテキストはなし
 		g_teditchange = 0
 		txtData.Select(0, 0)
+		Exit Sub
 
-' Any error while opening ends the handler here with no message.
+' Any error while opening closes file number 1 and shows a message.
 OpenError:
+		FileClose(1)
+		MsgBox("We can't read " & g_selfilename2, MsgBoxStyle.Exclamation) 'Fail Input Message
 	End Sub
 
 	Private Sub M_F_ASave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles M_F_ASave.Click
@@ -160,6 +164,7 @@ OutputError:
 			FileOpen(1, Filename2, OpenMode.Output)
 			Print(1, txtData.Text)
 			FileClose(1)
+			g_selfilename2 = Filename2
 			g_teditchange = 0
 		End If
 		Exit Sub
@@ -180,6 +185,7 @@ OutputError:
 			' MsgBoxResult.No なら次へ
 			If MsgBoxanswer = MsgBoxResult.Yes Then
 				M_F_ASave_Click(Me.M_F_ASave, New System.EventArgs)
+				If g_teditchange = 1 Then Exit Sub
 			ElseIf MsgBoxanswer = MsgBoxResult.Cancel Then
 				Exit Sub
 			End If
@@ -188,6 +194,7 @@ OutputError:
 		' テキストボックスを消去
 		g_selfilename2 = ""
 		txtData.Text = ""
+		g_teditchange = 0
 
 
 	End Sub
@@ -280,6 +287,7 @@ OutputError:
 			' again from the beginning.
 			StrPrint = txtData.Text
 		End If
+		p_font.Dispose()
 	End Sub
 
 	Private Sub M_E_Acopy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles M_E_Acopy.Click
@@ -324,6 +332,7 @@ OutputError:
 			End If
 			If MsgBoxanswer = MsgBoxResult.Yes Then
 				M_F_ASave_Click(Me.M_F_ASave, New System.EventArgs)
+				If g_teditchange = 1 Then e.Cancel = True
 			ElseIf MsgBoxanswer = MsgBoxResult.Cancel Then
 				' Cancel keeps the form open.
 				e.Cancel = True
