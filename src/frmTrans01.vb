@@ -13,7 +13,7 @@ Public Class frmTrans01
         Me.Show()
     End Sub
  
-    Private Sub frmTrans01_ClientSizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ClientSizeChanged
+    Private Sub frmTrans01_ClientSizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.FormClosed
         g_frmTrans01 = Nothing
     End Sub
 
@@ -48,14 +48,14 @@ Public Class frmTrans01
         err = Stat.stat_makedata(100)
         If err = 1 Then GoTo L1
 
-        vstring = ""
+        vstring = txtSep.Text
+        vstring = DelSpace(vstring)
         ReDim vnumber(0)
         ReDim varname(0)
 
         If chkClass.Checked = True Then
 
             varmax = 1
-            ReDim resdata(varmax - 1, g_rownumber(g_currentpage) - 1)
 
             'エラー処理
             currentrow = Val(txtClass.Text) - 1
@@ -66,6 +66,7 @@ Public Class frmTrans01
                 GoTo L1
             End If
 
+            ReDim resdata(varmax - 1, g_rownumber(currentrow) - 1)
             vnumber(0) = 0
 
             For s = 0 To g_rownumber(currentrow) - 1
