@@ -321,6 +321,13 @@ ErrPart:
 
         ElseIf g_pagesort = 1 Then
 
+            ' The list must describe the current sheets; if sheets changed after the list was
+            ' filled, Reset rebuilds it.
+            If lstVar.Items.Count <> g_pagenumber Then
+                g_message = "リスト要素の数がデータと異なります。再設定して下さい。"
+                GoTo funcerror
+            End If
+
             ReDim pagenum(g_pagenumber - 1)
             ReDim colnum(g_pagenumber - 1)
             ' Every sheet is snapshotted first, since the ReDims below discard the contents of the
