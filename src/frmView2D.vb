@@ -520,7 +520,7 @@ Err_:
         ' Covers one pixel past each edge so antialiasing leaves no white fringe on a black
         ' background.
         gimage.FillRectangle(mybrush, -1, -1, pctGraph.Width + 1, pctGraph.Height + 1)
-        If axis = 1 Then
+        If (axis = 1) Xor (axismode = 1) Then
             Dim m1 As Double
             Dim m2 As Double
             Dim m3 As Double
@@ -689,6 +689,7 @@ Err_:
                     ' Centred on the anchor: half the text width left, half the font height up.
                     ' fsize defaults to 12 when column 6 is empty.
                     gimage.DrawString(mp(i1).st, dispfont, mysbrush, myp(0).X - gtextwidth(mp(i1).st, mp(i1).fsize) / 2, myp(0).Y - dispfont.Height / 2)
+                    dispfont.Dispose()
                 ElseIf mp(i1).no = -1 Then '円データ
                     If mp(i1).r > 0 Then
                         ' Scaled by yratio only, so the circle stays round when the window is not
@@ -931,7 +932,9 @@ Err_:
 
         ' The ratios must follow the new client size; every model-to-pixel step above multiplies
         ' by xratio or yratio.
+        Dim oldfont As System.Drawing.Font = myfont
         myfont = New System.Drawing.Font(font_name, font_size, font_style)
+        If oldfont IsNot Nothing Then oldfont.Dispose()
         pctGraph.Left = 0
         pctGraph.Top = 0
         pctGraph.Width = Me.ClientRectangle.Width
@@ -971,8 +974,10 @@ Err_:
         returncd = disp_model2d_new()
         If returncd = 1 Then GoTo Err_
 
+        If gimage IsNot e.Graphics Then gimage.Dispose()
         Exit Sub
 Err_:
+        If gimage IsNot e.Graphics Then gimage.Dispose()
     End Sub
 
 
