@@ -17,7 +17,7 @@ Partial Public Class frmView3D
 
         '座標情報の作成.
         rr = set_multimaxmin()
-        If rr = 1 Then Exit Function
+        If rr = 1 Then GoTo ErrorHandler
         rr = set_multidata()
         If rr = 1 Then GoTo ErrorHandler
 
@@ -61,6 +61,11 @@ Partial Public Class frmView3D
         End If
 
         Dim grr As Double
+        Dim xrg(2) As Double
+        For i = 0 To 2
+            xrg(i) = xmax(i) - xmin(i)
+            If xrg(i) = 0 Then xrg(i) = 1
+        Next i
         ' Graph types 1, 4, 5 and 12 stretch each axis by its own range, so every axis spans
         ' gscale. The other types divide all axes by rmax, which keeps proportions. With ranges 10
         ' and 2 and gscale 100, the first way gives both axes a span of 100; the second gives 100
@@ -69,11 +74,11 @@ Partial Public Class frmView3D
             For i = 0 To dispno - 1
                 k = setno(mp(i).no) - 1
                 For j = 0 To k
-                    mp(i).gp(j).x1 = (mp(i).gp(j).x1 - xmed(0)) * gscale / (xmax(0) - xmin(0))
+                    mp(i).gp(j).x1 = (mp(i).gp(j).x1 - xmed(0)) * gscale / xrg(0)
                     ' The second axis is negated after centring, so larger data values land on the
                     ' negative side.
-                    mp(i).gp(j).x2 = -(mp(i).gp(j).x2 - xmed(1)) * gscale / (xmax(1) - xmin(1))
-                    mp(i).gp(j).x3 = (mp(i).gp(j).x3 - xmed(2)) * gscale / (xmax(2) - xmin(2))
+                    mp(i).gp(j).x2 = -(mp(i).gp(j).x2 - xmed(1)) * gscale / xrg(1)
+                    mp(i).gp(j).x3 = (mp(i).gp(j).x3 - xmed(2)) * gscale / xrg(2)
                     If (actionmode = 1) Then
                         ' The wave amplitude is gscale / 20, and the phase depends on x3. One full
                         ' period along x3 is 2 * gscale, and it advances by actionparam * 0.5.
@@ -155,7 +160,7 @@ ErrorHandler:
 
         '座標情報の作成.
         rr = change_multi3Ddata()
-        If rr = 1 Then Exit Function
+        If rr = 1 Then GoTo ErrorHandler
 
         ' 軸とデータのコピー.
         rr = rep_model()
@@ -310,7 +315,7 @@ ErrorHandler:
 
         ' 座標情報の作成.
         rr = change_3Ddata()
-        If rr = 1 Then Exit Function
+        If rr = 1 Then GoTo ErrorHandler
 
         maxdispno = dispno
 
