@@ -377,8 +377,8 @@ ErrorHandler:
             If g_3Dgraphtype = 13 Or g_3Dgraphtype = 14 Then
                 'グラフの面・線を順に読み込む
                 For i = 0 To dispno - 1
-                    mp(i).no = graphdata3D(i + 1, 1)
-                    mp(i).c = graphdata3D(i + 1, 2)
+                    If graphdata3D(i + 1, 1) <> "" Then mp(i).no = graphdata3D(i + 1, 1)
+                    If graphdata3D(i + 1, 1) <> "" Then mp(i).c = graphdata3D(i + 1, 2)
                     mp(i).trans = 1
                     If graphdata3D(i + 1, 1) <> "" Then
                         mp(i).no = graphdata3D(i + 1, 1)
