@@ -96,13 +96,17 @@ L1:
     ''' </summary>
     Private Sub pctGraph_Paint(sender As Object, e As PaintEventArgs) Handles pctGraph.Paint
         Dim data2 As Integer
+        Dim bmapg As Graphics = Nothing
         On Error GoTo L0
 
         gimage = e.Graphics
         If copymode = 1 Then
             Dim bmap As New Bitmap(pctGraph.Width, pctGraph.Height)
+            Dim oldimage As Image = pctGraph.Image
             pctGraph.Image = bmap
-            gimage = Graphics.FromImage(pctGraph.Image)
+            If oldimage IsNot Nothing Then oldimage.Dispose()
+            bmapg = Graphics.FromImage(pctGraph.Image)
+            gimage = bmapg
             copymode = 0
         End If
 
@@ -146,6 +150,7 @@ L1:
         End If
 ' An error while drawing ends the paint quietly, with no message.
 L0:
+        If bmapg IsNot Nothing Then bmapg.Dispose()
     End Sub
 
     Private Sub pctGraph_MouseDown(sender As Object, e As MouseEventArgs) Handles pctGraph.MouseDown
@@ -243,7 +248,7 @@ L0:
         ' receives that bitmap.
         copymode = 1
         pctGraph.Refresh()
-        Clipboard.SetDataObject(pctGraph.Image)
+        Clipboard.SetDataObject(pctGraph.Image, True)
     End Sub
 
     Private Sub M_C_Back_Click(sender As Object, e As EventArgs) Handles M_C_Back.Click

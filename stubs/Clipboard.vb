@@ -26,6 +26,11 @@ Namespace Global.System.Windows.Forms
             Hand()
         End Sub
 
+        ' The stand-in keeps what it is given for this process alone; copy asks for nothing more.
+        Public Shared Sub SetDataObject(ByVal data As Object, ByVal copy As Boolean)
+            SetDataObject(data)
+        End Sub
+
         Public Shared Sub SetData(ByVal format As String, ByVal data As Object)
             held = New DataObject(format, data)
             Hand()
