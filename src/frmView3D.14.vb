@@ -184,8 +184,9 @@ Err_found:  'たたまれた面などは保存されない.
         If IsNothing(g_frmResultText) = False Then g_frmResultText.Dispose()
         g_frmResultText = New frmResultText
         Exit Sub
-' Any runtime error ends the export here with no message.
+' Any runtime error ends the export here and shows a message.
 Err_Renamed:
+        MsgBox(Err.Description, vbExclamation)
     End Sub
 
     Private Sub MF_COpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MF_COpen.Click
@@ -216,7 +217,7 @@ Err_Renamed:
             End If
             Input(1, imax) '最初のページの行数,列数
             Input(1, jmax)
-            If graphtype <> 1 Or imax < 1 Or imax < 1 Then
+            If graphtype <> 1 Or imax < 1 Or jmax < 1 Then
                 GoTo err_open_and_print
             End If
             Input(1, g_3Dgraphrow)
