@@ -304,6 +304,7 @@ Partial Public Class frmView3D
         ' Any error skips the rest of the layout and the Refresh.
         On Error GoTo ErrorHandler
         ' The font is rebuilt from the stored name, size and style on every resize.
+        If Not IsNothing(myfont) Then myfont.Dispose()
         myfont = New Font(font_name, font_size, font_style)
 
         'trackbar設定
@@ -364,7 +365,7 @@ ErrorHandler:
             Else
                 ' With gs_axismode 0 the computed range is written back, so a later switch to mode
                 ' 1 starts from it.
-                If g_graphtype = 9 Or g_graphtype = 10 Then
+                If g_graphtype = 9 Or g_graphtype = 10 Or g_graphtype = 16 Then
                     gs_first(0) = yfirst
                     gs_last(0) = i - 2 * g_err0
                     gs_width(0) = ydiv
