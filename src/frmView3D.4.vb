@@ -53,6 +53,8 @@ Partial Public Class frmView3D
         Dim minrangedisp(,) As Double
 
         Dim pgpoint() As System.Drawing.Point
+        Dim mybit As Bitmap = Nothing
+        Dim myG As Graphics = Nothing
 
 
         On Error GoTo ErrExit
@@ -412,9 +414,9 @@ Partial Public Class frmView3D
 
             ' The cyan image goes to its own bitmap so it can be blended over the red image, which
             ' is drawn straight on gimage.
-            Dim mybit As New Bitmap(pctGraph.Width, pctGraph.Height)
+            mybit = New Bitmap(pctGraph.Width, pctGraph.Height)
 
-            Dim myG As Graphics = System.Drawing.Graphics.FromImage(mybit)
+            myG = System.Drawing.Graphics.FromImage(mybit)
             'myGに対して図を書く
 
             Dim gdispdata(0 To 1, 0 To gridmax, 0 To gridmax) As Double
@@ -618,6 +620,8 @@ Partial Public Class frmView3D
             Next k
 
             'ここからが2Layerの重ね合わせの処理
+            myG.Dispose()
+            myG = Nothing
             mybit.MakeTransparent(System.Drawing.Color.White)
 
             ''任意の透過率を指定
@@ -642,6 +646,7 @@ Partial Public Class frmView3D
 
             ''2Layer用に作成したビットマップファイルをDisposeする
             mybit.Dispose()
+            mybit = Nothing
 
             '******************************************
         End If
@@ -649,6 +654,8 @@ Partial Public Class frmView3D
         Return (0)
 
 ErrExit:
+        If Not myG Is Nothing Then myG.Dispose()
+        If Not mybit Is Nothing Then mybit.Dispose()
         disp_func3d = 1
         g_message = "関数グラフの描画に問題があります。(disp_func3d)"
         Exit Function
