@@ -8,6 +8,8 @@ Partial Public Class frmView3D
 		Dim x, y, ndata As Integer
 		Dim plane_data As Integer
 		Dim i As Integer
+		Dim bmp As Bitmap = Nothing
+		Dim gimage2 As Graphics = Nothing
 		Dim x1, y1 As Double
 		' Row 1 holds the vertex and face counts. Vertex rows follow from row 2, then the face
 		' rows.
@@ -119,8 +121,6 @@ Partial Public Class frmView3D
 			Next y
 		ElseIf (graph_3Dmode = 1) Or (graph_3Dmode = 2) Then
 			Dim colPen(1) As Color
-			Dim bmp As Bitmap
-			Dim gimage2 As Graphics
 			colPen(0) = Color.FromArgb(170, 255, 0, 0)
 			colPen(1) = Color.FromArgb(255, 0, 255, 255)
 			mybrush.Color = Color.White
@@ -166,6 +166,7 @@ Partial Public Class frmView3D
 					End If
 				Next y
 			Next i
+			gimage2.Dispose()
 			bmp.MakeTransparent(Color.White)
 			
 			Dim clrMatrix As Single()() = {New Single() {1, 0, 0, 0, 0}, New Single() {0, 1, 0, 0, 0}, New Single() {0, 0, 1, 0, 0}, New Single() {0, 0, 0, 0.6F, 0}, New Single() {0, 0, 0, 0, 1}}
@@ -174,12 +175,15 @@ Partial Public Class frmView3D
 			
 			imgAttr.SetColorMatrix(clrm, Imaging.ColorMatrixFlag.Default, Imaging.ColorAdjustType.Bitmap)
 			gimage.DrawImage(bmp, New Rectangle(0, 0, bmp.Width, bmp.Height), 0, 0, bmp.Width, bmp.Height, GraphicsUnit.Pixel, imgAttr)
+			imgAttr.Dispose()
 			'UPGRADE_NOTE: オブジェクト bmp を解放することによって、メモリー使用量を小さくすることができます。
 			bmp.Dispose()
 		End If
         ' Returns 0 on success, or 1 with g_message set.
         Return 0
 error_handler: 
+		If Not gimage2 Is Nothing Then gimage2.Dispose()
+		If Not bmp Is Nothing Then bmp.Dispose()
 		disp_model3d = 1
 		g_message = "関数グラフの描画に問題があります。(disp_model3d)"
 		Exit Function
