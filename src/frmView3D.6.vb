@@ -606,6 +606,7 @@ Partial Public Class frmView3D
                 mygx = (500 - stnsize) * xratio
                 mygy = 950 * yratio
                 gimage.DrawString(graph_string, fontx, mybrush, mygx, mygy)
+                fontx.Dispose()
                 mybrush.Color = Color.Black
             End If
 
@@ -998,6 +999,7 @@ Partial Public Class frmView3D
                         ' its anchor by subtracting half its width and half the font height.
                         dispfont = New Font(font_name, mp(al(i)).fsize, font_style)
                         gimage.DrawString(mp(al(i)).st, dispfont, mysbrush, gpp(0).X - gtextwidth(mp(al(i)).st, mp(al(i)).fsize) / 2, gpp(0).Y - dispfont.Height / 2)
+                        dispfont.Dispose()
                     ElseIf mp(al(i)).no = -1 And mp(al(i)).r > 0 Then
                         '円
                         If g_3Dgraphtype <> 5 And procmode <> 1 Then
@@ -1111,6 +1113,7 @@ Partial Public Class frmView3D
                 mygy = 950 * yratio
                 gimage.DrawString(graph_string, fontx, mybrush, mygx, mygy)
                 bgra.DrawString(graph_string, fontx, mybrush, mygx, mygy)
+                fontx.Dispose()
                 mybrush.Color = Color.Black
             End If
 
@@ -1188,7 +1191,7 @@ Partial Public Class frmView3D
                                 End If
                                 gimage.DrawLine(mypen, gpp(0).X, gpp(0).Y, gpp(1).X, gpp(1).Y)
                                 mypen.Width = 1
-                                mypen.DashStyle = Drawing2D.DashStyle.Dot
+                                mypen.DashStyle = Drawing2D.DashStyle.Solid
                             Else
                                 mypen.Color = cr2
                                 If mp(al(i)).width >= 2 Then
@@ -1203,7 +1206,7 @@ Partial Public Class frmView3D
                                 End If
                                 bgra.DrawLine(mypen, gpp(0).X, gpp(0).Y, gpp(1).X, gpp(1).Y)
                                 mypen.Width = 1
-                                mypen.DashStyle = Drawing2D.DashStyle.Dot
+                                mypen.DashStyle = Drawing2D.DashStyle.Solid
                             End If
                         ElseIf mp(al(i)).no >= 3 Then
                             '面
@@ -1250,8 +1253,9 @@ Partial Public Class frmView3D
                             Else
                                 mysbrush.Color = cr2
                                 dispfont = New Font(font_name, mp(al(i)).fsize, font_style)
-                                gimage.DrawString(mp(al(i)).st, dispfont, mysbrush, gpp(0).X - gtextwidth(mp(al(i)).st, mp(al(i)).fsize) / 2, gpp(0).Y - dispfont.Height / 2)
+                                bgra.DrawString(mp(al(i)).st, dispfont, mysbrush, gpp(0).X - gtextwidth(mp(al(i)).st, mp(al(i)).fsize) / 2, gpp(0).Y - dispfont.Height / 2)
                             End If
+                            dispfont.Dispose()
                         ElseIf mp(al(i)).no = -1 And mp(al(i)).r > 0 Then
                             '円
                             If g_3Dgraphtype <> 5 And procmode <> 1 Then
@@ -1335,6 +1339,7 @@ COUNTINUE999:
                         0, 0, bbmp.Width, bbmp.Height, _
                         GraphicsUnit.Pixel, ia)
 
+            bgra.Dispose()
             bbmp.Dispose()
             ia.Dispose()
 
@@ -1436,6 +1441,7 @@ COUNTINUE999:
                     mygx = (500 - stnsize) * xratio
                     mygy = 950 * yratio
                     bgr(e).DrawString(graph_string, fontx, mybrush, mygx, mygy)
+                    fontx.Dispose()
                     mybrush.Color = Color.Black
                 End If
 
@@ -1683,6 +1689,7 @@ COUNTINUE999:
                             End If
                             dispfont = New Font(font_name, mp(al(i)).fsize, font_style)
                             bgr(e).DrawString(mp(al(i)).st, dispfont, mysbrush, gpp(0).X - gtextwidth(mp(al(i)).st, mp(al(i)).fsize) / 2, gpp(0).Y - dispfont.Height / 2)
+                            dispfont.Dispose()
                         ElseIf mp(al(i)).no = -1 And mp(al(i)).r > 0 Then
                             '円
                             If g_3Dgraphtype <> 5 And procmode <> 1 Then
@@ -1787,6 +1794,7 @@ COUNTINUE994:
                 End If
             End If
             For e = 0 To 1
+                bgr(e).Dispose()
                 bmp(e).Dispose()
             Next
             bbmp.Dispose()
