@@ -442,9 +442,9 @@ Partial Public Class frmView3D
                             mp(k).gp(0).x1 = 1.2 * xmax(0) * Cos(pai)
                             mp(k).gp(0).x2 = 1.2 * xmax(1) * Sin(pai)
                             ' Labels sit 1.2 times the maximum out from the centre. They are
-                            ' raised above the top by 2.5 font heights, a pixel measure added to a
-                            ' model coordinate.
-                            mp(k).gp(0).x3 = xmax(2) + 2.5 * myfont.Height
+                            ' raised above the top by 2.5 font heights, scaled to model units by
+                            ' rmax/gscale, the one scale the pie is drawn at.
+                            mp(k).gp(0).x3 = xmax(2) + 2.5 * myfont.Height / gscale * rmax
                             mp(k).fsize = 12
                             k = k + 1
                             at = at + zz(i)
