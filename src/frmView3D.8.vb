@@ -34,16 +34,16 @@ Partial Public Class frmView3D
 
         cdata(dispno).pd(0).x1 = r + 0.2
         cdata(dispno).pd(0).x2 = c + 0.2
-        cdata(dispno).pd(0).x3 = g_3Dgraphdata(r + 1, c + 1)
+        cdata(dispno).pd(0).x3 = Val(g_3Dgraphdata(r + 1, c + 1))
         cdata(dispno).pd(1).x1 = r + 0.8
         cdata(dispno).pd(1).x2 = c + 0.2
-        cdata(dispno).pd(1).x3 = g_3Dgraphdata(r + 1, c + 1)
+        cdata(dispno).pd(1).x3 = Val(g_3Dgraphdata(r + 1, c + 1))
         cdata(dispno).pd(2).x1 = r + 0.8
         cdata(dispno).pd(2).x2 = c + 0.8
-        cdata(dispno).pd(2).x3 = g_3Dgraphdata(r + 1, c + 1)
+        cdata(dispno).pd(2).x3 = Val(g_3Dgraphdata(r + 1, c + 1))
         cdata(dispno).pd(3).x1 = r + 0.2
         cdata(dispno).pd(3).x2 = c + 0.8
-        cdata(dispno).pd(3).x3 = g_3Dgraphdata(r + 1, c + 1)
+        cdata(dispno).pd(3).x3 = Val(g_3Dgraphdata(r + 1, c + 1))
         dispno += 1
 
         cdata(dispno).pd(0).x1 = r + 0.2
@@ -54,10 +54,10 @@ Partial Public Class frmView3D
         cdata(dispno).pd(1).x3 = 0
         cdata(dispno).pd(2).x1 = r + 0.8
         cdata(dispno).pd(2).x2 = c + 0.2
-        cdata(dispno).pd(2).x3 = g_3Dgraphdata(r + 1, c + 1)
+        cdata(dispno).pd(2).x3 = Val(g_3Dgraphdata(r + 1, c + 1))
         cdata(dispno).pd(3).x1 = r + 0.2
         cdata(dispno).pd(3).x2 = c + 0.2
-        cdata(dispno).pd(3).x3 = g_3Dgraphdata(r + 1, c + 1)
+        cdata(dispno).pd(3).x3 = Val(g_3Dgraphdata(r + 1, c + 1))
         dispno += 1
 
         cdata(dispno).pd(0).x1 = r + 0.2
@@ -65,10 +65,10 @@ Partial Public Class frmView3D
         cdata(dispno).pd(0).x3 = 0
         cdata(dispno).pd(1).x1 = r + 0.2
         cdata(dispno).pd(1).x2 = c + 0.8
-        cdata(dispno).pd(1).x3 = g_3Dgraphdata(r + 1, c + 1)
+        cdata(dispno).pd(1).x3 = Val(g_3Dgraphdata(r + 1, c + 1))
         cdata(dispno).pd(2).x1 = r + 0.8
         cdata(dispno).pd(2).x2 = c + 0.8
-        cdata(dispno).pd(2).x3 = g_3Dgraphdata(r + 1, c + 1)
+        cdata(dispno).pd(2).x3 = Val(g_3Dgraphdata(r + 1, c + 1))
         cdata(dispno).pd(3).x1 = r + 0.8
         cdata(dispno).pd(3).x2 = c + 0.8
         cdata(dispno).pd(3).x3 = 0
@@ -82,10 +82,10 @@ Partial Public Class frmView3D
         cdata(dispno).pd(1).x3 = 0
         cdata(dispno).pd(2).x1 = r + 0.8
         cdata(dispno).pd(2).x2 = c + 0.8
-        cdata(dispno).pd(2).x3 = g_3Dgraphdata(r + 1, c + 1)
+        cdata(dispno).pd(2).x3 = Val(g_3Dgraphdata(r + 1, c + 1))
         cdata(dispno).pd(3).x1 = r + 0.8
         cdata(dispno).pd(3).x2 = c + 0.2
-        cdata(dispno).pd(3).x3 = g_3Dgraphdata(r + 1, c + 1)
+        cdata(dispno).pd(3).x3 = Val(g_3Dgraphdata(r + 1, c + 1))
         dispno += 1
 
         cdata(dispno).pd(0).x1 = r + 0.2
@@ -93,10 +93,10 @@ Partial Public Class frmView3D
         cdata(dispno).pd(0).x3 = 0
         cdata(dispno).pd(1).x1 = r + 0.2
         cdata(dispno).pd(1).x2 = c + 0.2
-        cdata(dispno).pd(1).x3 = g_3Dgraphdata(r + 1, c + 1)
+        cdata(dispno).pd(1).x3 = Val(g_3Dgraphdata(r + 1, c + 1))
         cdata(dispno).pd(2).x1 = r + 0.2
         cdata(dispno).pd(2).x2 = c + 0.8
-        cdata(dispno).pd(2).x3 = g_3Dgraphdata(r + 1, c + 1)
+        cdata(dispno).pd(2).x3 = Val(g_3Dgraphdata(r + 1, c + 1))
         cdata(dispno).pd(3).x1 = r + 0.2
         cdata(dispno).pd(3).x2 = c + 0.8
         cdata(dispno).pd(3).x3 = 0
