@@ -16,7 +16,7 @@ Partial Public Class frmView3D
         Dim split As Integer = g_3Dgraphcol - 1
         Dim xd, yd As Double
         ' Source rows hold yrow stacked layers of split+1 rows each.
-        Dim yrow As Integer = g_3Dgraphrow / split
+        Dim yrow As Integer = g_3Dgraphrow / (split + 1)
 
         xmin(0) = g_axisdata.xmin
         xmin(1) = g_axisdata.ymin
