@@ -37,6 +37,7 @@ Public Class frmViewPicture
     ''' Clears the global reference so that callers do not keep using a disposed window.
     ''' </summary>
     Private Sub frmResultPicture_Disposed(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
+        gimage.Dispose()
         sbmp.Dispose()
         g_frmViewPicture = Nothing
     End Sub
@@ -103,6 +104,8 @@ Public Class frmViewPicture
         End If
         vdata.width = 0
         vdata.height = 0
+        px = CInt(vdata.left)
+        py = CInt(vdata.top)
 
         selectmode = 1
     End Sub
@@ -110,6 +113,8 @@ Public Class frmViewPicture
         Dim x, y As Integer
 
         If selectmode = 1 Then
+            vdata.left = px
+            vdata.top = py
             x = e.X
             y = e.Y
 
@@ -158,6 +163,8 @@ Public Class frmViewPicture
     Private Sub pctGraph_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pctGraph.MouseUp
         Dim x, y As Integer
         If selectmode = 1 Then
+            vdata.left = px
+            vdata.top = py
             x = e.X
             y = e.Y
 
@@ -214,6 +221,7 @@ Public Class frmViewPicture
             Dim mPen As New Pen(System.Drawing.Color.Red)
             gimage.DrawImage(g_bmp, 0, 0)
             gimage.DrawRectangle(mPen, vdata.left, vdata.top, vdata.width, vdata.height)
+            mPen.Dispose()
         Else
             gimage.DrawImage(g_bmp, 0, 0)
         End If
