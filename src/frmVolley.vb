@@ -186,7 +186,7 @@ set_center_err:
         Next iset
         ' displayed counts records across all sets in order, so the sets play one after another.
         ' Records past stepno are never drawn.
-        Dim displayed As Integer = 0
+        Dim displayed As Integer = 1
         For iset = 0 To setno - 1
             Dim hangeki As Integer = 0
             ia(0) = 0
@@ -284,6 +284,16 @@ set_center_err:
             Next i
         Next iset
 disp_anim_show:
+        ' Score labels sit at row 6*iset+3*j+3 and take the scores counted for this frame.
+        For iset = 0 To setno - 1
+            For j = 0 To 1
+                If mscore(iset, j) <= 9 Then
+                    g_2Dgraphdata(6 * iset + 3 * j + 3, 5) = gs_varname(2 * iset + j) & "： " & Format(mscore(iset, j), "")
+                Else
+                    g_2Dgraphdata(6 * iset + 3 * j + 3, 5) = gs_varname(2 * iset + j) & "：" & Format(mscore(iset, j), "")
+                End If
+            Next j
+        Next iset
         ' Only the first tick after cmdAnim_Click builds a new view. Later ticks reload the
         ' existing one.
         If tim = 0 And start = 0 Then
@@ -347,6 +357,7 @@ disp_anim_err:
             If ret = 1 Then GoTo anim_err
             speed = Val(txtSpeed.Text)
             Timer1.Enabled = True
+            graphdisp = 1
             tim = 0
             ' Resetting start makes the first tick replace any earlier view.
             start = 0
