@@ -293,7 +293,7 @@ Err_cmdCopy:
 
         ' Pasting starts at the topmost selected row and fills rowsize rows downward.
         EdRow = BgRow + rowsize - 1
-        If EdRow > grdData.RowCount Then EdRow = grdData.RowCount
+        If EdRow > grdData.RowCount - 1 Then EdRow = grdData.RowCount - 1
         For i = BgRow To EdRow
             grdData.Item(0, i).Value = g_copydata(i - BgRow, 0)
         Next
