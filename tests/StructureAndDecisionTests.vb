@@ -125,6 +125,15 @@ Public Class StructureAndDecisionTests
         Assert.Empty(Problems())
         Assert.Equal("S", CStr(g_resgraphdata(0, 1)))
         Assert.Equal(150, CDbl(g_resgraphdata(6, 1)), 6)
+        ' the same with S at most 120 ("100;;120"): the inflow fills S up to 120 and stops there.
+        App.Run(Sub()
+                    Sheet(",S,IN,type,value", "S,,,6,100;;120", "IN,0;22;0,,18,10")
+                    g_frmSDynamics.cmdInput.PerformClick()
+                    g_frmSDynamics.cmbDisp.SelectedIndex = 0
+                    g_frmSDynamics.cmdRun.PerformClick()
+                End Sub)
+        Assert.Empty(Problems())
+        Assert.Equal({110.0, 120, 120}, {CDbl(g_resgraphdata(2, 1)), CDbl(g_resgraphdata(3, 1)), CDbl(g_resgraphdata(6, 1))})
     End Sub
 
     <Fact>
