@@ -28,6 +28,16 @@ Public Class Mathematics2Tests
                     Assert.True(g_frmView3D.Visible)
                 End Sub)
         Assert.Empty(App.Messages)
+        ' three functions on 4 divisions: three layers of 4 x 4 patches, 48 rows in 描画データ
+        App.Run(Sub()
+                    g_frmFunc3D.txtFunc.Text = "x+y" & vbCrLf & "x-y" & vbCrLf & "x*y"
+                    g_frmFunc3D.txtDiv.Text = "4"
+                    g_frmFunc3D.cmdGraph.PerformClick()
+                    g_frmView3D.pctGraph.Refresh()
+                    g_frmView3D.M_E_Data.PerformClick()
+                End Sub)
+        Assert.Empty(App.Messages)
+        Assert.Equal(48, g_frmResultGrid.grdData.RowCount)
     End Sub
 
     <Fact>
