@@ -231,8 +231,14 @@ Public Class Mathematics2Tests
                     Dim d = g_2Dgraphdata
                     Assert.Equal({-1.0, 255, 0.3, 1.0}, {CDbl(d(1, 1)), CDbl(d(1, 2)), Math.Round(CDbl(d(1, 5)), 4), Math.Round(Math.Sqrt(CDbl(d(1, 3)) ^ 2 + CDbl(d(1, 4)) ^ 2), 4)})
                     g_frmGeoAnim2D.cmdStop.PerformClick()
-                    ' コピー hands the drawn view to ３Ｄフォトメーカー's 貼付 at the view's size
+                    ' 座標軸[ON/OFF] changes the drawn view
                     g_frmView2D.M_E_Copy.PerformClick()
+                    Dim before = DirectCast(g_frmView2D.pctGraph.Image, Drawing.Bitmap)
+                    g_frmView2D.M_V_Axis.PerformClick()
+                    g_frmView2D.M_E_Copy.PerformClick()
+                    Dim after = DirectCast(g_frmView2D.pctGraph.Image, Drawing.Bitmap)
+                    Assert.Contains(Enumerable.Range(0, before.Width * before.Height), Function(p) before.GetPixel(p Mod before.Width, p \ before.Width) <> after.GetPixel(p Mod before.Width, p \ before.Width))
+                    ' コピー hands the drawn view to ３Ｄフォトメーカー's 貼付 at the view's size
                     g_frmMDIAnalysis.M_A_E_D_Photo3D.PerformClick()
                     g_frmPhoto3D.cmdPaste1.PerformClick()
                     Assert.Equal(g_frmView2D.pctGraph.Size, g_frmPhoto3D.pctFile1.Image.Size)
