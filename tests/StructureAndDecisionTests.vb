@@ -134,6 +134,16 @@ Public Class StructureAndDecisionTests
                 End Sub)
         Assert.Empty(Problems())
         Assert.Equal({110.0, 120, 120}, {CDbl(g_resgraphdata(2, 1)), CDbl(g_resgraphdata(3, 1)), CDbl(g_resgraphdata(6, 1))})
+        ' an inflow formula left open, 10*(: the formula error ends the run and no graph is drawn
+        Dim graph = g_frmResultGraph
+        App.Run(Sub()
+                    Sheet(",S,IN,type,value", "S,,,6,100", "IN,0;22;0,,18,10*(")
+                    g_frmSDynamics.cmdInput.PerformClick()
+                    g_frmSDynamics.cmbDisp.SelectedIndex = 0
+                    g_frmSDynamics.cmdRun.PerformClick()
+                End Sub)
+        Assert.StartsWith("数式エラー", Problems()(0))
+        Assert.Same(graph, g_frmResultGraph)
     End Sub
 
     <Fact>
