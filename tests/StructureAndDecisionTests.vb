@@ -144,6 +144,18 @@ Public Class StructureAndDecisionTests
                 End Sub)
         Assert.StartsWith("数式エラー", Problems()(0))
         Assert.Same(graph, g_frmResultGraph)
+        ' the inflow RK4[COUNT*S|S], S = 100 read through a link, one step of DT 1 at COUNT 1:
+        ' k1 = 100, k2 = 1.5*(100+50) = 225, k3 = 1.5*(100+112.5) = 318.75, k4 = 2*(100+318.75) = 837.5,
+        ' so S = 100 + (100+450+637.5+837.5)/6 = 437.5.
+        App.Run(Sub()
+                    App.TypeSheet(New String(,) {{"", "S", "IN", "type", "value"}, {"S", "", "0;32;0", "6", "100"}, {"IN", "0;22;0", "", "18", "RK4[COUNT*S|S]"}})
+                    g_frmSDynamics.txtMaxcount.Text = "1"
+                    g_frmSDynamics.cmdInput.PerformClick()
+                    g_frmSDynamics.cmbDisp.SelectedIndex = 0
+                    g_frmSDynamics.cmdRun.PerformClick()
+                End Sub)
+        Assert.Empty(Problems())
+        Assert.Equal(437.5, CDbl(g_resgraphdata(2, 1)), 6)
     End Sub
 
     <Fact>
