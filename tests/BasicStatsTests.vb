@@ -148,6 +148,15 @@ Public Class BasicStatsTests
                 End Sub)
         ' variances 1.6667 and 6.6667: F = 4 with 3 and 3 df
         Assert.Contains("4.0000", App.ResultText())
+        ' typed counts with the second group's variance and deviation left blank: no F is made
+        App.Run(Sub()
+                    g_frmSt_Ftest.optData3.Checked = True
+                    g_frmSt_Ftest.txtNo1.Text = "10"
+                    g_frmSt_Ftest.txtNo2.Text = "10"
+                    g_frmSt_Ftest.txtVar1.Text = "4"
+                    g_frmSt_Ftest.cmdTest.PerformClick()
+                End Sub)
+        Assert.Contains("データの設定に誤りがあります。", App.Messages)
     End Sub
 
     ' groups 1,1,1,1,2,2,2,2 and answers a,a,a,b | a,b,b,b: the table [[3,1],[1,3]]
