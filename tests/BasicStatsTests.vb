@@ -239,6 +239,14 @@ Public Class BasicStatsTests
         Assert.Contains("相関係数　　　　0.775", App.ResultText())
         ' t = r sqrt(n-2) / sqrt(1-r^2) = 2.1213
         Assert.Contains("ｔ統計値　　　　2.1213", App.ResultText())
+        ' a paired t-test on the same two columns works on their one column of differences; the
+        ' correlation pressed again afterwards still gives its result
+        App.Run(Sub()
+                    g_frmMDIAnalysis.M_A_S_Q_Q6.PerformClick()
+                    g_frmSt_Q6.cmdTest.PerformClick()
+                    g_frmSt_Correl.cmdCorrel.PerformClick()
+                End Sub)
+        Assert.Contains("相関係数　　　　0.775", App.ResultText())
     End Sub
 
     <Fact>
