@@ -261,6 +261,12 @@ Public Class BasicStatsTests
         ' 0.3 -+ 1.96*sqrt(0.3*0.7/100) = 0.2102 .. 0.3898
         Assert.Contains("0.2102", App.ResultText())
         Assert.Contains("0.3898", App.ResultText())
+        ' a fraction above 1 is refused like a decimal above 1
+        App.Run(Sub()
+                    g_frmSt_Est1.txtRatio.Text = "40/30"
+                    g_frmSt_Est1.cmdEstRatio.PerformClick()
+                End Sub)
+        Assert.Contains("標本比率は 0 から 1 までです。", App.Messages)
     End Sub
 
     <Fact>
