@@ -279,6 +279,14 @@ Public Class BasicStatsTests
         ' 6 -+ t(4, 0.025) * 1.5811/sqrt 5 = 6 -+ 2.7764*0.7071 = 4.037 .. 7.963
         Assert.Contains("4.03", App.ResultText())
         Assert.Contains("7.96", App.ResultText())
+        ' the variance estimate from a typed count of 40000 has n - 1 = 39999 degrees of freedom
+        App.Run(Sub()
+                    g_frmSt_Est2.optData2.Checked = True
+                    g_frmSt_Est2.txtNo.Text = "40000"
+                    g_frmSt_Est2.txtVar.Text = "4"
+                    g_frmSt_Est2.cmdEstVar.PerformClick()
+                End Sub)
+        Assert.Contains("自由度　　　　　　39999", App.ResultText())
     End Sub
 
     <Fact>
