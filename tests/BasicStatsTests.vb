@@ -300,6 +300,13 @@ Public Class BasicStatsTests
                 End Sub)
         ' n >= (1.96 + 0.8416)^2 / 0.5^2 = 31.4, shown rounded
         Assert.Contains("必要標本数(n)   31", App.ResultText())
+        ' estimating a proportion near 0.5 within 0.05: n >= 1.96^2*0.5*0.5/0.05^2 = 384.15, so 385
+        App.Run(Sub()
+                    g_frmSt_Num.txtERatio.Text = "0.5"
+                    g_frmSt_Num.txtEPDev.Text = "0.05"
+                    g_frmSt_Num.cmdERatio.PerformClick()
+                End Sub)
+        Assert.Contains("必要標本数(n)   385", App.ResultText())
     End Sub
 
     <Fact>
