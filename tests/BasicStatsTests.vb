@@ -431,6 +431,23 @@ Public Class BasicStatsTests
                 End Sub)
         ' two strata of [[2,1],[1,2]]: OR = (2*2/6 + 2*2/6) / (1/6 + 1/6) = 4
         Assert.Contains("4.0000", App.ResultText())
+        ' the odds ratio test of r by c alone, [[4,2],[2,4]]: chi = sqrt(11)*(16-4)/sqrt(6^4) = 1.1055,
+        ' two-sided p = 2*0.13447 = 0.2689
+        App.Run(Sub()
+                    App.ChooseVariables(2, 3)
+                    g_frmSt_Mantel.cmdSet.PerformClick()
+                    g_frmSt_Mantel.cmdOdds.PerformClick()
+                End Sub)
+        Assert.Equal("0.2689", App.ResultCell(0, 1))
+        ' two strata typed as tables [[300,100],[100,300]], each margin 400: OR = 9
+        App.Run(Sub()
+                    App.TypeSheet(Columns({"a1", "b1", "a2", "b2"}, {"300", "100", "300", "100"}, {"100", "300", "100", "300"}))
+                    g_frmSt_Mantel.optData2.Checked = True
+                    App.ChooseVariables(1, 2, 3, 4)
+                    g_frmSt_Mantel.cmdSet.PerformClick()
+                    g_frmSt_Mantel.btnM_H.PerformClick()
+                End Sub)
+        Assert.Contains("9.0000", App.ResultText())
     End Sub
 
     <Fact>
