@@ -546,6 +546,17 @@ Public Class BasicStatsTests
         ' the first model, a line, with y chosen first: slope = Sxy/Sxx = 338.5989/10 = 33.85989,
         ' intercept 46.64086 - 3*33.85989 = -54.93881
         Assert.StartsWith("(33.85989)*x+(-54.93881", g_frmSt_NLinear.txtResult.Text)
+        ' a polynomial of degree 10, the highest allowed: the a10 term keeps its own coefficient
+        App.Run(Sub()
+                    App.TypeSheet(Columns({"x", "y"}, Enumerable.Range(-5, 11).Select(Function(i) {CStr(i / 5), CStr(i * i / 25)}).ToArray()))
+                    App.ChooseVariables(2, 1)
+                    g_frmSt_NLinear.cmdSet.PerformClick()
+                    g_frmSt_NLinear.cmbModel.SelectedIndex = 1
+                    g_frmSt_NLinear.txtDim.Text = "10"
+                    g_frmSt_NLinear.cmdReg.PerformClick()
+                End Sub)
+        Assert.DoesNotContain(")0*x^10", g_frmSt_NLinear.txtResult.Text)
+        Assert.EndsWith(")*x^10", g_frmSt_NLinear.txtResult.Text)
     End Sub
 
     <Fact>
