@@ -247,6 +247,12 @@ Public Class BasicStatsTests
                     g_frmSt_Correl.cmdCorrel.PerformClick()
                 End Sub)
         Assert.Contains("相関係数　　　　0.775", App.ResultText())
+        ' the same for the rank correlation: ranks 1..5 and 1,2.5,4.5,2.5,4.5 give r = 7/sqrt(10*9) = 0.738
+        App.Run(Sub()
+                    g_frmSt_Q6.cmdTest.PerformClick()
+                    g_frmSt_Correl.cmdRCorrel.PerformClick()
+                End Sub)
+        Assert.Contains("順位相関係数　　0.738", App.ResultText())
     End Sub
 
     <Fact>
