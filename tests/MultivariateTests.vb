@@ -230,11 +230,15 @@ Public Class MultivariateTests
     Public Sub QuantificationIGivesTheDummyRegressionWeights()
         ' Cells (a,p) 3, (a,q) 4 and 5, (b,p) 6 and 7, (b,q) 8: y = 3 + 3.5 [b] + 1.5 [q] fits with
         ' residuals that sum to zero in every category.
-        Dim cells = New String(,) {{"", "y", "s", "t"}, {"1", "3", "a", "p"}, {"2", "4", "a", "q"}, {"3", "6", "b", "p"}, {"4", "8", "b", "q"}, {"5", "5", "a", "q"}, {"6", "7", "b", "p"}}
+        ' The row "@7" is only predicted; its category c of s was never fitted, so it gets no
+        ' prediction and no residual.
+        Dim cells = New String(,) {{"", "y", "s", "t"}, {"1", "3", "a", "p"}, {"2", "4", "a", "q"}, {"3", "6", "b", "p"}, {"4", "8", "b", "q"}, {"5", "5", "a", "q"}, {"6", "7", "b", "p"}, {"@7", "5", "c", "p"}}
         RunJob(cells, Function() g_frmMDIAnalysis.MAMR_Quant1, Function() g_frmStm_Quant1, {1, 2, 3}, "cmdQuant1")
         Assert.Equal("3.5000", App.ResultCell("s:b", 1))
         Assert.Equal("1.5000", App.ResultCell("t:q", 1))
         Assert.Equal("3.0000", App.ResultCell("定数項", 1))
+        App.Run(Sub() App.Press(g_frmStm_Quant1, "cmdZan"))
+        Assert.Equal("", App.ResultCell("@7", 2))
     End Sub
 
     <Fact>
