@@ -160,8 +160,9 @@ Public Class Multivariate2Tests
     <Fact>
     Public Sub CanonicalDiscriminantMisclassifiesNeitherOfTwoSeparateGroups()
         ' Groups {(1,2),(2,1),(3,3)} and {(4,6),(5,5),(6,7)}: weights W^-1 (3,4) ~ (1, 2.5), scaled by
-        ' 1/sqrt(9.75) to unit within variance and negated so the first group scores positive.
-        Dim cells = New String(,) {{"", "g", "x1", "x2"}, {"1", "1", "1", "2"}, {"2", "1", "2", "1"}, {"3", "1", "3", "3"}, {"4", "2", "4", "6"}, {"5", "2", "5", "5"}, {"6", "2", "6", "7"}}
+        ' 1/sqrt(9.75) to unit within variance and negated so the first group scores positive. The
+        ' last row, marked "@" and without a group, is only scored.
+        Dim cells = New String(,) {{"", "g", "x1", "x2"}, {"1", "1", "1", "2"}, {"2", "1", "2", "1"}, {"3", "1", "3", "3"}, {"4", "2", "4", "6"}, {"5", "2", "5", "5"}, {"6", "2", "6", "7"}, {"@7", "", "2", "2"}}
         App.Run(Sub()
                     App.TypeSheet(cells)
                     g_frmMDIAnalysis.MAMD_Disc.PerformClick()
@@ -170,6 +171,9 @@ Public Class Multivariate2Tests
                 End Sub)
         Assert.Equal({"0.000", "0.000"}, {App.ResultCell("誤判別確率", 0), App.ResultCell("誤判別確率", 1)})
         Assert.Equal("-0.320", App.ResultCell("x1", 0))
+        ' 判別得点 of @7 (2, 2) about the mean (3.5, 4): (1.5 + 2.5 * 2) / sqrt(9.75) = 2.082, group 1.
+        App.Run(Sub() App.Press(g_frmStm_Disc, "cmdCScore"))
+        Assert.Equal({"2.082", "1"}, {App.ResultCell("@7", 1), App.ResultCell("@7", 2)})
     End Sub
     <Fact>
     Public Sub KaplanMeierGraphIsDrawnToTheLastTime()
