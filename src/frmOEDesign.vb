@@ -3020,12 +3020,12 @@ Ehandle:
             ' The baseline dropped in set_qreg is the first category after this sort, not
             ' necessarily the first one seen.
             ReDim stmp(nitem(i2 - 1)), stmp2(nitem(i2 - 1))
-            For i1 = 0 To nitem(i2 - 1)
+            For i1 = 0 To nitem(i2 - 1) - 1
                 stmp(i1) = catname(i2 - 1, i1)
             Next i1
             i4 = Mutil.str_bubble_sort(nitem(i2 - 1), stmp, stmp2, 0)
             If i4 = 1 Then GoTo Ehandle
-            For i1 = 0 To nitem(i2 - 1)
+            For i1 = 0 To nitem(i2 - 1) - 1
                 catname(i2 - 1, i1) = stmp(i1)
             Next i1
         Next i2
