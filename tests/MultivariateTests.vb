@@ -180,6 +180,12 @@ Public Class MultivariateTests
         RunJob(TwoGroups, Function() g_frmMDIAnalysis.MAMD_Disc, Function() g_frmStm_Disc, {1, 2, 3}, "cmdDisc1")
         Assert.Equal("17.333", App.ResultCell("マハラノビスの距離", 0))
         Assert.Equal("1.000", App.ResultCell("正解率", 0))
+        ' Three groups of four: within SSCP [[15,12],[12,15]] (det 81), total [[23,12],[12,17.667]]
+        ' (det 262.33), so lambda = 0.309. With two variables Rao's F is exact: (1 - sqrt(lambda)) /
+        ' sqrt(lambda) * 16 / 4 = 3.199 on 4 and 2 (12 - 3 - 1) = 16 df, P = 0.0414.
+        RunJob(New String(,) {{"", "g", "x1", "x2"}, {"1", "A", "1", "2"}, {"2", "A", "2", "4"}, {"3", "A", "3", "3"}, {"4", "A", "4", "5"}, {"5", "B", "2", "3"}, {"6", "B", "3", "5"}, {"7", "B", "4", "4"}, {"8", "B", "5", "6"}, {"9", "C", "3", "2"}, {"10", "C", "4", "3"}, {"11", "C", "5", "5"}, {"12", "C", "6", "4"}},
+               Function() g_frmMDIAnalysis.MAMD_Disc, Function() g_frmStm_Disc, {1, 2, 3}, "cmdDisc3")
+        Assert.Equal({"0.309", "0.0414"}, {App.ResultCell("群間の分離", 1), App.ResultCell("群間の分離", 3)})
     End Sub
 
     <Fact>
