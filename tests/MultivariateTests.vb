@@ -225,6 +225,24 @@ Public Class MultivariateTests
     End Sub
 
     <Fact>
+    Public Sub IccOfFourRatersGivesTheShroutFleissLimits()
+        ' Six subjects by four raters (Shrout and Fleiss): BMS 11.242, JMS 32.486, EMS 1.019, ICC(2,1)
+        ' 0.290 with nu = 4.79, taken as 4. The lower limit uses F.975(5, 4) = 9.364, the upper one
+        ' F.975(4, 5) = 7.388: 6 (BMS - 9.364 EMS) / (9.364 (4 JMS + 14 EMS) + 6 BMS) = 0.0072 and
+        ' 6 (7.388 BMS - EMS) / (4 JMS + 14 EMS + 6 * 7.388 BMS) = 0.7660.
+        App.Run(Sub()
+                    App.TypeSheet(New String(,) {{"", "j1", "j2", "j3", "j4"}, {"1", "9", "2", "5", "8"}, {"2", "6", "1", "3", "2"}, {"3", "8", "4", "6", "8"}, {"4", "7", "1", "2", "6"}, {"5", "10", "5", "6", "9"}, {"6", "6", "2", "4", "7"}})
+                    g_frmMDIAnalysis.MAMA_Anova.PerformClick()
+                    App.ChooseVariables(1, 2, 3, 4)
+                    g_frmStm_Anova.cmdSet.PerformClick()
+                    DirectCast(App.Member(g_frmStm_Anova, "txtDiv"), TextBox).Text = "4"
+                    App.Press(g_frmStm_Anova, "cmdRVar2")
+                End Sub)
+        Assert.Contains("ICC(2,1) 2.5%下限 0.0072", App.ResultText())
+        Assert.Contains("ICC(2,1) 2.5%上限 0.7660", App.ResultText())
+    End Sub
+
+    <Fact>
     Public Sub CorrespondenceAnalysisSplitsTheTotalInertia()
         ' chi^2 of the table is 16.17 on n = 44, so the eigenvalues add up to 0.367.
         Dim cells = New String(,) {{"", "p", "q", "r"}, {"A", "10", "2", "3"}, {"B", "3", "8", "4"}, {"C", "2", "3", "9"}}
