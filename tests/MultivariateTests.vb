@@ -134,6 +134,14 @@ Public Class MultivariateTests
         RunJob(Triangle, Function() g_frmMDIAnalysis.数量化類QToolStripMenuItem, Function() g_frmStm_Quant4, {1, 2, 3}, "cmdQuant4")
         Assert.Equal(24 + Math.Sqrt(12), Num("固有値", 0), 2)
         Assert.Equal(24 - Math.Sqrt(12), Num("固有値", 1), 2)
+        ' Read as similarities the matrix gives -H: the eigenvalues 0 (the constant vector, dropped),
+        ' -(24 - sqrt(12)) and -(24 + sqrt(12)).
+        App.Run(Sub()
+                    g_frmStm_Quant4.rdbDist2.Checked = True
+                    App.Press(g_frmStm_Quant4, "cmdQuant4")
+                End Sub)
+        Assert.Equal(-(24 - Math.Sqrt(12)), Num("固有値", 0), 2)
+        Assert.Equal(-(24 + Math.Sqrt(12)), Num("固有値", 1), 2)
     End Sub
 
     <Fact>
