@@ -194,6 +194,14 @@ Public Class MultivariateTests
         RunJob(New String(,) {{"", "g", "x1", "x2"}, {"1", "A", "1", "2"}, {"2", "A", "2", "4"}, {"3", "A", "3", "3"}, {"4", "A", "4", "5"}, {"5", "B", "2", "3"}, {"6", "B", "3", "5"}, {"7", "B", "4", "4"}, {"8", "B", "5", "6"}, {"9", "C", "3", "2"}, {"10", "C", "4", "3"}, {"11", "C", "5", "5"}, {"12", "C", "6", "4"}},
                Function() g_frmMDIAnalysis.MAMD_Disc, Function() g_frmStm_Disc, {1, 2, 3}, "cmdDisc3")
         Assert.Equal({"0.309", "0.0414"}, {App.ResultCell("群間の分離", 1), App.ResultCell("群間の分離", 3)})
+        ' Grouped columns with the group count left empty: the axis setting asks for a fitting
+        ' variable count instead of dividing by zero.
+        App.Run(Sub()
+                    DirectCast(App.Member(g_frmStm_Disc, "optData2"), RadioButton).Checked = True
+                    DirectCast(App.Member(g_frmStm_Disc, "txtGroup"), TextBox).Text = ""
+                    App.Press(g_frmStm_Disc, "cmdAxis")
+                End Sub)
+        Assert.Contains("変数の数のエラーです。", App.Messages)
     End Sub
 
     <Fact>
