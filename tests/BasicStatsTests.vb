@@ -40,6 +40,16 @@ Public Class BasicStatsTests
         Assert.Contains("T(0.05)=2.176, T(0.01)=2.410", text)
         Assert.Contains("2.705", text)
         Assert.Contains("T= 2.705" & vbCrLf & "　検定結果 p<0.01　最大値を棄却", text)
+        ' two columns, the second picked in the list: the test runs on y (largest 20), not on x
+        App.Run(Sub()
+                    App.TypeSheet(Columns({"x", "y"}, {"1", "11"}, {"2", "12"}, {"3", "13"}, {"4", "14"}, {"5", "15"}, {"6", "16"}, {"7", "17"}, {"8", "18"}, {"9", "19"}, {"30", "20"}))
+                    App.ChooseVariables(1, 2)
+                    g_frmSt_QBase.cmdSet.PerformClick()
+                    g_frmSt_QBase.cmdRead.PerformClick()
+                    g_frmSt_QBase.cmbVar.Text = "002-y"
+                    g_frmSt_QBase.cmdGSTest.PerformClick()
+                End Sub)
+        Assert.Contains("最大値：20" & vbCrLf, App.ResultText())
     End Sub
 
     <Fact>
