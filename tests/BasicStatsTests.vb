@@ -63,6 +63,16 @@ Public Class BasicStatsTests
         ' mean 6, s = 1.5811, t = (6-5)/(1.5811/sqrt 5) = 1.4142 with 4 df, two-sided p = 0.2302
         Assert.Contains("1.4142", App.ResultText())
         Assert.Contains("0.2302", App.ResultText())
+        ' typed summary with neither variance nor standard deviation: no t can be formed
+        App.Run(Sub()
+                    g_frmSt_Q1.optData3.Checked = True
+                    g_frmSt_Q1.txtNo.Text = "10"
+                    g_frmSt_Q1.txtMean.Text = "6"
+                    g_frmSt_Q1.txtVar.Text = ""
+                    g_frmSt_Q1.txtStdev.Text = ""
+                    g_frmSt_Q1.cmdTest.PerformClick()
+                End Sub)
+        Assert.Equal({"設定データに誤りがあります。"}, App.Messages)
     End Sub
 
     <Fact>
