@@ -128,6 +128,16 @@ Public Class BasicStatsTests
         ' rank sums 6 and 15; U = 0, exact two-sided P = 2/20 = 0.1
         Assert.Contains("15", App.ResultText())
         Assert.Contains("0.1", App.ResultText())
+        ' 1,5,6 | 2,3,4: the rank-sum button right after the summary ranks the data itself
+        App.Run(Sub()
+                    App.TypeSheet(Columns({"g", "y"}, {"1", "1"}, {"1", "5"}, {"1", "6"}, {"2", "2"}, {"2", "3"}, {"2", "4"}))
+                    App.ChooseVariables(1, 2)
+                    g_frmSt_Q5.cmdSet.PerformClick()
+                    g_frmSt_Q5.cmdPrimary.PerformClick()
+                    g_frmSt_Q5.cmdRank.PerformClick()
+                End Sub)
+        Assert.Contains("順位和　　　12.0000", App.ResultText())
+        Assert.Contains("順位和　　　9.0000", App.ResultText())
     End Sub
 
     <Fact>
