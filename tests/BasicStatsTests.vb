@@ -448,6 +448,14 @@ Public Class BasicStatsTests
                     g_frmStm_Trend.cmdJonck.PerformClick()
                 End Sub)
         Assert.Contains("Ｊ統計値　　9.0000", App.ResultText())
+        ' the regression test on two points leaves no residual degrees of freedom
+        App.Run(Sub()
+                    App.TypeSheet(Columns({"g", "y"}, {"1", "1"}, {"2", "3"}))
+                    App.ChooseVariables(1, 2)
+                    g_frmStm_Trend.cmdSet.PerformClick()
+                    g_frmStm_Trend.cmdReg.PerformClick()
+                End Sub)
+        Assert.Contains("データ数が少なすぎます。", App.Messages)
     End Sub
 
     <Fact>
