@@ -414,7 +414,7 @@ errorhandle:
         'ステップ1.ダミダミ間連結
         ReDim ls(maxnode - 1)
         ' For each node i with two or more outgoing dummies, find another node that reaches only
-        ' part of those targets through @pdum (cn between 1 and ln-1). The shared targets are then
+        ' part of those targets through a dummy (cn between 1 and ln-1). The shared targets are then
         ' fixed as @dum from node i, so the merge step keeps them as separate arrows.
         For i = 0 To maxnode - 1
             For k = 0 To maxnode - 1
@@ -438,7 +438,7 @@ errorhandle:
                         Next k
                         If cn > 0 And cn < ln Then
                             For k = 0 To ln - 1
-                                If tdata(j, ls(k)) = "@pdum" Then
+                                If tdata(j, ls(k)) = "@pdum" Or tdata(j, ls(k)) = "@dum" Then
                                     tdata(i, ls(k)) = "@dum"
                                 End If
                             Next k
