@@ -139,6 +139,15 @@ Public Class ORDecisionTests
         Assert.Equal(8, Cell(3, 4))
         Assert.Equal(2, Cell(1, 5))
         Assert.Equal(0, Cell(2, 5))
+        ' A(2), B(3), C(1); D after A,B; E after B,C; F after A,C; G after D,E,F: F may start when A
+        ' ends (2), as B does not precede it, and has 1 day float.
+        App.Run(Sub()
+                    Sheet("|name|prev|days", "1|A||2", "2|B||3", "3|C||1", "4|D|A,B|1", "5|E|B,C|1", "6|F|A,C|1", "7|G|D,E,F|1")
+                    App.Menu("M_A_O_Schedule").PerformClick()
+                    g_frmSchedule.cmdSchedule.PerformClick()
+                End Sub)
+        Assert.Equal(2, Cell(5, 1))
+        Assert.Equal(1, Cell(5, 6))
     End Sub
 
     <Fact>
