@@ -340,6 +340,9 @@ Public Class MultivariateTests
         RunJob(cells, Function() g_frmMDIAnalysis.MAM_Survival, Function() g_frmSurvival, {1}, "cmdLikelihood")
         Assert.Equal("2.043", App.ResultCell("a", 0))
         Assert.Equal("6.056", App.ResultCell("b=exp(-β/a)", 0))
+        ' Least squares on the K-M table, ln(-ln S) on ln t over t = 2,3,4,5,8 with S = 5/6..1/6:
+        ' slope a = 1.679, intercept -2.765, and β = -a ln b is that intercept.
+        Assert.Equal("-2.765", App.ResultCell("β", 4))
     End Sub
     <Fact>
     Public Sub InstrumentalVariableRegressionWithOneInstrument()
