@@ -345,6 +345,21 @@ Public Class MultivariateTests
         Assert.Equal("-2.765", App.ResultCell("β", 4))
     End Sub
     <Fact>
+    Public Sub SurvivalLifeTableCarriesTheSurvivalIntoAnIntervalWhereAllDie()
+        ' Times 1,3,3,5 in intervals of 2: deaths 1, 2, 1 of 4, 3, 1 alive, so survival at the
+        ' starts is 1, .75, .25. Greenwood: SE at the start of interval 2 is .75 sqrt(1/(4*3)) = .2165.
+        Dim cells = New String(,) {{"", "t"}, {"1", "1"}, {"2", "3"}, {"3", "3"}, {"4", "5"}}
+        App.Run(Sub()
+                    App.TypeSheet(cells)
+                    g_frmMDIAnalysis.MAM_Survival.PerformClick()
+                    g_frmSurvival.rdbTDev1.Checked = True
+                    App.ChooseVariables(1)
+                    App.Press(g_frmSurvival, "cmdSet", "cmdSDist")
+                End Sub)
+        Assert.Equal("0.2500", App.ResultCell("3", 9))
+        Assert.Equal("0.2165", App.ResultCell("2", 10))
+    End Sub
+    <Fact>
     Public Sub InstrumentalVariableRegressionWithOneInstrument()
         ' @x endogenous, $z its instrument: b = cov(z,y)/cov(z,x) = 22.667/11 = 2.0606 (sums of cross products).
         Dim cells = New String(,) {{"", "y", "@x", "$z"}, {"1", "3", "1", "1"}, {"2", "4", "2", "1"}, {"3", "8", "3", "2"}, {"4", "9", "4", "3"}, {"5", "13", "5", "3"}, {"6", "12", "6", "4"}}
