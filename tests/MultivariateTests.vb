@@ -360,6 +360,22 @@ Public Class MultivariateTests
         Assert.Equal("0.2165", App.ResultCell("2", 10))
     End Sub
     <Fact>
+    Public Sub SurvivalModelPredictionFitsTheWeibullLineOfLogHazardOnLogTime()
+        ' Times 1..8 in intervals of 2: S = .75 at 2 and .5 at 4 (the last interval, where all die,
+        ' is left out). ln(-ln S) = -1.2459, -0.3665 on ln t = ln 2, ln 4: α = 0.8794/ln 2 = 1.2687,
+        ' and (2/β)^α = 0.2877 gives β = 5.3398.
+        Dim cells = New String(,) {{"", "t"}, {"1", "1"}, {"2", "2"}, {"3", "3"}, {"4", "4"}, {"5", "5"}, {"6", "6"}, {"7", "7"}, {"8", "8"}}
+        App.Run(Sub()
+                    App.TypeSheet(cells)
+                    g_frmMDIAnalysis.MAM_Survival.PerformClick()
+                    g_frmSurvival.rdbTDev1.Checked = True
+                    App.ChooseVariables(1)
+                    App.Press(g_frmSurvival, "cmdSet", "cmdTHazard")
+                End Sub)
+        Assert.Contains("α：1.2687", App.ResultText())
+        Assert.Contains("β：5.3398", App.ResultText())
+    End Sub
+    <Fact>
     Public Sub InstrumentalVariableRegressionWithOneInstrument()
         ' @x endogenous, $z its instrument: b = cov(z,y)/cov(z,x) = 22.667/11 = 2.0606 (sums of cross products).
         Dim cells = New String(,) {{"", "y", "@x", "$z"}, {"1", "3", "1", "1"}, {"2", "4", "2", "1"}, {"3", "8", "3", "2"}, {"4", "9", "4", "3"}, {"5", "13", "5", "3"}, {"6", "12", "6", "4"}}
