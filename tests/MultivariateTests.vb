@@ -376,6 +376,22 @@ Public Class MultivariateTests
         Assert.Contains("β：5.3398", App.ResultText())
     End Sub
     <Fact>
+    Public Sub SurvivalMixedWeibullFitsThreeComponents()
+        ' Three clusters of four times each, far apart: each component takes a weight of 4/12.
+        Dim cells = New String(,) {{"", "t"}, {"1", "1"}, {"2", "1.2"}, {"3", "1.5"}, {"4", "2"}, {"5", "9"}, {"6", "10"}, {"7", "11"}, {"8", "12"}, {"9", "40"}, {"10", "45"}, {"11", "50"}, {"12", "55"}}
+        App.Run(Sub()
+                    App.TypeSheet(cells)
+                    g_frmMDIAnalysis.MAM_Survival.PerformClick()
+                    App.ChooseVariables(1)
+                    g_frmSurvival.cmbDist.Text = "（混合）ワイブル分布"
+                    g_frmSurvival.txtMix.Text = "3"
+                    App.Press(g_frmSurvival, "cmdSet", "cmdLikelihood")
+                End Sub)
+        For k = 1 To 3
+            Assert.Equal(1 / 3, CDbl(App.ResultCell("出現確率" & k, 0)), 3)
+        Next
+    End Sub
+    <Fact>
     Public Sub InstrumentalVariableRegressionWithOneInstrument()
         ' @x endogenous, $z its instrument: b = cov(z,y)/cov(z,x) = 22.667/11 = 2.0606 (sums of cross products).
         Dim cells = New String(,) {{"", "y", "@x", "$z"}, {"1", "3", "1", "1"}, {"2", "4", "2", "1"}, {"3", "8", "3", "2"}, {"4", "9", "4", "3"}, {"5", "13", "5", "3"}, {"6", "12", "6", "4"}}
