@@ -392,6 +392,32 @@ Public Class MultivariateTests
         Next
     End Sub
     <Fact>
+    Public Sub SurvivalLifePredictionFillsAPredictionPageLongerThanTheData()
+        ' Six records to fit, eight rows on page 2 to predict: rows with the same x get the same life.
+        Dim cells = New String(,) {{"", "t", "x"}, {"1", "1", "0"}, {"2", "2", "1"}, {"3", "3", "0"}, {"4", "5", "1"}, {"5", "4", "0"}, {"6", "8", "1"}}
+        Dim page2 = App.Table(",x", "p1,0", "p2,1", "p3,0", "p4,1", "p5,0", "p6,1", "p7,0", "p8,1")
+        App.Run(Sub()
+                    App.TypeSheet(cells)
+                    App.Dialogs.Enqueue(Sub(f)
+                                            Dim d = DirectCast(f, frmInsSheet)
+                                            d.txtRow.Text = "8"
+                                            d.txtCol.Text = "1"
+                                            d.cmdRun.PerformClick()
+                                        End Sub)
+                    g_frmGridEdit.M_I_PAdd.PerformClick()
+                    App.TypeCells(page2)
+                    g_frmGridEdit.M_V_Previous.PerformClick()
+                    g_frmMDIAnalysis.MAM_Survival.PerformClick()
+                    g_frmSurvival.rdbData4.Checked = True
+                    App.ChooseVariables(1, 2)
+                    g_frmSurvival.txtPPage.Text = "2"
+                    App.Press(g_frmSurvival, "cmdSet", "cmdPred")
+                End Sub)
+        Assert.NotEqual("", App.ResultCell("p8", 1))
+        Assert.Equal(App.ResultCell("p2", 1), App.ResultCell("p8", 1))
+        Assert.Equal(App.ResultCell("p1", 1), App.ResultCell("p7", 1))
+    End Sub
+    <Fact>
     Public Sub InstrumentalVariableRegressionWithOneInstrument()
         ' @x endogenous, $z its instrument: b = cov(z,y)/cov(z,x) = 22.667/11 = 2.0606 (sums of cross products).
         Dim cells = New String(,) {{"", "y", "@x", "$z"}, {"1", "3", "1", "1"}, {"2", "4", "2", "1"}, {"3", "8", "3", "2"}, {"4", "9", "4", "3"}, {"5", "13", "5", "3"}, {"6", "12", "6", "4"}}
