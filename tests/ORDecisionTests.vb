@@ -396,6 +396,21 @@ Public Class ORDecisionTests
         Assert.Contains("決定クラス：y" & vbLf & "  下近似" & vbLf & "    o1" & vbLf & "  上近似" & vbLf & "    o1, o2, o3", t)
         Assert.Contains("決定クラス：n" & vbLf & "  下近似" & vbLf & "    o4" & vbLf, t)
     End Sub
+    <Fact>
+    Public Sub RoughSetDecisionRuleListsItsLiteralsInAttributeOrder()
+        ' o1 is told from o2 by b = b1 and from o3 by a = a1, so class y has the one rule a1&b1, its
+        ' literals in the order of the attributes a, b; the caption names the decision d.
+        App.Run(Sub()
+                    Sheet(",d,a,b", "o1,y,a1,b1", "o2,n,a1,b2", "o3,n,a2,b1")
+                    App.Menu("M_A_E_Rough").PerformClick()
+                    App.ChooseVariables(1, 2, 3)
+                    g_frmRough.cmdVar.PerformClick()
+                    g_frmRough.cmbDClass.Text = "y"
+                    g_frmRough.cmdDRule.PerformClick()
+                End Sub)
+        Assert.Equal("決定ルール条件部  d: y", g_resgridcaption)
+        Assert.Equal("1/1", App.ResultCell("a1&b1", 0))
+    End Sub
 
     <Fact>
     Public Sub ParameterDesignGivesTheNominalTheBestSNRatio()
