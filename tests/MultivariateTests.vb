@@ -360,6 +360,32 @@ Public Class MultivariateTests
         Assert.Equal("0.2165", App.ResultCell("2", 10))
     End Sub
     <Fact>
+    Public Sub SurvivalTimeTableAndKaplanMeierTableScaleTheSEByTheSurvivalAtTheStart()
+        ' Times 0,2,4,6 with 4, 3, 1, 0 alive and 1, 2, 1 deaths: survival 1, .75, .25, and the
+        ' Greenwood SE at the start of row 3 is .25 sqrt(1/(4*3) + 2/(3*1)) = .2165.
+        Dim cells = New String(,) {{"", "t", "n", "d"}, {"1", "0", "4", "1"}, {"2", "2", "3", "2"}, {"3", "4", "1", "1"}, {"4", "6", "0", ""}}
+        App.Run(Sub()
+                    App.TypeSheet(cells)
+                    g_frmMDIAnalysis.MAM_Survival.PerformClick()
+                    g_frmSurvival.rdbData3.Checked = True
+                    App.ChooseVariables(1, 2, 3)
+                    App.Press(g_frmSurvival, "cmdSet", "cmdSDist")
+                End Sub)
+        Assert.Equal("0.2500", App.ResultCell("3", 9))
+        Assert.Equal("0.2165", App.ResultCell("3", 10))
+        ' The same deaths as times 1,3,3,5 in the K-M table: the same survival and SE.
+        App.Run(Sub()
+                    App.TypeSheet(New String(,) {{"", "t"}, {"1", "1"}, {"2", "3"}, {"3", "3"}, {"4", "5"}})
+                    g_frmMDIAnalysis.MAM_Survival.PerformClick()
+                    g_frmSurvival.rdbData2.Checked = True
+                    g_frmSurvival.rdbTDev2.Checked = True
+                    App.ChooseVariables(1)
+                    App.Press(g_frmSurvival, "cmdSet", "cmdSDist")
+                End Sub)
+        Assert.Equal("0.2500", App.ResultCell("3", 9))
+        Assert.Equal("0.2165", App.ResultCell("3", 10))
+    End Sub
+    <Fact>
     Public Sub SurvivalModelPredictionFitsTheWeibullLineOfLogHazardOnLogTime()
         ' Times 1..8 in intervals of 2: S = .75 at 2 and .5 at 4 (the last interval, where all die,
         ' is left out). ln(-ln S) = -1.2459, -0.3665 on ln t = ln 2, ln 4: α = 0.8794/ln 2 = 1.2687,
