@@ -30,6 +30,10 @@ Public Class MultivariateTests
         Assert.Equal("1.8333", App.ResultCell(0, 0))
         Assert.Equal("0.8333", App.ResultCell(1, 0))
         Assert.Equal("-0.6000", App.ResultCell("切片", 0))
+        ' 残差: residuals 0.1, 0.1, -7/30, -7/30, 8/30 leave 0.2 on 5 - 3 = 2 degrees of freedom, so
+        ' the last standardized residual is (8/30) / sqrt(0.1) = 0.843.
+        App.Run(Sub() App.Press(g_frmStm_Reg, "cmdZan"))
+        Assert.Equal("0.843", App.ResultCell("5", 3))
     End Sub
 
     <Fact>
