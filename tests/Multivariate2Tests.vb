@@ -69,6 +69,16 @@ Public Class Multivariate2Tests
                 End Sub)
         Assert.Equal("1.5000", App.ResultCell("a", 0))
         Assert.Equal("0.7000", App.ResultCell("b", 0))
+        ' データ表示 on a time column from 3000: the axis label at 3000 (a multiple of the step 10)
+        ' is rounded through 3000 * 10^6, past the 32-bit range.
+        cells = New String(,) {{"", "y", "t"}, {"1", "2", "3000"}, {"2", "4", "3001"}, {"3", "5", "3002"}, {"4", "7", "3003"}, {"5", "8", "3004"}}
+        App.Run(Sub() App.TypeSheet(cells))
+        App.Run(Sub()
+                    App.ChooseVariables(1, 2)
+                    App.Press(g_frmStm_TSeries, "cmdSet", "cmdDataDisp")
+                End Sub)
+        Assert.Empty(App.Messages)
+        Assert.Equal("3000", g_resgraphdata(1, 0))
     End Sub
 
     <Fact>
