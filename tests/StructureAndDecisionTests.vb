@@ -231,6 +231,20 @@ Public Class StructureAndDecisionTests
         Assert.Empty(Problems())
         Assert.Equal(0.9791, Val(g_resgriddata(1, 2)), 3)
         Assert.InRange(Val(g_resgriddata(3, 2)), 0.2025, 0.2045)
+        ' 最尤法 on the chain x -> m -> y without x -> y (same data, m = 2,1,4,3,5): the fit is
+        ' -ln(1 - r(x,y.m)^2) = -ln(1 - 0.9918^2) = 4.119, chi-square 4 * 4.119 = 16.48 on 1 df, so
+        ' p < 0.05 rejects the model.
+        App.Run(Sub()
+                    Sheet(",x,m,y", "1,1,2,3", "2,2,1,4", "3,3,4,8", "4,4,3,9", "5,5,5,13")
+                    AddSheet(",x,m,y,E1,E2", "x,,b1,,,", "m,,,b2,,", "y,,,,,", "E1,,e1,,,", "E2,,,e2,,")
+                End Sub)
+        App.Run(Sub()
+                    g_frmSEM.rdbEst2.Checked = True
+                    g_frmSEM.cmdAnalyze.PerformClick()
+                    g_frmSEM.cmdEval.PerformClick()
+                End Sub)
+        Assert.Contains("16.4762", App.ResultText())
+        Assert.Contains("Ｐ＜0.05より、構成されたモデルは正しくない。", App.ResultText())
         ' The structure read from the graphic editor while none is open: the message comes from
         ' the program's message strings (g_gobj.gRes).
         App.Run(Sub()
