@@ -34,6 +34,16 @@ Public Class MultivariateTests
         ' the last standardized residual is (8/30) / sqrt(0.1) = 0.843.
         App.Run(Sub() App.Press(g_frmStm_Reg, "cmdZan"))
         Assert.Equal("0.843", App.ResultCell("5", 3))
+        ' 先頭列で群分け: group B, y = 10,9,6,4 on x = 1..4, gives b = -10.5/5 = -2.1 and
+        ' a = 7.25 + 2.1*2.5 = 12.5, so the estimation record @5 of B (x = 5, no y) is predicted 2.
+        Dim grouped = App.Table(",g,y,x", "1,A,3,1", "2,A,5,2", "3,A,8,3", "4,A,9,4", "5,B,10,1", "6,B,9,2", "7,B,6,3", "8,B,4,4", "@5,B,,5")
+        App.Run(Sub() App.TypeSheet(grouped))
+        App.Run(Sub()
+                    DirectCast(App.Member(g_frmStm_Reg, "rdbData1"), RadioButton).Checked = True
+                    App.ChooseVariables(1, 2, 3)
+                    App.Press(g_frmStm_Reg, "cmdSet", "cmdZan")
+                End Sub)
+        Assert.Equal("2.000", App.ResultCell("@5", 2))
     End Sub
 
     <Fact>
