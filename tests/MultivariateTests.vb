@@ -47,6 +47,15 @@ Public Class MultivariateTests
     End Sub
 
     <Fact>
+    Public Sub StepwiseSelectionEntersAPredictorBelowTheEntryProbability()
+        ' y on x2 alone: Sxy = 23, Sxx = 10, so b = 2.3, SSR = 52.9 and SSE = 65.2 - 52.9 = 12.3 on
+        ' 5 - 2 = 3 df; F = 52.9 / 4.1 = 12.90 on (1, 3) has p = 0.037 < 0.05, so x2 enters.
+        RunJob(RegData, Function() g_frmMDIAnalysis.MAMR_Reg, Function() g_frmStm_Reg, {1, 3}, "cmdSelect")
+        Assert.DoesNotContain("重回帰分析の計算に問題があります。(select_regvar)", App.Messages)
+        Assert.Equal("2.3000", App.ResultCell("x2", 0))
+    End Sub
+
+    <Fact>
     Public Sub RegressionWithOneVariableAsksForTwo()
         RunJob(RegData, Function() g_frmMDIAnalysis.MAMR_Reg, Function() g_frmStm_Reg, {1}, "cmdReg")
         Assert.Contains("変数を２つ以上選んで下さい。", App.Messages)
