@@ -79,6 +79,13 @@ Public Class Multivariate2Tests
                 End Sub)
         Assert.Empty(App.Messages)
         Assert.Equal("3000", g_resgraphdata(1, 0))
+        ' 偏自己相関 of the same series up to lag 1: at lag 0 it is 1, as the autocorrelation is.
+        App.Run(Sub()
+                    Check(g_frmStm_TSeries, "chkPCorrel")
+                    SetText(g_frmStm_TSeries, "txtMaxCycle", "1")
+                    App.Press(g_frmStm_TSeries, "cmdSpector")
+                End Sub)
+        Assert.Equal("1.000", App.ResultCell("0", 2))
     End Sub
 
     <Fact>
