@@ -413,7 +413,7 @@ err:
                             zz(k, j) = "+$" + Format(obsvar(k) + 1, "") + "," + Format(obsvar(j) + 1, "")
                         End If
                     Else
-                        zz(k, j) = "$" + Format(obsvar(k) + 1, "") + "," + Format(obsvar(j) + 1, "")
+                        zz(k, j) = "$" + Format(Math.Min(obsvar(k), obsvar(j)) + 1, "") + "," + Format(Math.Max(obsvar(k), obsvar(j)) + 1, "")
                     End If
 
                 Next
