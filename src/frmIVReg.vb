@@ -655,9 +655,9 @@ ErrorHandler:
         g_resgriddata(0, 3) = "標準誤差"
         g_resgriddata(0, 4) = "z統計量"
         g_resgriddata(0, 5) = "確率値"
-        ' The label shows the confidence level from gs_sigvalue; for example, 0.05 gives "95%下限".
-        g_resgriddata(0, 6) = Format((1 - gs_sigvalue) * 100, "0") & "%下限"
-        g_resgriddata(0, 7) = Format((1 - gs_sigvalue) * 100, "0") & "%上限"
+        ' The label shows the confidence level from gs_sigvalue; for example, 0.05 gives "95.0%下限".
+        g_resgriddata(0, 6) = Format((1 - gs_sigvalue) * 100, "0.0") & "%下限"
+        g_resgriddata(0, 7) = Format((1 - gs_sigvalue) * 100, "0.0") & "%上限"
         g_resgriddata(0, 8) = "相関係数"
         For j = 1 To nivvar
             g_resgriddata(j, 0) = ivname(j)
@@ -794,8 +794,8 @@ ErrorHandler:
             g_resgriddata(k, 3) = "標準誤差"
             g_resgriddata(k, 4) = "z統計量"
             g_resgriddata(k, 5) = "確率値"
-            g_resgriddata(k, 6) = Format((1 - gs_sigvalue) * 100, "0") & "%下限"
-            g_resgriddata(k, 7) = Format((1 - gs_sigvalue) * 100, "0") & "%上限"
+            g_resgriddata(k, 6) = Format((1 - gs_sigvalue) * 100, "0.0") & "%下限"
+            g_resgriddata(k, 7) = Format((1 - gs_sigvalue) * 100, "0.0") & "%上限"
             g_resgriddata(k, 8) = "相関係数"
             k = k + 1
             Dim l As Integer
@@ -1163,8 +1163,8 @@ ErrorHandler:
         g_resgriddata(0, 3) = "標準誤差"
         g_resgriddata(0, 4) = "z統計量"
         g_resgriddata(0, 5) = "確率値"
-        g_resgriddata(0, 6) = Format((1 - gs_sigvalue) * 100, "0") & "%下限"
-        g_resgriddata(0, 7) = Format((1 - gs_sigvalue) * 100, "0") & "%上限"
+        g_resgriddata(0, 6) = Format((1 - gs_sigvalue) * 100, "0.0") & "%下限"
+        g_resgriddata(0, 7) = Format((1 - gs_sigvalue) * 100, "0.0") & "%上限"
         g_resgriddata(0, 8) = "相関係数"
         For j = 1 To novvar
             g_resgriddata(j, 0) = ovname(j)
