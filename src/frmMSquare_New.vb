@@ -573,8 +573,8 @@ L1:
         g_resgriddata(0, 2) = "標準誤差"
         g_resgriddata(0, 3) = "z統計量"
         g_resgriddata(0, 4) = "確率値"
-        g_resgriddata(0, 5) = Format((1 - gs_sigvalue) * 100, "0") & "%下限"
-        g_resgriddata(0, 6) = Format((1 - gs_sigvalue) * 100, "0") & "%上限"
+        g_resgriddata(0, 5) = Format((1 - gs_sigvalue) * 100, "0.0") & "%下限"
+        g_resgriddata(0, 6) = Format((1 - gs_sigvalue) * 100, "0.0") & "%上限"
 
         For j = 0 To npar - 1
             g_resgriddata(i + 1, 0) = spar(i)
@@ -599,7 +599,7 @@ L1:
                 End If
             End If
             ' Limits use the estimate ± vnorm_dist(gs_sigvalue / 2) × standard error. With
-            ' gs_sigvalue = 0.05 the headers read 95%.
+            ' gs_sigvalue = 0.05 the headers read 95.0%.
             g_resgriddata(j + 1, 5) = vpar(j) - vnorm_dist(gs_sigvalue / 2) * bstd(j)
             g_resgriddata(j + 1, 6) = vpar(j) + vnorm_dist(gs_sigvalue / 2) * bstd(j)
         Next
