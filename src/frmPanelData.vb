@@ -1212,9 +1212,9 @@ ErrorHandler:
         g_resgriddata(0, 3) = "標準誤差"
         g_resgriddata(0, 4) = "z統計量"
         g_resgriddata(0, 5) = "確率値"
-        ' With gs_sigvalue = 0.05 the headers read 95%下限 and 95%上限.
-        g_resgriddata(0, 6) = Format((1 - gs_sigvalue) * 100, "0") & "%下限"
-        g_resgriddata(0, 7) = Format((1 - gs_sigvalue) * 100, "0") & "%上限"
+        ' With gs_sigvalue = 0.05 the headers read 95.0%下限 and 95.0%上限.
+        g_resgriddata(0, 6) = Format((1 - gs_sigvalue) * 100, "0.0") & "%下限"
+        g_resgriddata(0, 7) = Format((1 - gs_sigvalue) * 100, "0.0") & "%上限"
 
         For i = 1 To j - 1
             ' Standard errors come from the sandwich bcov, and the tests use the normal
