@@ -243,7 +243,7 @@ Partial Friend Class frmResultGraph
 		
 ErrHandler: 
 		disp_vline = 1
-		g_message = "横棒グラフの描画に問題があります。(disp_vline)"
+		g_message = "横折れ線グラフの描画に問題があります。(disp_vline)"
 		Exit Function
 	End Function
 	
