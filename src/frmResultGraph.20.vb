@@ -569,7 +569,7 @@ ErrHandler:
 		Else
 			a1 = 0.9
 		End If
-		v = (1 - a1) / 2
+		y = (1 - a1) / 2
 		
 		Dim mygh2 As Double
 		Dim mygapy As Double
@@ -582,7 +582,7 @@ ErrHandler:
 			a0 = 0
 			
 			For col = 0 To g_resgraphcol - 1
-				yy1 = 900 - ((drow - 1 - row) + v) * w + 0.1 * mygh2
+				yy1 = 900 - ((drow - 1 - row) + y) * w + 0.1 * mygh2
 				datamin = a0 + g_resgraphdata(row + 1, col + 1)
 				If (graph_percent = 1) And (g_resgraphdata(row + 1, col + 1) < 0) Then
 					g_message = "パーセント表示では負の値は扱えません。"
