@@ -284,7 +284,7 @@ Partial Friend Class frmResultGraph
                 mybrush.Color = gr_color(d Mod 16)
                 'make 4 points
                 mtx = axis_st + (c * mxfrd(0) + mgrd(0)) + d * mxfrd(1) * mxr(0) + mgrd(1) * mxr(0)
-                msdata = g_resgraphdata(mg(1) - d, c + 1)
+                msdata = g_resgraphdata(d + 1, c + 1)
                 ' For a bar top with yfirst 0 and ylast 1, a value of 0.4 sits 200 units above
                 ' that row's base.
                 my = axis_en - d * mxfrd(1) * mxr(1) - (msdata - yfirst) / (ylast - yfirst) * mxv - mgrd(1) * mxr(1)
