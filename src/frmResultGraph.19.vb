@@ -384,7 +384,7 @@ ErrorEnd:
             GoTo ErrorEnd
         End If
 
-        If ylast >= 1.0# + Mutil.g_err0 And ylast <= 1.0# - Mutil.g_err0 Then
+        If ylast <= 1.0# + Mutil.g_err0 And ylast >= 1.0# - Mutil.g_err0 Then
             ylast = 1
         End If
 
