@@ -624,6 +624,12 @@ Public Class BasicStatsTests
                     g_frmResultGraph.M_S_Log.PerformClick()
                 End Sub)
         Assert.All(App.Messages, Sub(m) Assert.Equal("編集中のグリッドデータを保存しますか？", m))
+        ' a line graph on a log axis whose first value is 0: that point is left out and the other two are drawn
+        App.Run(Sub()
+                    draw(Columns({"x"}, {"0"}, {"10"}, {"100"}), {1}, "折れ線グラフ")
+                    g_frmResultGraph.M_S_Log.PerformClick()
+                End Sub)
+        Assert.All(App.Messages, Sub(m) Assert.Equal("編集中のグリッドデータを保存しますか？", m))
     End Sub
 
     <Fact>
