@@ -630,6 +630,19 @@ Public Class BasicStatsTests
                     g_frmResultGraph.M_S_Log.PerformClick()
                 End Sub)
         Assert.All(App.Messages, Sub(m) Assert.Equal("編集中のグリッドデータを保存しますか？", m))
+        ' an error line graph whose second error is blank (欠損値除去なし): that point gets no error
+        ' bar and the rest is drawn
+        App.Run(Sub()
+                    App.TypeSheet(Columns({"y", "e"}, {"2", "1"}, {"4", ""}, {"5", "1"}))
+                    g_frmMDIAnalysis.MASG_SGraph2D.PerformClick()
+                    App.ChooseVariables(1, 2)
+                    g_frmSt_Graph.cmdSet.PerformClick()
+                    g_frmSt_Graph.optDel1.Checked = True
+                    g_frmSt_Graph.cmbGraph.Text = "誤差付き折れ線グラフ"
+                    g_frmSt_Graph.cmdGraph.PerformClick()
+                End Sub)
+        Assert.All(App.Messages, Sub(m) Assert.Equal("編集中のグリッドデータを保存しますか？", m))
+        Assert.Equal("", CStr(g_resgraphdata(2, 2)))
     End Sub
 
     <Fact>
