@@ -371,7 +371,7 @@ err_exit:
                 If graph_double(5) <> -9.99999999E+99 Then ydiv = graph_double(5)
             Else
                 yfirst = graph_double(1) : ylast = graph_double(3)
-                ydiv = graph_double(5) : ynd = CInt((yminv - ymaxv) / ydiv)
+                ydiv = graph_double(5) : ynd = CInt((ylast - yfirst) / ydiv)
             End If
         ElseIf gs_axismode = 1 Then
             ' Axis mode 1 takes the y axis from gs_first, gs_last and gs_width and is then
