@@ -205,6 +205,26 @@ Public Class EditorsResultsTests
         Assert.Equal("CSVからグリッド出力", g_frmResultGrid.Text)
         Assert.Equal("score", CStr(g_frmResultGrid.grdData.Columns(0).HeaderCell.Value))
         Assert.Equal("5", App.ResultCell(1, 0))
+        ' Saved as a new name, the overwrite save writes there, not to the file opened before; and
+        ' closing unnamed edits with Yes to saving keeps the editor open with them.
+        Dim file2 = Path.Combine(Dir, "e2.txt")
+        Dim kept = ""
+        App.Run(Sub()
+                    App.PickFile(g_frmTextEdit.SaveFileDialog1, file2)
+                    g_frmTextEdit.M_F_Save.PerformClick()
+                    g_frmTextEdit.txtData.Text = "changed"
+                    g_frmTextEdit.M_F_ASave.PerformClick()
+                    g_frmTextEdit.M_F_New.PerformClick()
+                    g_frmTextEdit.txtData.Text = "draft"
+                    App.Answers.Enqueue(DialogResult.Yes)
+                    g_frmTextEdit.Close()
+                    kept = If(g_frmTextEdit Is Nothing, Nothing, g_frmTextEdit.txtData.Text)
+                    App.Answers.Enqueue(DialogResult.No)
+                    If g_frmTextEdit IsNot Nothing Then g_frmTextEdit.Close()
+                End Sub)
+        Assert.Equal("changed", IO.File.ReadAllText(file2))
+        Assert.Equal("name,score" & vbCrLf & "ann,3" & vbCrLf & "bob,5", IO.File.ReadAllText(file))
+        Assert.Equal("draft", kept)
     End Sub
 
     <Fact>
