@@ -483,7 +483,18 @@ Public Class GridEditorTests
                     g_frmVSort.Close()
                     g.M_V_Last.PerformClick()
                     Assert.Equal(",name,x,y / b,q,1, / d,s,2,9 / a,p,4,5 / c,r,7,8", Shown())
+                    ' A sheet inserted in front while the sheet list is open: OK is refused and the
+                    ' last sheet keeps its data.
+                    g.MTS_Sheet.PerformClick()
+                    g.M_V_First.PerformClick()
+                    SheetSize("1", "1")
+                    g.M_I_PInsert.PerformClick()
+                    g_frmVSort.cmdOK.PerformClick()
+                    g_frmVSort.Close()
+                    g.M_V_Last.PerformClick()
+                    Assert.Equal(",name,x,y / b,q,1, / d,s,2,9 / a,p,4,5 / c,r,7,8", Shown())
                 End Sub)
+        Assert.Contains("リスト要素の数がデータと異なります。再設定して下さい。", App.Messages)
     End Sub
 
     <Fact>
