@@ -610,6 +610,21 @@ Public Class GridEditorTests
                     g_frmTrans01.cmdOutput.PerformClick()
                     g_frmTrans01.Close()
                     Assert.Equal("ans_1,ans_2,ans_3 / a:1,0,1 / b:0,1,0 / c:0,0,1", ResultGrid())
+                    ' With the classes listed on sheet 2 the answers are still split at the comma,
+                    ' so "10" does not count as "1".
+                    App.TypeSheet({{"", "ans"}, {"a", "1,10"}, {"b", "10"}, {"c", "2"}})
+                    SheetSize("2", "1")
+                    g.M_I_PAdd.PerformClick()
+                    App.TypeCells({{"", "cls"}, {"1", "1"}, {"2", "2"}})
+                    g.M_V_First.PerformClick()
+                    g_frmGridEdit.MTT_Trans01.PerformClick()
+                    App.ChooseVariables(1)
+                    g_frmTrans01.cmdSet.PerformClick()
+                    g_frmTrans01.chkClass.Checked = True
+                    g_frmTrans01.txtClass.Text = "2"
+                    g_frmTrans01.cmdOutput.PerformClick()
+                    g_frmTrans01.Close()
+                    Assert.Equal("ans_1,ans_2 / a:1,0 / b:0,0 / c:0,1", ResultGrid())
                 End Sub)
     End Sub
 
