@@ -109,7 +109,11 @@ Public Class EditorsResultsTests
                     g_frmResultGrid.M_F_Save.PerformClick()
                     g_frmResultGrid.M_E_Acopy.PerformClick()
                     g_frmResultGrid.M_F_Print.PerformClick()
+                    ' The Delete key with no cell selected asks for a range.
+                    g_frmResultGrid.grdData.ClearSelection()
+                    GetType(DataGridView).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(g_frmResultGrid.grdData, {New KeyEventArgs(Keys.Delete)})
                 End Sub)
+        Assert.Contains("範囲を指定して下さい。", App.Messages)
         ' one column per colour pattern, shade 9 of pattern 1 painted with its own colour
         Assert.Equal(g_maxcolor, cols)
         Assert.Equal(g_selcolor(9, 1), first)
