@@ -499,7 +499,7 @@ Public Class GridEditorTests
 
     <Fact>
     Public Sub SearchFindsTheCellAndReplaceAndBulkReplaceChangeIt()
-        Dim found = ""
+        Dim found = "", afterNext = ""
         ' Replaces, in the selected cells, whole cells or (part) every place of what in a cell by by.
         Dim replace = Sub(row0 As Integer, col0 As Integer, row1 As Integer, col1 As Integer, part As Boolean, what As String, by As String)
                           g.MTS_Replace.PerformClick()
@@ -518,6 +518,16 @@ Public Class GridEditorTests
                     g_frmSearch.txtSearch.Text = "8"
                     g_frmSearch.cmdOK.PerformClick()
                     found = g.grdData.CurrentCell.RowIndex & "," & g.grdData.CurrentCell.ColumnIndex
+                    ' After a search that finds nothing in row c, Next stays in row c and does not
+                    ' go on from the match of the search before.
+                    SelectCells(0, 0, 2, 1)
+                    g_frmSearch.txtSearch.Text = "apple"
+                    g_frmSearch.cmdOK.PerformClick()
+                    SelectCells(2, 0, 2, 1)
+                    g_frmSearch.txtSearch.Text = "8"
+                    g_frmSearch.cmdOK.PerformClick()
+                    g_frmSearch.cmdNext.PerformClick()
+                    afterNext = g.grdData.CurrentCell.RowIndex & "," & g.grdData.CurrentCell.ColumnIndex
                     g_frmSearch.Close()
                     replace(0, 1, 2, 1, False, "4", "40")
                     Assert.Equal(",fruit,n / a,apple,40 / b,pear,8 / c,apple,40", Shown())
@@ -541,6 +551,7 @@ Public Class GridEditorTests
                     Assert.Equal(",w / a,aabaa / b,c", Shown())
                 End Sub)
         Assert.Equal("1,1", found)
+        Assert.Equal("2,0", afterNext)
         ' Searching with only one cell selected is the harmless mistake this part's code checks.
         Assert.Contains("複数セルの検索範囲を指定して下さい。", App.Messages)
     End Sub
