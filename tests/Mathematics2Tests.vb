@@ -257,6 +257,35 @@ Public Class Mathematics2Tests
         Assert.Empty(App.Messages)
     End Sub
     <Fact>
+    Public Sub ImageChosenForTheAnimationStaysAfterAResetThatIsNotConfirmed()
+        Dim file = IO.Path.Combine(IO.Path.GetTempPath(), "selimage-" & Guid.NewGuid().ToString("N") & ".jpg")
+        Using b As New System.Drawing.Bitmap(8, 6)
+            b.Save(file, System.Drawing.Imaging.ImageFormat.Jpeg)
+        End Using
+        Dim width = 0
+        App.Run(Sub()
+                    g_frmMDIAnalysis.M_A_T_A_Anim2D.PerformClick()
+                    App.Dialogs.Enqueue(Sub(f)
+                                            Dim s = DirectCast(f, frmSelImage)
+                                            App.PickFile(s.OpenFileDialog1, file)
+                                            s.cmdSelect.PerformClick()
+                                            s.cmdOK.PerformClick()
+                                        End Sub)
+                    g_frmGeoAnim2D.cmdImage.PerformClick()
+                    ' リセット, then the dialog is closed without OK: the chosen image stays usable.
+                    App.Dialogs.Enqueue(Sub(f)
+                                            Dim s = DirectCast(f, frmSelImage)
+                                            s.cmdReset.PerformClick()
+                                            s.Close()
+                                        End Sub)
+                    g_frmGeoAnim2D.cmdImage.PerformClick()
+                    width = g_image(0).Width
+                End Sub)
+        Assert.Equal(1, g_maximage)
+        Assert.Equal(8, width)
+    End Sub
+
+    <Fact>
     Public Sub ExtremaOfTwoVariablesFindTheMinimumAndTheSaddle()
         App.Run(Sub()
                     g_frmMDIAnalysis.M_A_T_G_Func3D.PerformClick()
