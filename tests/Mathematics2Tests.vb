@@ -255,9 +255,7 @@ Public Class Mathematics2Tests
                     g_frmGeoAnim3D.cmdStop.PerformClick()
                 End Sub)
         Assert.Empty(App.Messages)
-    End Sub
-    <Fact>
-    Public Sub ImageChosenForTheAnimationStaysAfterAResetThatIsNotConfirmed()
+        ' The image chosen for the animation stays after a reset that is not confirmed.
         Dim file = IO.Path.Combine(IO.Path.GetTempPath(), "selimage-" & Guid.NewGuid().ToString("N") & ".jpg")
         Using b As New System.Drawing.Bitmap(8, 6)
             b.Save(file, System.Drawing.Imaging.ImageFormat.Jpeg)
@@ -283,6 +281,7 @@ Public Class Mathematics2Tests
                 End Sub)
         Assert.Equal(1, g_maximage)
         Assert.Equal(8, width)
+        IO.File.Delete(file)
     End Sub
 
     <Fact>

@@ -207,19 +207,4 @@ Public Class Multivariate2Tests
         Assert.DoesNotContain(App.Messages, Function(m) m.Contains("disp_KaplanMeier"))
         Assert.Equal({"0.25", "0", ""}, {CStr(g_resgraphdata(8, 2)), CStr(g_resgraphdata(9, 2)), CStr(g_resgraphdata(10, 2))})
     End Sub
-    <Fact>
-    Public Sub WeibullHazardGraphWithShapeBelowOneIsDrawn()
-        ' Times 1,2,3,50,100,300 are spread so widely that the fitted shape is below 1: the hazard is
-        ' infinite at t = 0, and the value axis is scaled by the finite points.
-        Dim cells = New String(,) {{"", "t", "x"}, {"1", "1", "0"}, {"2", "2", "1"}, {"3", "3", "0"}, {"4", "50", "1"}, {"5", "100", "0"}, {"6", "300", "1"}}
-        App.Run(Sub()
-                    App.TypeSheet(cells)
-                    g_frmMDIAnalysis.MAM_Survival.PerformClick()
-                    g_frmSurvival.rdbData4.Checked = True
-                    App.ChooseVariables(1, 2)
-                    App.Press(g_frmSurvival, "cmdSet", "cmdHGraph")
-                    g_frmResultGraph.Refresh()
-                End Sub, 30)
-        Assert.DoesNotContain(App.Messages, Function(m) m.Contains("disp_func"))
-    End Sub
 End Class

@@ -26,7 +26,8 @@ Public Class MultivariateTests
 
     <Fact>
     Public Sub MultipleRegressionGivesTheCoefficientsOfTheNormalEquations()
-        RunJob(RegData, Function() g_frmMDIAnalysis.MAMR_Reg, Function() g_frmStm_Reg, {1, 2, 3}, "cmdReg")
+        Dim reg = Sub(cols As Integer(), button As String) RunJob(RegData, Function() g_frmMDIAnalysis.MAMR_Reg, Function() g_frmStm_Reg, cols, button)
+        reg({1, 2, 3}, "cmdReg")
         Assert.Equal("1.8333", App.ResultCell(0, 0))
         Assert.Equal("0.8333", App.ResultCell(1, 0))
         Assert.Equal("-0.6000", App.ResultCell("切片", 0))
@@ -44,13 +45,10 @@ Public Class MultivariateTests
                     App.Press(g_frmStm_Reg, "cmdSet", "cmdZan")
                 End Sub)
         Assert.Equal("2.000", App.ResultCell("@5", 2))
-    End Sub
-
-    <Fact>
-    Public Sub StepwiseSelectionEntersAPredictorBelowTheEntryProbability()
+        ' 選択 (stepwise selection) enters a predictor below the entry probability.
         ' y on x2 alone: Sxy = 23, Sxx = 10, so b = 2.3, SSR = 52.9 and SSE = 65.2 - 52.9 = 12.3 on
         ' 5 - 2 = 3 df; F = 52.9 / 4.1 = 12.90 on (1, 3) has p = 0.037 < 0.05, so x2 enters.
-        RunJob(RegData, Function() g_frmMDIAnalysis.MAMR_Reg, Function() g_frmStm_Reg, {1, 3}, "cmdSelect")
+        reg({1, 3}, "cmdSelect")
         Assert.DoesNotContain("重回帰分析の計算に問題があります。(select_regvar)", App.Messages)
         Assert.Equal("2.3000", App.ResultCell("x2", 0))
     End Sub
@@ -250,30 +248,28 @@ Public Class MultivariateTests
 
     <Fact>
     Public Sub OneWayAnovaOfTheExperimentalDesignForm()
+        ' Types the sheet, opens the design form (on 群別データから if grouped), chooses the columns and presses 設定.
+        Dim design = Sub(sheet As String(,), grouped As Boolean, columns As Integer())
+                         App.TypeSheet(sheet)
+                         g_frmMDIAnalysis.MAMA_Anova.PerformClick()
+                         If grouped Then g_frmStm_Anova.optData2.Checked = True
+                         App.ChooseVariables(columns)
+                         g_frmStm_Anova.cmdSet.PerformClick()
+                     End Sub
         ' Means 2, 5, 8: between SS 54 on 2 df, within SS 6 on 6 df, F = 27.
         App.Run(Sub()
-                    App.TypeSheet(New String(,) {{"", "A", "B", "C"}, {"1", "1", "4", "7"}, {"2", "2", "5", "8"}, {"3", "3", "6", "9"}})
-                    g_frmMDIAnalysis.MAMA_Anova.PerformClick()
-                    g_frmStm_Anova.optData2.Checked = True
-                    App.ChooseVariables(1, 2, 3)
-                    g_frmStm_Anova.cmdSet.PerformClick()
+                    design(New String(,) {{"", "A", "B", "C"}, {"1", "1", "4", "7"}, {"2", "2", "5", "8"}, {"3", "3", "6", "9"}}, True, {1, 2, 3})
                     App.Press(g_frmStm_Anova, "cmdVar1")
                 End Sub)
         Assert.Contains("Ｆ統計値　　27.0000", App.ResultText())
         Assert.Equal("54.000", App.ResultCell("水準間", 0))
-    End Sub
-
-    <Fact>
-    Public Sub IccOfFourRatersGivesTheShroutFleissLimits()
+        ' ICC of four raters gives the Shrout-Fleiss limits.
         ' Six subjects by four raters (Shrout and Fleiss): BMS 11.242, JMS 32.486, EMS 1.019, ICC(2,1)
         ' 0.290 with nu = 4.79, taken as 4. The lower limit uses F.975(5, 4) = 9.364, the upper one
         ' F.975(4, 5) = 7.388: 6 (BMS - 9.364 EMS) / (9.364 (4 JMS + 14 EMS) + 6 BMS) = 0.0072 and
         ' 6 (7.388 BMS - EMS) / (4 JMS + 14 EMS + 6 * 7.388 BMS) = 0.7660.
         App.Run(Sub()
-                    App.TypeSheet(New String(,) {{"", "j1", "j2", "j3", "j4"}, {"1", "9", "2", "5", "8"}, {"2", "6", "1", "3", "2"}, {"3", "8", "4", "6", "8"}, {"4", "7", "1", "2", "6"}, {"5", "10", "5", "6", "9"}, {"6", "6", "2", "4", "7"}})
-                    g_frmMDIAnalysis.MAMA_Anova.PerformClick()
-                    App.ChooseVariables(1, 2, 3, 4)
-                    g_frmStm_Anova.cmdSet.PerformClick()
+                    design(New String(,) {{"", "j1", "j2", "j3", "j4"}, {"1", "9", "2", "5", "8"}, {"2", "6", "1", "3", "2"}, {"3", "8", "4", "6", "8"}, {"4", "7", "1", "2", "6"}, {"5", "10", "5", "6", "9"}, {"6", "6", "2", "4", "7"}}, False, {1, 2, 3, 4})
                     DirectCast(App.Member(g_frmStm_Anova, "txtDiv"), TextBox).Text = "4"
                     App.Press(g_frmStm_Anova, "cmdRVar2")
                 End Sub)
@@ -358,6 +354,14 @@ Public Class MultivariateTests
 
     <Fact>
     Public Sub SurvivalWeibullMaximumLikelihood()
+        ' Opens the job on the sheet in the grid, sets the options, chooses the columns and presses
+        ' 設定 and the button.
+        Dim survival = Sub(options As Action, cols As Integer(), button As String)
+                           g_frmMDIAnalysis.MAM_Survival.PerformClick()
+                           options()
+                           App.ChooseVariables(cols)
+                           App.Press(g_frmSurvival, "cmdSet", button)
+                       End Sub
         ' Times 2,3,4,5,8,10, none censored: the likelihood equations give shape 2.043, scale 6.056.
         Dim cells = New String(,) {{"", "t"}, {"1", "2"}, {"2", "3"}, {"3", "4"}, {"4", "5"}, {"5", "8"}, {"6", "10"}}
         RunJob(cells, Function() g_frmMDIAnalysis.MAM_Survival, Function() g_frmSurvival, {1}, "cmdLikelihood")
@@ -366,84 +370,63 @@ Public Class MultivariateTests
         ' Least squares on the K-M table, ln(-ln S) on ln t over t = 2,3,4,5,8 with S = 5/6..1/6:
         ' slope a = 1.679, intercept -2.765, and β = -a ln b is that intercept.
         Assert.Equal("-2.765", App.ResultCell("β", 4))
-    End Sub
-    <Fact>
-    Public Sub SurvivalLifeTableCarriesTheSurvivalIntoAnIntervalWhereAllDie()
-        ' Times 1,3,3,5 in intervals of 2: deaths 1, 2, 1 of 4, 3, 1 alive, so survival at the
-        ' starts is 1, .75, .25. Greenwood: SE at the start of interval 2 is .75 sqrt(1/(4*3)) = .2165.
-        Dim cells = New String(,) {{"", "t"}, {"1", "1"}, {"2", "3"}, {"3", "3"}, {"4", "5"}}
+        ' 最尤推定値 of a mixed Weibull fits three components.
+        ' Three clusters of four times each, far apart: each component takes a weight of 4/12.
+        cells = New String(,) {{"", "t"}, {"1", "1"}, {"2", "1.2"}, {"3", "1.5"}, {"4", "2"}, {"5", "9"}, {"6", "10"}, {"7", "11"}, {"8", "12"}, {"9", "40"}, {"10", "45"}, {"11", "50"}, {"12", "55"}}
         App.Run(Sub()
                     App.TypeSheet(cells)
-                    g_frmMDIAnalysis.MAM_Survival.PerformClick()
-                    g_frmSurvival.rdbTDev1.Checked = True
-                    App.ChooseVariables(1)
-                    App.Press(g_frmSurvival, "cmdSet", "cmdSDist")
+                    survival(Sub()
+                                 g_frmSurvival.cmbDist.Text = "（混合）ワイブル分布"
+                                 g_frmSurvival.txtMix.Text = "3"
+                             End Sub, {1}, "cmdLikelihood")
+                End Sub)
+        For k = 1 To 3
+            Assert.Equal(1 / 3, CDbl(App.ResultCell("出現確率" & k, 0)), 3)
+        Next
+        ' 生存時間分布表 of a life table carries the survival into an interval where all die.
+        ' Times 1,3,3,5 in intervals of 2: deaths 1, 2, 1 of 4, 3, 1 alive, so survival at the
+        ' starts is 1, .75, .25. Greenwood: SE at the start of interval 2 is .75 sqrt(1/(4*3)) = .2165.
+        cells = New String(,) {{"", "t"}, {"1", "1"}, {"2", "3"}, {"3", "3"}, {"4", "5"}}
+        App.Run(Sub()
+                    App.TypeSheet(cells)
+                    survival(Sub() g_frmSurvival.rdbTDev1.Checked = True, {1}, "cmdSDist")
                 End Sub)
         Assert.Equal("0.2500", App.ResultCell("3", 9))
         Assert.Equal("0.2165", App.ResultCell("2", 10))
-    End Sub
-    <Fact>
-    Public Sub SurvivalTimeTableAndKaplanMeierTableScaleTheSEByTheSurvivalAtTheStart()
+        ' 生存時間分布表 of a time table and of a K-M table scale the SE by the survival at the start.
         ' Times 0,2,4,6 with 4, 3, 1, 0 alive and 1, 2, 1 deaths: survival 1, .75, .25, and the
         ' Greenwood SE at the start of row 3 is .25 sqrt(1/(4*3) + 2/(3*1)) = .2165.
-        Dim cells = New String(,) {{"", "t", "n", "d"}, {"1", "0", "4", "1"}, {"2", "2", "3", "2"}, {"3", "4", "1", "1"}, {"4", "6", "0", ""}}
+        cells = New String(,) {{"", "t", "n", "d"}, {"1", "0", "4", "1"}, {"2", "2", "3", "2"}, {"3", "4", "1", "1"}, {"4", "6", "0", ""}}
         App.Run(Sub()
                     App.TypeSheet(cells)
-                    g_frmMDIAnalysis.MAM_Survival.PerformClick()
-                    g_frmSurvival.rdbData3.Checked = True
-                    App.ChooseVariables(1, 2, 3)
-                    App.Press(g_frmSurvival, "cmdSet", "cmdSDist")
+                    survival(Sub() g_frmSurvival.rdbData3.Checked = True, {1, 2, 3}, "cmdSDist")
                 End Sub)
         Assert.Equal("0.2500", App.ResultCell("3", 9))
         Assert.Equal("0.2165", App.ResultCell("3", 10))
         ' The same deaths as times 1,3,3,5 in the K-M table: the same survival and SE.
         App.Run(Sub()
                     App.TypeSheet(New String(,) {{"", "t"}, {"1", "1"}, {"2", "3"}, {"3", "3"}, {"4", "5"}})
-                    g_frmMDIAnalysis.MAM_Survival.PerformClick()
-                    g_frmSurvival.rdbData2.Checked = True
-                    g_frmSurvival.rdbTDev2.Checked = True
-                    App.ChooseVariables(1)
-                    App.Press(g_frmSurvival, "cmdSet", "cmdSDist")
+                    survival(Sub()
+                                 g_frmSurvival.rdbData2.Checked = True
+                                 g_frmSurvival.rdbTDev2.Checked = True
+                             End Sub, {1}, "cmdSDist")
                 End Sub)
         Assert.Equal("0.2500", App.ResultCell("3", 9))
         Assert.Equal("0.2165", App.ResultCell("3", 10))
-    End Sub
-    <Fact>
-    Public Sub SurvivalModelPredictionFitsTheWeibullLineOfLogHazardOnLogTime()
+        ' 累積ハザード関数推定 (model prediction) fits the Weibull line of log hazard on log time.
         ' Times 1..8 in intervals of 2: S = .75 at 2 and .5 at 4 (the last interval, where all die,
         ' is left out). ln(-ln S) = -1.2459, -0.3665 on ln t = ln 2, ln 4: α = 0.8794/ln 2 = 1.2687,
         ' and (2/β)^α = 0.2877 gives β = 5.3398.
-        Dim cells = New String(,) {{"", "t"}, {"1", "1"}, {"2", "2"}, {"3", "3"}, {"4", "4"}, {"5", "5"}, {"6", "6"}, {"7", "7"}, {"8", "8"}}
+        cells = New String(,) {{"", "t"}, {"1", "1"}, {"2", "2"}, {"3", "3"}, {"4", "4"}, {"5", "5"}, {"6", "6"}, {"7", "7"}, {"8", "8"}}
         App.Run(Sub()
                     App.TypeSheet(cells)
-                    g_frmMDIAnalysis.MAM_Survival.PerformClick()
-                    g_frmSurvival.rdbTDev1.Checked = True
-                    App.ChooseVariables(1)
-                    App.Press(g_frmSurvival, "cmdSet", "cmdTHazard")
+                    survival(Sub() g_frmSurvival.rdbTDev1.Checked = True, {1}, "cmdTHazard")
                 End Sub)
         Assert.Contains("α：1.2687", App.ResultText())
         Assert.Contains("β：5.3398", App.ResultText())
-    End Sub
-    <Fact>
-    Public Sub SurvivalMixedWeibullFitsThreeComponents()
-        ' Three clusters of four times each, far apart: each component takes a weight of 4/12.
-        Dim cells = New String(,) {{"", "t"}, {"1", "1"}, {"2", "1.2"}, {"3", "1.5"}, {"4", "2"}, {"5", "9"}, {"6", "10"}, {"7", "11"}, {"8", "12"}, {"9", "40"}, {"10", "45"}, {"11", "50"}, {"12", "55"}}
-        App.Run(Sub()
-                    App.TypeSheet(cells)
-                    g_frmMDIAnalysis.MAM_Survival.PerformClick()
-                    App.ChooseVariables(1)
-                    g_frmSurvival.cmbDist.Text = "（混合）ワイブル分布"
-                    g_frmSurvival.txtMix.Text = "3"
-                    App.Press(g_frmSurvival, "cmdSet", "cmdLikelihood")
-                End Sub)
-        For k = 1 To 3
-            Assert.Equal(1 / 3, CDbl(App.ResultCell("出現確率" & k, 0)), 3)
-        Next
-    End Sub
-    <Fact>
-    Public Sub SurvivalLifePredictionFillsAPredictionPageLongerThanTheData()
+        ' 寿命予測 fills a prediction page longer than the data.
         ' Six records to fit, eight rows on page 2 to predict: rows with the same x get the same life.
-        Dim cells = New String(,) {{"", "t", "x"}, {"1", "1", "0"}, {"2", "2", "1"}, {"3", "3", "0"}, {"4", "5", "1"}, {"5", "4", "0"}, {"6", "8", "1"}}
+        cells = New String(,) {{"", "t", "x"}, {"1", "1", "0"}, {"2", "2", "1"}, {"3", "3", "0"}, {"4", "5", "1"}, {"5", "4", "0"}, {"6", "8", "1"}}
         Dim page2 = App.Table(",x", "p1,0", "p2,1", "p3,0", "p4,1", "p5,0", "p6,1", "p7,0", "p8,1")
         App.Run(Sub()
                     App.TypeSheet(cells)
@@ -456,15 +439,24 @@ Public Class MultivariateTests
                     g_frmGridEdit.M_I_PAdd.PerformClick()
                     App.TypeCells(page2)
                     g_frmGridEdit.M_V_Previous.PerformClick()
-                    g_frmMDIAnalysis.MAM_Survival.PerformClick()
-                    g_frmSurvival.rdbData4.Checked = True
-                    App.ChooseVariables(1, 2)
-                    g_frmSurvival.txtPPage.Text = "2"
-                    App.Press(g_frmSurvival, "cmdSet", "cmdPred")
+                    survival(Sub()
+                                 g_frmSurvival.rdbData4.Checked = True
+                                 g_frmSurvival.txtPPage.Text = "2"
+                             End Sub, {1, 2}, "cmdPred")
                 End Sub)
         Assert.NotEqual("", App.ResultCell("p8", 1))
         Assert.Equal(App.ResultCell("p2", 1), App.ResultCell("p8", 1))
         Assert.Equal(App.ResultCell("p1", 1), App.ResultCell("p7", 1))
+        ' ハザード関数: the Weibull hazard graph with a shape below one is drawn.
+        ' Times 1,2,3,50,100,300 are spread so widely that the fitted shape is below 1: the hazard is
+        ' infinite at t = 0, and the value axis is scaled by the finite points.
+        cells = New String(,) {{"", "t", "x"}, {"1", "1", "0"}, {"2", "2", "1"}, {"3", "3", "0"}, {"4", "50", "1"}, {"5", "100", "0"}, {"6", "300", "1"}}
+        App.Run(Sub()
+                    App.TypeSheet(cells)
+                    survival(Sub() g_frmSurvival.rdbData4.Checked = True, {1, 2}, "cmdHGraph")
+                    g_frmResultGraph.Refresh()
+                End Sub, 30)
+        Assert.DoesNotContain(App.Messages, Function(m) m.Contains("disp_func"))
     End Sub
     <Fact>
     Public Sub InstrumentalVariableRegressionWithOneInstrument()

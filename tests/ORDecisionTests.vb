@@ -383,28 +383,27 @@ Public Class ORDecisionTests
 
     <Fact>
     Public Sub RoughSetsGiveLowerAndUpperApproximations()
+        ' Types the sheet, opens the job and chooses d, a and b.
+        Dim rough = Sub(rows As String())
+                        Sheet(rows)
+                        App.Menu("M_A_E_Rough").PerformClick()
+                        App.ChooseVariables(1, 2, 3)
+                        g_frmRough.cmdVar.PerformClick()
+                    End Sub
         ' o2 and o3 share (a, b) = (1, 2) but differ in d, so each class keeps only its sure member
         ' below and takes both o2 and o3 above.
         App.Run(Sub()
-                    Sheet(",d,a,b", "o1,y,1,1", "o2,y,1,2", "o3,n,1,2", "o4,n,2,1")
-                    App.Menu("M_A_E_Rough").PerformClick()
-                    App.ChooseVariables(1, 2, 3)
-                    g_frmRough.cmdVar.PerformClick()
+                    rough({",d,a,b", "o1,y,1,1", "o2,y,1,2", "o3,n,1,2", "o4,n,2,1"})
                     g_frmRough.cmdUnder.PerformClick()
                 End Sub)
         Dim t = App.ResultText().Replace(vbCr, "")
         Assert.Contains("決定クラス：y" & vbLf & "  下近似" & vbLf & "    o1" & vbLf & "  上近似" & vbLf & "    o1, o2, o3", t)
         Assert.Contains("決定クラス：n" & vbLf & "  下近似" & vbLf & "    o4" & vbLf, t)
-    End Sub
-    <Fact>
-    Public Sub RoughSetDecisionRuleListsItsLiteralsInAttributeOrder()
+        ' A decision rule lists its literals in the order of the attributes.
         ' o1 is told from o2 by b = b1 and from o3 by a = a1, so class y has the one rule a1&b1, its
         ' literals in the order of the attributes a, b; the caption names the decision d.
         App.Run(Sub()
-                    Sheet(",d,a,b", "o1,y,a1,b1", "o2,n,a1,b2", "o3,n,a2,b1")
-                    App.Menu("M_A_E_Rough").PerformClick()
-                    App.ChooseVariables(1, 2, 3)
-                    g_frmRough.cmdVar.PerformClick()
+                    rough({",d,a,b", "o1,y,a1,b1", "o2,n,a1,b2", "o3,n,a2,b1"})
                     g_frmRough.cmbDClass.Text = "y"
                     g_frmRough.cmdDRule.PerformClick()
                 End Sub)
