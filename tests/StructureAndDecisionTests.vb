@@ -125,12 +125,16 @@ Public Class StructureAndDecisionTests
         Assert.Empty(Problems())
         Assert.Equal("S", CStr(g_resgraphdata(0, 1)))
         Assert.Equal(150, CDbl(g_resgraphdata(6, 1)), 6)
+        ' runs the sheet typed again in the open window
+        Dim rerun = Sub()
+                        g_frmSDynamics.cmdInput.PerformClick()
+                        g_frmSDynamics.cmbDisp.SelectedIndex = 0
+                        g_frmSDynamics.cmdRun.PerformClick()
+                    End Sub
         ' the same with S at most 120 ("100;;120"): the inflow fills S up to 120 and stops there.
         App.Run(Sub()
                     Sheet(",S,IN,type,value", "S,,,6,100;;120", "IN,0;22;0,,18,10")
-                    g_frmSDynamics.cmdInput.PerformClick()
-                    g_frmSDynamics.cmbDisp.SelectedIndex = 0
-                    g_frmSDynamics.cmdRun.PerformClick()
+                    rerun()
                 End Sub)
         Assert.Empty(Problems())
         Assert.Equal({110.0, 120, 120}, {CDbl(g_resgraphdata(2, 1)), CDbl(g_resgraphdata(3, 1)), CDbl(g_resgraphdata(6, 1))})
@@ -138,9 +142,7 @@ Public Class StructureAndDecisionTests
         Dim graph = g_frmResultGraph
         App.Run(Sub()
                     Sheet(",S,IN,type,value", "S,,,6,100", "IN,0;22;0,,18,10*(")
-                    g_frmSDynamics.cmdInput.PerformClick()
-                    g_frmSDynamics.cmbDisp.SelectedIndex = 0
-                    g_frmSDynamics.cmdRun.PerformClick()
+                    rerun()
                 End Sub)
         Assert.StartsWith("数式エラー", Problems()(0))
         Assert.Same(graph, g_frmResultGraph)
@@ -150,9 +152,7 @@ Public Class StructureAndDecisionTests
         App.Run(Sub()
                     App.TypeSheet(New String(,) {{"", "S", "IN", "type", "value"}, {"S", "", "0;32;0", "6", "100"}, {"IN", "0;22;0", "", "18", "RK4[COUNT*S|S]"}})
                     g_frmSDynamics.txtMaxcount.Text = "1"
-                    g_frmSDynamics.cmdInput.PerformClick()
-                    g_frmSDynamics.cmbDisp.SelectedIndex = 0
-                    g_frmSDynamics.cmdRun.PerformClick()
+                    rerun()
                 End Sub)
         Assert.Empty(Problems())
         Assert.Equal(437.5, CDbl(g_resgraphdata(2, 1)), 6)
