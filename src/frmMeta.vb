@@ -1465,10 +1465,18 @@ L1:
         For ir = 0 To group - 1
             If rdbData1.Checked Or rdbData2.Checked Then
                 jr = InStr(1, gs_varname(3 * ir), "-", vbTextCompare)
-                resval = SLeft(gs_varname(3 * ir), IIf(jr > 0, jr - 1, 1))
+                If jr > 0 Then
+                    resval = SLeft(gs_varname(3 * ir), jr - 1)
+                Else
+                    resval = SLeft(gs_varname(3 * ir), 1)
+                End If
             ElseIf rdbData3.Checked Then
                 jr = InStr(1, gs_varname(4 * ir), "-", vbTextCompare)
-                resval = SLeft(gs_varname(4 * ir), IIf(jr > 0, jr - 1, 1))
+                If jr > 0 Then
+                    resval = SLeft(gs_varname(4 * ir), jr - 1)
+                Else
+                    resval = SLeft(gs_varname(4 * ir), 1)
+                End If
             End If
             outval = "研究群　" & resval
             resprint(outval)

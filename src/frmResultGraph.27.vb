@@ -141,7 +141,11 @@ Partial Friend Class frmResultGraph
             Ys = Ys - 100
             'ますの大きさ変更
             For i = 0 To g_resgraphcol - 1
-                Ls_checkmark(i) = gs_context_origin(If(i < leftno, 0, 1))
+                If i < leftno Then
+                    Ls_checkmark(i) = gs_context_origin(0)
+                Else
+                    Ls_checkmark(i) = gs_context_origin(1)
+                End If
             Next
             Yt = Ys
         End If

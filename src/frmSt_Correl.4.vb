@@ -341,10 +341,12 @@ Partial Friend Class frmSt_Correl
 							For k = 0 To num - 1
 								If i = k Then
 									g_resgriddata((3 * j + 1) * (num + 1) + i + 2, k + 1) = ""
+								ElseIf pc(j, i, k) = -9.99999999E+99 Then
+									g_resgriddata((3 * j + 1) * (num + 1) + i + 2, k + 1) = ""
 								Else
 									' The probability shown is f times the stored one-sided value,
 									' matching the one- or two-sided choice in the header.
-									g_resgriddata((3 * j + 1) * (num + 1) + i + 2, k + 1) = IIf(pc(j, i, k) = -9.99999999E+99, "", Format(f * pc(j, i, k), ""))
+									g_resgriddata((3 * j + 1) * (num + 1) + i + 2, k + 1) = Format(f * pc(j, i, k), "")
 								End If
 							Next k
 						Next i

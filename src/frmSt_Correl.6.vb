@@ -343,8 +343,10 @@ Partial Friend Class frmSt_Correl
                             For k = 0 To vlen - 1
                                 If j = k Then
                                     g_resgriddata((3 * i + 1) * (vlen + 1) + j + 2, k + 1) = ""
+                                ElseIf pbuf(i, j, k) = -9.99999999E+99 Then
+                                    g_resgriddata((3 * i + 1) * (vlen + 1) + j + 2, k + 1) = ""
                                 Else
-                                    g_resgriddata((3 * i + 1) * (vlen + 1) + j + 2, k + 1) = IIf(pbuf(i, j, k) = -9.99999999E+99, "", Format(tbuf * pbuf(i, j, k), ""))
+                                    g_resgriddata((3 * i + 1) * (vlen + 1) + j + 2, k + 1) = Format(tbuf * pbuf(i, j, k), "")
                                 End If
                             Next k
                         Next j
