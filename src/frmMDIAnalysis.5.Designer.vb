@@ -1,4 +1,0 @@
-Partial Class frmMDIAnalysis
-    Inherits System.Windows.Forms.Form
-
-End Class

@@ -1,4 +1,0 @@
-Partial Class frmStm_TSeries
-    Inherits System.Windows.Forms.Form
-
-End Class
