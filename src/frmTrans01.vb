@@ -13,7 +13,7 @@ Public Class frmTrans01
         Me.Show()
     End Sub
  
-    Private Sub frmTrans01_ClientSizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.FormClosed
+    Private Sub frmTrans01_FormClosed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.FormClosed
         g_frmTrans01 = Nothing
     End Sub
 
