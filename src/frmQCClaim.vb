@@ -167,7 +167,7 @@ Public Class frmQCClaim
             upper = ratio + half
             If upper > 1 Then upper = 1
             ' 片側 tests whether the rate exceeds the standard; otherwise the test is two-sided.
-            If gs_signif = 1 Then
+            If gs_signif = SIDE_1 Then
                 prob = pnorm_dist(z)
             Else
                 prob = 2 * pnorm_dist(System.Math.Abs(z))
@@ -201,7 +201,7 @@ Public Class frmQCClaim
         resprint("")
         resprint("基準不良率　　　" & Format(p0, "0.0000"))
         resprint("信頼係数　　　　" & Format((1 - gs_sigvalue) * 100, "") & "%")
-        If gs_signif = 1 Then
+        If gs_signif = SIDE_1 Then
             resprint("検定　　　　　　片側（不良率 > 基準不良率）")
         Else
             resprint("検定　　　　　　両側（不良率 ≠ 基準不良率）")
