@@ -41,7 +41,7 @@ Partial Module Mutil
                 t = Math.Abs(w(i, k)) / s(i)
                 If t > best Then best = t : p = i
             Next i
-            If p < 0 Or best < 0.000000000001 Then GoTo L1
+            If p < 0 Or best < G_ERROR Then GoTo L1
             If p <> k Then
                 For j = 0 To n - 1
                     t = w(k, j) : w(k, j) = w(p, j) : w(p, j) = t
@@ -109,7 +109,7 @@ L1:
                 r = cnorm(w(i, k)) / s(i)
                 If r > best Then best = r : p = i
             Next i
-            If p < 0 Or best < 0.000000000001 Then GoTo L1
+            If p < 0 Or best < G_ERROR Then GoTo L1
             If p <> k Then
                 For j = 0 To n - 1
                     t = w(k, j) : w(k, j) = w(p, j) : w(p, j) = t
@@ -671,7 +671,7 @@ err_:
         For i = 1 To 200
             mid = (lo + hi) / 2
             If pt_dist(df, mid) > alpha Then lo = mid Else hi = mid
-            If hi - lo <= 0.000000000001 * hi Then Exit For
+            If hi - lo <= G_ERROR * hi Then Exit For
         Next i
         Return (lo + hi) / 2
     End Function
