@@ -1,6 +1,6 @@
 ''' <summary>分析 > 基本統計: each job opened from its menu item on data typed into the grid.</summary>
 Public Class BasicStatsTests
-    ''' <summary>Answers the variable selection with these columns (from 1), picking each from the list.</summary>
+    ''' <summary>A one-column sheet for App.TypeSheet: the column named name holds these values, in rows numbered from 1.</summary>
     Private Shared Function Column(name As String, ParamArray values As String()) As String(,)
         Dim cells(values.Length, 1) As String
         cells(0, 1) = name
