@@ -130,7 +130,7 @@ Public Class MathematicsTests
                     g_frmFourier.cmdCL.PerformClick()
                     g_frmFourier.cmdGraph.PerformClick()
                     ' the y range is left blank, which the graph takes as automatic (the -9.99999999E+99 marker)
-                    Assert.Equal(-9.99999999E+99, CDbl(g_double(1)))
+                    Assert.Equal(-9.99999999E+99, g_double(1))
                     Assert.True(g_frmResultGraph.Visible)
                 End Sub)
         Assert.Empty(App.Messages)
