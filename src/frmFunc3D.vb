@@ -114,11 +114,9 @@ Public Class frmFunc3D
                 Else
                     g_axisdata.ypimode = 0
                 End If
-                ' Despite the names, xmax holds the lower x bound from txtMinx and xmin the upper
-                ' bound from txtMaxx. The grid starts at xmax and steps up by xdiv, and
-                ' g_axisdata.xmin receives xmax.
-                Dim xmax As Double = valexp(0, set_expr(txtMinx.Text))
-                Dim xmin As Double = valexp(0, set_expr(txtMaxx.Text))
+                ' The grid starts at xmin and steps up by xdiv.
+                Dim xmin As Double = valexp(0, set_expr(txtMinx.Text))
+                Dim xmax As Double = valexp(0, set_expr(txtMaxx.Text))
 
                 ' xnd is the number of axis tick divisions (default 5), separate from the grid
                 ' resolution nd. With -3..3, 5 ticks give a tick step of 1.2 while nd = 30 gives a
@@ -128,11 +126,11 @@ Public Class frmFunc3D
                 Else
                     nd_y = CInt(Val(txtXnd.Text))
                 End If
-                g_axisdata.xmin = xmax
-                g_axisdata.xmax = xmin
-                Dim xdiv As Double = (xmin - xmax) / nd
+                g_axisdata.xmin = xmin
+                g_axisdata.xmax = xmax
+                Dim xdiv As Double = (xmax - xmin) / nd
                 g_axisdata.xnd = nd_y
-                g_axisdata.xdiv = (xmin - xmax) / g_axisdata.xnd
+                g_axisdata.xdiv = (xmax - xmin) / g_axisdata.xnd
 
                 Dim ymin As Double = valexp(0, set_expr(txtMiny.Text))
                 Dim ymax As Double = valexp(0, set_expr(txtMaxy.Text))
@@ -219,18 +217,18 @@ nextline:
                 ReDim func(n * (nd + 1) - 1, nd)
                 Dim s(1) As String
                 Dim v(1) As Double
-                ' Here zmin holds the upper limit from txtMaxz and zmax the lower limit from
-                ' txtMinz. A blank box gives ±9.99999999E+99, so no sample is cut on that side.
+                ' zmax is the upper limit from txtMaxz and zmin the lower limit from txtMinz. A
+                ' blank box gives ±9.99999999E+99, so no sample is cut on that side.
                 If txtMaxz.Text <> "" Then
-                    zmin = valexp(0, set_expr(txtMaxz.Text))
+                    zmax = valexp(0, set_expr(txtMaxz.Text))
                 Else
-                    zmin = 9.99999999 * (10 ^ +99)
+                    zmax = 9.99999999 * (10 ^ +99)
                 End If
 
                 If txtMinz.Text <> "" Then
-                    zmax = valexp(0, set_expr(txtMinz.Text))
+                    zmin = valexp(0, set_expr(txtMinz.Text))
                 Else
-                    zmax = -9.99999999 * (10 ^ +99)
+                    zmin = -9.99999999 * (10 ^ +99)
                 End If
 
                 Dim dy As Double
@@ -239,13 +237,13 @@ nextline:
                 For i = 0 To n - 1
                     For j = 0 To nd
                         For k = 0 To nd
-                            v(0) = xmax + j * xdiv
+                            v(0) = xmin + j * xdiv
                             v(1) = ymin + k * ystep
                             ch = set_param(param(i), 2, s, v)
                             x = valexp(0, ch)
                             ' A sample outside the z limits becomes the -9.99999999E+99 marker.
                             ' The automatic range scan skips the marker, and set_yaxis rejects it.
-                            If x > zmin Or x < zmax Then
+                            If x > zmax Or x < zmin Then
                                 x = -9.99999999 * (10 ^ +99)
                             End If
                             func(i * (nd + 1) + j, k) = x
@@ -276,8 +274,7 @@ nextline:
                     g_axisdata.znd = ynd
                     g_axisdata.zdiv = ydiv
                 Else
-                    ' With a fixed range the limits are read again from the boxes, so zmin and
-                    ' zmax now match their names.
+                    ' With a fixed range the limits are read again from the boxes.
                     zmin = valexp(0, set_expr(txtMinz.Text))
                     zmax = valexp(0, set_expr(txtMaxz.Text))
                     g_axisdata.zmin = zmin
@@ -509,12 +506,12 @@ nextline:
         For i = 0 To nmax - 1
             bcound(i) = 0
         Next
-        ' dmin holds the upper bounds (txtMaxx, txtMaxy) and dmax the lower bounds. A start point
-        ' is dmax + Rnd*(dmin - dmax), uniform over the displayed range.
-        dmin(0) = valexp(0, set_expr(txtMaxx.Text))
-        dmax(0) = valexp(0, set_expr(txtMinx.Text))
-        dmin(1) = valexp(0, set_expr(txtMaxy.Text))
-        dmax(1) = valexp(0, set_expr(txtMiny.Text))
+        ' dmax holds the upper bounds (txtMaxx, txtMaxy) and dmin the lower bounds. A start point
+        ' is dmin + Rnd*(dmax - dmin), uniform over the displayed range.
+        dmax(0) = valexp(0, set_expr(txtMaxx.Text))
+        dmin(0) = valexp(0, set_expr(txtMinx.Text))
+        dmax(1) = valexp(0, set_expr(txtMaxy.Text))
+        dmin(1) = valexp(0, set_expr(txtMiny.Text))
 
         Dim chgmx As Double = 0.0001
         maxloop = 100
@@ -524,7 +521,7 @@ nextline:
 
         For i = 0 To nmax - 1
             For j = 0 To iexp - 1
-                v(j) = (dmin(j) - dmax(j)) * Rnd() + dmax(j)
+                v(j) = (dmax(j) - dmin(j)) * Rnd() + dmin(j)
             Next j
 
             ' ret = 1 means this start gave no solution, so it is skipped. Otherwise v is taken as
@@ -658,10 +655,10 @@ nextloop:
                 ln_id(k) = -1
             End If
             ' A point is kept only if each coordinate lies within [lower - dx_ext, upper +
-            ' dx_ext]. Remember that dmin is the upper bound here.
+            ' dx_ext].
             ret = 0
             For i = 0 To iexp - 1
-                If b_solve(i, k) > dmin(i) + dx_ext Or b_solve(i, k) < dmax(i) - dx_ext Then
+                If b_solve(i, k) > dmax(i) + dx_ext Or b_solve(i, k) < dmin(i) - dx_ext Then
                     ret = 1
                     Exit For
                 End If
