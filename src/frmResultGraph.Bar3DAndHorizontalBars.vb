@@ -13,7 +13,7 @@ Partial Friend Class frmResultGraph
 
         On Error GoTo ErrorEnd
         Dim tmp As Double
-        Dim maxv As Double
+        Dim minv As Double
         Dim c, d, row, col, nd As Integer
         Dim yval As Double
         Dim mxmstr As String
@@ -44,12 +44,12 @@ Partial Friend Class frmResultGraph
         Dim my2 As Double
         Dim mtx As Double
 
-        ' After the loops, tmp holds the largest value and maxv the smallest. Both start from the
+        ' After the loops, tmp holds the largest value and minv the smallest. Both start from the
         ' first row with a non-empty column-1 cell, and stay 0 if there is none.
         For row = 0 To g_resgraphrow - 1
             If CStr(g_resgraphdata(row + 1, 1)) <> "" Then
                 tmp = g_resgraphdata(row + 1, 1)
-                maxv = g_resgraphdata(row + 1, 1)
+                minv = g_resgraphdata(row + 1, 1)
                 Exit For
             End If
         Next row
@@ -59,8 +59,8 @@ Partial Friend Class frmResultGraph
                 If tmp < g_resgraphdata(row + 1, col + 1) Then
                     tmp = g_resgraphdata(row + 1, col + 1)
                 End If
-                If maxv > g_resgraphdata(row + 1, col + 1) Then
-                    maxv = g_resgraphdata(row + 1, col + 1)
+                If minv > g_resgraphdata(row + 1, col + 1) Then
+                    minv = g_resgraphdata(row + 1, col + 1)
                 End If
             Next row
         Next col
@@ -68,7 +68,7 @@ Partial Friend Class frmResultGraph
         ' exceeds 1 beyond g_err0. Otherwise set_yaxis fits the axis to the data, and a return of
         ' 1 aborts the chart.
         If graph_percent = 0 Or tmp > 1.0# + Mutil.g_err0 Then
-            nd = set_yaxis(maxv, tmp)
+            nd = set_yaxis(minv, tmp)
             If nd = 1 Then
                 GoTo ErrorEnd
             End If
@@ -347,7 +347,7 @@ ErrorEnd:
         Const gy1 As Single = 50
         Const gy2 As Single = 900
         Dim tmp As Double
-        Dim maxv As Double
+        Dim minv As Double
         Dim c, d, row, col, nd, bmin As Integer
         Dim pmin, pmax, mdx As Double
         Dim mxmstr As String
@@ -363,7 +363,7 @@ ErrorEnd:
         For row = 0 To g_resgraphrow - 1
             If CStr(g_resgraphdata(row + 1, 1)) <> "" Then
                 tmp = g_resgraphdata(row + 1, 1)
-                maxv = g_resgraphdata(row + 1, 1)
+                minv = g_resgraphdata(row + 1, 1)
                 Exit For
             End If
         Next row
@@ -373,13 +373,13 @@ ErrorEnd:
                 If tmp < g_resgraphdata(row + 1, col + 1) Then
                     tmp = g_resgraphdata(row + 1, col + 1)
                 End If
-                If maxv > g_resgraphdata(row + 1, col + 1) Then
-                    maxv = g_resgraphdata(row + 1, col + 1)
+                If minv > g_resgraphdata(row + 1, col + 1) Then
+                    minv = g_resgraphdata(row + 1, col + 1)
                 End If
             Next row
         Next col
 
-        nd = set_yaxis(maxv, tmp)
+        nd = set_yaxis(minv, tmp)
         If nd = 1 Then
             GoTo ErrorEnd
         End If
@@ -585,7 +585,7 @@ ErrorEnd:
         Const lmp As Double = 50
         Const rmp As Double = 20
         Dim tmp As Double
-        Dim maxv As Double
+        Dim minv As Double
         Dim c, nd, bmin As Integer
         Dim pmin, pmax, mdx As Double
         Dim mxmstr As String
@@ -622,22 +622,22 @@ ErrorEnd:
         ' the first row where both cells are non-empty.
         For c = 0 To g_resgraphrow - 1
             If (CStr(mtmpdata(c + 1, 1)) <> "" And CStr(mtmpdata(c + 1, 2)) <> "") Then
-                maxv = mtmpdata(c + 1, 1)
+                minv = mtmpdata(c + 1, 1)
                 tmp = mtmpdata(c + 1, 2)
                 Exit For
             End If
         Next c
         '
         For c = 0 To g_resgraphrow - 1
-            If maxv > mtmpdata(c + 1, 1) Then
-                maxv = mtmpdata(c + 1, 1)
+            If minv > mtmpdata(c + 1, 1) Then
+                minv = mtmpdata(c + 1, 1)
             End If
             If tmp < mtmpdata(c + 1, 2) Then
                 tmp = mtmpdata(c + 1, 2)
             End If
         Next c
 
-        nd = set_yaxis(maxv, tmp)
+        nd = set_yaxis(minv, tmp)
         If nd = 1 Then
             GoTo error_end
         End If

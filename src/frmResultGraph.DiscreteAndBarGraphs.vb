@@ -531,16 +531,15 @@ ErrorHandler:
             End If
         Next
 
-        ' After this loop xfirst holds the largest value and xlast the smallest, which is why
-        ' set_yaxis receives (xlast, xfirst).
+        ' After this loop xlast holds the largest value and xfirst the smallest.
         For j = 0 To g_resgraphcol - 1
             For i = 0 To g_resgraphrow - 1
                 If CStr(newsdata(i + 1, j + 1)) <> "" Then
-                    If xfirst < newsdata(i + 1, j + 1) Then
-                        xfirst = newsdata(i + 1, j + 1)
-                    End If
-                    If xlast > newsdata(i + 1, j + 1) Then
+                    If xlast < newsdata(i + 1, j + 1) Then
                         xlast = newsdata(i + 1, j + 1)
+                    End If
+                    If xfirst > newsdata(i + 1, j + 1) Then
+                        xfirst = newsdata(i + 1, j + 1)
                     End If
                 End If
             Next i
@@ -548,8 +547,8 @@ ErrorHandler:
 
         ' The fixed 0–100% scale is used only when percent mode is on and no value exceeds 1 +
         ' g_err0. Otherwise a normal axis is computed.
-        If graph_percent = 0 Or xfirst > 1 + g_err0 Then
-            k = set_yaxis(xlast, xfirst)
+        If graph_percent = 0 Or xlast > 1 + g_err0 Then
+            k = set_yaxis(xfirst, xlast)
             If k = 1 Then
                 GoTo ErrorHandler
             End If

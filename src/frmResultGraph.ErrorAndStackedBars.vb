@@ -42,23 +42,22 @@ Partial Friend Class frmResultGraph
         Next j
 
         'ymin,ymaxを求める
-        ymin = -9.99999999E+99
-        ymax = 9.99999999E+99
+        ymax = -9.99999999E+99
+        ymin = 9.99999999E+99
         For j = 0 To nr - 1
             For i = 0 To nc - 1
                 If CStr(d1_value(j, i)) <> "" Then
-                    ' Despite the names, ymin ends as the largest value and ymax as the smallest,
-                    ' because each starts at the opposite extreme. set_yaxis therefore receives
-                    ' (smallest, largest). Empty cells are skipped.
-                    If ymin < d1_value(j, i) Then ymin = d1_value(j, i)
-                    If ymax > d1_value(j, i) Then ymax = d1_value(j, i)
+                    ' ymax ends as the largest value and ymin as the smallest, because each
+                    ' starts at the opposite extreme. Empty cells are skipped.
+                    If ymax < d1_value(j, i) Then ymax = d1_value(j, i)
+                    If ymin > d1_value(j, i) Then ymin = d1_value(j, i)
                 End If
             Next i
         Next j
         ' The fixed 0 to 1 scale applies only in percent mode, and only when the largest value is
         ' at most 1 + g_err0.
-        If graph_percent = 0 Or ymin > (1 + g_err0) Then 'パーセントグラフに属する場合yfirstは0,ylast =1,ydiv=0.1
-            res = set_yaxis(ymax, ymin)
+        If graph_percent = 0 Or ymax > (1 + g_err0) Then 'パーセントグラフに属する場合yfirstは0,ylast =1,ydiv=0.1
+            res = set_yaxis(ymin, ymax)
             If res = 1 Then GoTo L1
         Else '%表示の場合   1以下。すなわちパーセントグラフに属する場合
             yfirst = 0

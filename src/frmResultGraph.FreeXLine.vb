@@ -42,24 +42,24 @@ Partial Friend Class frmResultGraph
         Dim pnty As Double
 
         '↓<V651>**********************************************************
-        xmin(0) = -1.0E+20
-        xmax(0) = 1.0E+20
+        xmax(0) = -1.0E+20
+        xmin(0) = 1.0E+20
 
         'グラフに必要な軸情報を設定する
         For j = 1 To Main.g_resgraphrow
             If CType(Main.g_resgraphdata(j, 0), String) <> "" Then
-                If xmin(0) < (Main.g_resgraphdata(j, 0)) Then xmin(0) = CType(Main.g_resgraphdata(j, 0), Double)
-                If xmax(0) > (Main.g_resgraphdata(j, 0)) Then xmax(0) = CType(Main.g_resgraphdata(j, 0), Double)
+                If xmax(0) < (Main.g_resgraphdata(j, 0)) Then xmax(0) = CType(Main.g_resgraphdata(j, 0), Double)
+                If xmin(0) > (Main.g_resgraphdata(j, 0)) Then xmin(0) = CType(Main.g_resgraphdata(j, 0), Double)
             End If
         Next
 
-        xmin(1) = -1.0E+20
-        xmax(1) = 1.0E+20
+        xmax(1) = -1.0E+20
+        xmin(1) = 1.0E+20
         For i = 1 To Main.g_resgraphcol
             For j = 1 To Main.g_resgraphrow
                 If CType(Main.g_resgraphdata(j, i), String) <> "" Then
-                    If xmin(1) < (Main.g_resgraphdata(j, i)) Then xmin(1) = CType(Main.g_resgraphdata(j, i), Double)
-                    If xmax(1) > (Main.g_resgraphdata(j, i)) Then xmax(1) = CType(Main.g_resgraphdata(j, i), Double)
+                    If xmax(1) < (Main.g_resgraphdata(j, i)) Then xmax(1) = CType(Main.g_resgraphdata(j, i), Double)
+                    If xmin(1) > (Main.g_resgraphdata(j, i)) Then xmin(1) = CType(Main.g_resgraphdata(j, i), Double)
                 End If
             Next
         Next
@@ -72,13 +72,13 @@ Partial Friend Class frmResultGraph
         ReDim xsp(1)
         For i = 0 To 1
             ' The smallest value is passed first. A result of 1 ends drawing through lblError.
-            k = Stat.stat_scale(xmax(i), xmin(i))
+            k = Stat.stat_scale(xmin(i), xmax(i))
             If k = 1 Then GoTo lblError
             '↓<0008>*************************************************************************
             lxmin(i) = Stat.gs_init
             lxdsp(i) = Stat.gs_div
-            ' Unless a fixed end is set, the axis must reach the data maximum, which xmin holds.
-            lxmax(i) = xmin(i)
+            ' Unless a fixed end is set, the axis must reach the data maximum, which xmax holds.
+            lxmax(i) = xmax(i)
 
             If Stat.gs_axismode = 1 Then
                 ' -9.99999999E+99 marks a setting that is not set. Only set values override the

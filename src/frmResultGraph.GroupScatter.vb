@@ -98,18 +98,17 @@ Partial Friend Class frmResultGraph
         ReDim mini(1)
         ReDim maxi(1)
 
-        ' This pass leaves the largest value in mini(n) and the smallest in maxi(n), and
-        ' stat_scale receives them in that order. ystart(n) therefore starts as the column
-        ' maximum.
+        ' This pass leaves the largest value in maxi(n) and the smallest in mini(n).
+        ' ystart(n) therefore starts as the column maximum.
         For n = 0 To 1
-            mini(n) = g_resgraphdata(1, n + 2)
             maxi(n) = g_resgraphdata(1, n + 2)
+            mini(n) = g_resgraphdata(1, n + 2)
             For l As Integer = 2 To g_resgraphrow
-                If mini(n) < g_resgraphdata(l, n + 2) Then
-                    mini(n) = g_resgraphdata(l, n + 2)
-                End If
-                If maxi(n) > g_resgraphdata(l, n + 2) Then
+                If maxi(n) < g_resgraphdata(l, n + 2) Then
                     maxi(n) = g_resgraphdata(l, n + 2)
+                End If
+                If mini(n) > g_resgraphdata(l, n + 2) Then
+                    mini(n) = g_resgraphdata(l, n + 2)
                 End If
             Next
 
@@ -122,12 +121,12 @@ Partial Friend Class frmResultGraph
         ReDim ywidth(1)
 
         For n = 0 To 1
-            If Stat.stat_scale(maxi(n), mini(n)) = 1 Then
+            If Stat.stat_scale(mini(n), maxi(n)) = 1 Then
                 GoTo err_
             End If
             xfirst(n) = Stat.gs_init
             ywidth(n) = Stat.gs_div
-            ystart(n) = mini(n)
+            ystart(n) = maxi(n)
             If Stat.gs_axismode = 1 Then
                 ' -9.99999999E+99 marks an axis setting as unset; only set values replace the
                 ' computed scale.

@@ -36,21 +36,21 @@ Partial Friend Class frmResultGraph
 		For col = 0 To g_resgraphcol - 1
 			For row = 0 To g_resgraphrow - 1
 				If g_resgraphdata(row + 1, col + 1) <> "" Then
-					' After this loop datamin holds the largest value and datamax the smallest, so
+					' After this loop datamax holds the largest value and datamin the smallest, so
 					' set_yaxis receives (smallest, largest) in that order.
-					If datamin < g_resgraphdata(row + 1, col + 1) Then
-						datamin = g_resgraphdata(row + 1, col + 1)
-					End If
-					If datamax > g_resgraphdata(row + 1, col + 1) Then
+					If datamax < g_resgraphdata(row + 1, col + 1) Then
 						datamax = g_resgraphdata(row + 1, col + 1)
+					End If
+					If datamin > g_resgraphdata(row + 1, col + 1) Then
+						datamin = g_resgraphdata(row + 1, col + 1)
 					End If
 				End If
 			Next 
 		Next col
 		' Percent mode fixes the axis at 0..1 in steps of 0.1 unless a value exceeds 1. ynd rounds
 		' to 10 on assignment to Integer.
-		If (graph_percent = 0) Or (datamin > 1 + g_err0) Then
-			ret = set_yaxis(datamax, datamin)
+		If (graph_percent = 0) Or (datamax > 1 + g_err0) Then
+			ret = set_yaxis(datamin, datamax)
 			If ret = 1 Then GoTo ErrHandler
 		Else
 			yfirst = 0
@@ -273,19 +273,19 @@ ErrHandler:
 		
 		On Error GoTo ErrHandler
 		
-		' Column 1 is the estimate, 2 the weight, 3 the lower and 4 the upper limit. datamax ends
-		' as the smallest lower limit and datamin as the largest upper limit, and they reach
+		' Column 1 is the estimate, 2 the weight, 3 the lower and 4 the upper limit. datamin ends
+		' as the smallest lower limit and datamax as the largest upper limit, and they reach
 		' set_yaxis in that order.
-		datamax = g_resgraphdata(0 + 1, 3)
-		datamin = g_resgraphdata(0 + 1, 4)
+		datamin = g_resgraphdata(0 + 1, 3)
+		datamax = g_resgraphdata(0 + 1, 4)
 		width = g_resgraphdata(0 + 1, 2)
 		
 		For row = 0 To g_resgraphrow - 1
-			If datamax > g_resgraphdata(row + 1, 3) Then
-				datamax = g_resgraphdata(row + 1, 3)
+			If datamin > g_resgraphdata(row + 1, 3) Then
+				datamin = g_resgraphdata(row + 1, 3)
 			End If
-			If datamin < g_resgraphdata(row + 1, 4) Then
-				datamin = g_resgraphdata(row + 1, 4)
+			If datamax < g_resgraphdata(row + 1, 4) Then
+				datamax = g_resgraphdata(row + 1, 4)
 			End If
 			' The last row is the summary, drawn as a diamond, so its weight is left out of the
 			' largest weight that scales the squares.
@@ -296,7 +296,7 @@ ErrHandler:
 			End If
 		Next row
 
-		ret = set_yaxis(datamax, datamin)
+		ret = set_yaxis(datamin, datamax)
 		If ret = 1 Then GoTo ErrHandler
 		
 		drow = g_resgraphrow

@@ -25,20 +25,20 @@ Partial Friend Class frmResultGraph
         Dim grfirst(1), grlast(1) As Double
         i = 0
         Do
-            ' grfirst starts very low and keeps the maximum, and grlast starts very high and keeps
-            ' the minimum. That is why stat_scale gets (grlast, grfirst) as (min, max).
-            grfirst(i) = -10 ^ 20
-            grlast(i) = 10 ^ 20
+            ' grlast starts very low and keeps the maximum, and grfirst starts very high and keeps
+            ' the minimum.
+            grlast(i) = -10 ^ 20
+            grfirst(i) = 10 ^ 20
             For j = 0 To nt - 1
                 For j0 = 1 To Main.g_resgraphrow
                     ' Empty cells are skipped. Non-empty ones are compared as numbers through
                     ' Option Strict Off conversion.
                     If CStr(g_resgraphdata(j0, 2 * j + i + 1)) <> "" Then
-                        If grfirst(i) < g_resgraphdata(j0, 2 * j + i + 1) Then
-                            grfirst(i) = g_resgraphdata(j0, 2 * j + i + 1)
-                        End If
-                        If grlast(i) > g_resgraphdata(j0, 2 * j + i + 1) Then
+                        If grlast(i) < g_resgraphdata(j0, 2 * j + i + 1) Then
                             grlast(i) = g_resgraphdata(j0, 2 * j + i + 1)
+                        End If
+                        If grfirst(i) > g_resgraphdata(j0, 2 * j + i + 1) Then
+                            grfirst(i) = g_resgraphdata(j0, 2 * j + i + 1)
                         End If
                     End If
                 Next j0
@@ -53,14 +53,14 @@ Partial Friend Class frmResultGraph
         Do
             ' The survival axis is always scaled to 0..0.99, whatever the data holds.
             If i = 1 Then
-                grlast(i) = 0
-                grfirst(i) = 0.99
+                grfirst(i) = 0
+                grlast(i) = 0.99
             End If
-            code = stat_scale(grlast(i), grfirst(i))
+            code = stat_scale(grfirst(i), grlast(i))
             If code = 1 Then GoTo L1
             gfirst(i) = gs_init
             gwidth(i) = gs_div
-            glast2(i) = grfirst(i)
+            glast2(i) = grlast(i)
             If gs_axismode = 1 Then
                 ' -9.99999999E+99 marks an axis setting the user left unset.
                 If gs_first(i) <> -9.99999999E+99 Then gfirst(i) = gs_first(i)

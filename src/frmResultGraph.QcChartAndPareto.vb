@@ -39,14 +39,14 @@ Partial Friend Class frmResultGraph
         For j = 0 To g_resgraphcol - 1
             For i = 0 To g_resgraphrow - 1
                 If CStr(g_resgraphdata(i + 1, j + 1)) <> "" Then
-                    ' After this loop ymin holds the largest value and ymax the smallest, so
+                    ' After this loop ymax holds the largest value and ymin the smallest, so
                     ' set_yaxis below receives the lower bound first, as in disp_pareto.
-                    If ymin < g_resgraphdata(i + 1, j + 1) Then ymin = g_resgraphdata(i + 1, j + 1)
-                    If ymax > g_resgraphdata(i + 1, j + 1) Then ymax = g_resgraphdata(i + 1, j + 1)
+                    If ymax < g_resgraphdata(i + 1, j + 1) Then ymax = g_resgraphdata(i + 1, j + 1)
+                    If ymin > g_resgraphdata(i + 1, j + 1) Then ymin = g_resgraphdata(i + 1, j + 1)
                 End If
             Next
         Next
-        f = set_yaxis(ymax, ymin)
+        f = set_yaxis(ymin, ymax)
         If f = 1 Then GoTo errdisp_qcchart
         disp_max = g_resgraphrow
         If graph_notes = 0 Then

@@ -22,7 +22,7 @@ Partial Friend Class frmResultGraph
         Dim ftstr As String
 
 
-        Dim vx(), vy() As Double '関数の変数
+        Dim vmax(), vmin() As Double '関数の変数
 
         Dim xfirst(), xlast(), width(), ax(), ay(), axlast(), ww(), z() As Double
         Dim ndiv(), wp() As Integer
@@ -45,22 +45,22 @@ Partial Friend Class frmResultGraph
         lgc = CInt(Main.g_resgraphcol / 2)
 
 
-        ReDim vx(1), vy(1)
-        ' Despite the names, vx ends up holding the maxima and vy the minima; index 0 is the x
-        ' axis and 1 the y axis. Starting from the opposite extreme lets the first nonblank
+        ReDim vmax(1), vmin(1)
+        ' vmax collects the maxima and vmin the minima; index 0 is the x axis and 1 the y
+        ' axis. Starting from the opposite extreme lets the first nonblank
         ' value replace both.
-        vy(0) = 9.99999999E+99 : vx(0) = -9.99999999E+99
-        vy(1) = 9.99999999E+99 : vx(1) = -9.99999999E+99
+        vmin(0) = 9.99999999E+99 : vmax(0) = -9.99999999E+99
+        vmin(1) = 9.99999999E+99 : vmax(1) = -9.99999999E+99
 
         For j = 0 To lgc - 1
             For i = 0 To lgr - 1
                 ' Rows where either cell of the pair is blank are skipped here and in every
                 ' later pass.
                 If CStr(Main.g_resgraphdata(i + 1, 2 * j + 1)) <> "" And CStr(Main.g_resgraphdata(i + 1, 2 * j + 2)) <> "" Then
-                    If vx(0) < Main.g_resgraphdata(i + 1, 2 * j + 1) Then vx(0) = CDbl(Main.g_resgraphdata(i + 1, 2 * j + 1))
-                    If vy(0) > Main.g_resgraphdata(i + 1, 2 * j + 1) Then vy(0) = CDbl(Main.g_resgraphdata(i + 1, 2 * j + 1))
-                    If vx(1) < Main.g_resgraphdata(i + 1, 2 * j + 2) Then vx(1) = CDbl(Main.g_resgraphdata(i + 1, 2 * j + 2))
-                    If vy(1) > Main.g_resgraphdata(i + 1, 2 * j + 2) Then vy(1) = CDbl(Main.g_resgraphdata(i + 1, 2 * j + 2))
+                    If vmax(0) < Main.g_resgraphdata(i + 1, 2 * j + 1) Then vmax(0) = CDbl(Main.g_resgraphdata(i + 1, 2 * j + 1))
+                    If vmin(0) > Main.g_resgraphdata(i + 1, 2 * j + 1) Then vmin(0) = CDbl(Main.g_resgraphdata(i + 1, 2 * j + 1))
+                    If vmax(1) < Main.g_resgraphdata(i + 1, 2 * j + 2) Then vmax(1) = CDbl(Main.g_resgraphdata(i + 1, 2 * j + 2))
+                    If vmin(1) > Main.g_resgraphdata(i + 1, 2 * j + 2) Then vmin(1) = CDbl(Main.g_resgraphdata(i + 1, 2 * j + 2))
                 End If
             Next i
         Next j
@@ -69,11 +69,11 @@ Partial Friend Class frmResultGraph
         ReDim xfirst(1), axlast(1), width(1), ndiv(1), xlast(1)
         For i = 0 To 1
             ' stat_scale is given the minimum, then the maximum, and returns 1 on failure.
-            ret = stat_scale(vy(i), vx(i)) '範囲･目盛の自動決定
+            ret = stat_scale(vmin(i), vmax(i)) '範囲･目盛の自動決定
             If ret = 1 Then GoTo err_exit
             xfirst(i) = gs_init
             width(i) = gs_div
-            xlast(i) = vx(i)
+            xlast(i) = vmax(i)
             ' In axis mode 1, bounds held in gs_first, gs_width and gs_last replace the
             ' automatic ones unless they hold the -9.99999999E+99 sentinel.
             If gs_axismode = 1 Then
@@ -346,16 +346,16 @@ err_exit:
         lgr = Main.g_resgraphrow '行数
 
 
-        ' As in disp_scatfunc, the names are swapped: yminv collects the maximum and ymaxv the
-        ' minimum over all data columns, so set_yaxis is given the minimum, then the maximum.
-        yminv = -9.99999999E+99 : ymaxv = 9.99999999E+99
+        ' ymaxv collects the maximum and yminv the minimum over all data columns, so set_yaxis
+        ' is given the minimum, then the maximum.
+        ymaxv = -9.99999999E+99 : yminv = 9.99999999E+99
 
         'Y軸の最大最小を求める
         For j = 0 To Main.g_resgraphcol - 1
             For i = 0 To Main.g_resgraphrow - 1
                 If CStr(Main.g_resgraphdata(i + 1, j + 1)) <> "" Then
-                    If yminv < Main.g_resgraphdata(i + 1, j + 1) Then yminv = CDbl(Main.g_resgraphdata(i + 1, j + 1))
-                    If ymaxv > Main.g_resgraphdata(i + 1, j + 1) Then ymaxv = CDbl(Main.g_resgraphdata(i + 1, j + 1))
+                    If ymaxv < Main.g_resgraphdata(i + 1, j + 1) Then ymaxv = CDbl(Main.g_resgraphdata(i + 1, j + 1))
+                    If yminv > Main.g_resgraphdata(i + 1, j + 1) Then yminv = CDbl(Main.g_resgraphdata(i + 1, j + 1))
                 End If
             Next i
         Next j
@@ -366,7 +366,7 @@ err_exit:
                 ' yfirst, ylast and ydiv are not assigned on this branch; the values used
                 ' below are those held after set_yaxis, with graph_double(5) overriding the
                 ' spacing when it is given.
-                z = set_yaxis(ymaxv, yminv) '範囲･目盛の自動決定
+                z = set_yaxis(yminv, ymaxv) '範囲･目盛の自動決定
                 If z = 1 Then GoTo err_exit
                 If graph_double(5) <> -9.99999999E+99 Then ydiv = graph_double(5)
             Else

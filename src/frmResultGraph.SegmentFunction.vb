@@ -41,32 +41,32 @@ Partial Friend Class frmResultGraph
 		If g_axisdata.xmin = -9.99999999E+99 Then
 			Dim xmax1 As Double
 			Dim xmin1 As Double
-			xmin1 = -System.Math.Abs(-9.99999999E+99)
-			xmax1 = System.Math.Abs(-9.99999999E+99)
+			xmax1 = -System.Math.Abs(-9.99999999E+99)
+			xmin1 = System.Math.Abs(-9.99999999E+99)
 			
 			' Xaxis
 			For k = 0 To resgraphrow - 1
-				' xmin1 ends as the largest X endpoint and xmax1 as the smallest, despite the
-				' names. Rows missing either X value are left out.
+				' xmax1 ends as the largest X endpoint and xmin1 as the smallest. Rows missing
+				' either X value are left out.
 				If g_resgraphdata(k + 1, 1) <> "" And g_resgraphdata(k + 1, 3) <> "" Then
-					If xmin1 < g_resgraphdata(k + 1, 1) Then
-						xmin1 = g_resgraphdata(k + 1, 1)
-					End If
-					If xmin1 < g_resgraphdata(k + 1, 3) Then
-						xmin1 = g_resgraphdata(k + 1, 3)
-					End If
-					If xmax1 > g_resgraphdata(k + 1, 1) Then
+					If xmax1 < g_resgraphdata(k + 1, 1) Then
 						xmax1 = g_resgraphdata(k + 1, 1)
 					End If
-					If xmax1 > g_resgraphdata(k + 1, 3) Then
+					If xmax1 < g_resgraphdata(k + 1, 3) Then
 						xmax1 = g_resgraphdata(k + 1, 3)
+					End If
+					If xmin1 > g_resgraphdata(k + 1, 1) Then
+						xmin1 = g_resgraphdata(k + 1, 1)
+					End If
+					If xmin1 > g_resgraphdata(k + 1, 3) Then
+						xmin1 = g_resgraphdata(k + 1, 3)
 					End If
 				End If
 			Next k
 			
 			' set_yaxis fills yfirst, ylast and ydiv, so its result is used for the X axis as
 			' well. A return of 1 stops the drawing.
-			resp = set_yaxis(xmax1, xmin1)
+			resp = set_yaxis(xmin1, xmax1)
 			If resp = 1 Then GoTo ErrorHandler
 			x1 = yfirst
 			x2 = ylast
@@ -83,27 +83,27 @@ Partial Friend Class frmResultGraph
 		If g_axisdata.ymin = -9.99999999E+99 Then
 			Dim ymax1 As Double
 			Dim ymin1 As Double
-			ymin1 = -System.Math.Abs(-9.99999999E+99)
-			ymax1 = System.Math.Abs(-9.99999999E+99)
+			ymax1 = -System.Math.Abs(-9.99999999E+99)
+			ymin1 = System.Math.Abs(-9.99999999E+99)
 			
 			' Yaxis
 			For k = 0 To resgraphrow - 1
 				If g_resgraphdata(k + 1, 2) <> "" And g_resgraphdata(k + 1, 4) <> "" Then
-					If ymin1 < g_resgraphdata(k + 1, 2) Then
-						ymin1 = g_resgraphdata(k + 1, 2)
-					End If
-					If ymin1 < g_resgraphdata(k + 1, 4) Then
-						ymin1 = g_resgraphdata(k + 1, 4)
-					End If
-					If ymax1 > g_resgraphdata(k + 1, 2) Then
+					If ymax1 < g_resgraphdata(k + 1, 2) Then
 						ymax1 = g_resgraphdata(k + 1, 2)
 					End If
-					If ymax1 > g_resgraphdata(k + 1, 4) Then
+					If ymax1 < g_resgraphdata(k + 1, 4) Then
 						ymax1 = g_resgraphdata(k + 1, 4)
+					End If
+					If ymin1 > g_resgraphdata(k + 1, 2) Then
+						ymin1 = g_resgraphdata(k + 1, 2)
+					End If
+					If ymin1 > g_resgraphdata(k + 1, 4) Then
+						ymin1 = g_resgraphdata(k + 1, 4)
 					End If
 				End If
 			Next k
-			resp = set_yaxis(ymax1, ymin1)
+			resp = set_yaxis(ymin1, ymax1)
 			If resp = 1 Then GoTo ErrorHandler
 			y1 = yfirst
 			y2 = ylast

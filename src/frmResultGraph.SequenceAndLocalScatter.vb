@@ -46,19 +46,19 @@ Partial Friend Class frmResultGraph
 		lastx = CDbl(g_resgraphdata(rows, 0))
 		divx = graph_integer(0)
 		
-		minvalue = -System.Math.Abs(-9.99999999E+99)
-		maxvalue = System.Math.Abs(-9.99999999E+99)
+		maxvalue = -System.Math.Abs(-9.99999999E+99)
+		minvalue = System.Math.Abs(-9.99999999E+99)
 		
-		' minvalue starts at the most negative value and keeps the larger of each pair, so it ends
-		' as the largest non-blank value; maxvalue ends as the smallest. Blank cells are skipped.
+		' maxvalue starts at the most negative value and keeps the larger of each pair, so it ends
+		' as the largest non-blank value; minvalue ends as the smallest. Blank cells are skipped.
 		For j = 0 To g_resgraphcol - 1
 			For i = 0 To g_resgraphrow - 1
 				If CStr(g_resgraphdata(i + 1, j + 1)) <> "" Then
-					If minvalue < g_resgraphdata(i + 1, j + 1) Then
-						minvalue = g_resgraphdata(i + 1, j + 1)
-					End If
-					If maxvalue > g_resgraphdata(i + 1, j + 1) Then
+					If maxvalue < g_resgraphdata(i + 1, j + 1) Then
 						maxvalue = g_resgraphdata(i + 1, j + 1)
+					End If
+					If minvalue > g_resgraphdata(i + 1, j + 1) Then
+						minvalue = g_resgraphdata(i + 1, j + 1)
 					End If
 				End If
 			Next 
@@ -69,7 +69,7 @@ Partial Friend Class frmResultGraph
 			' value makes set_yaxis pick the y range, and an explicit step in graph_double(2)
 			' still overrides its division.
 			If graph_double(0) = -9.99999999E+99 Then
-				result = set_yaxis(maxvalue, minvalue)
+				result = set_yaxis(minvalue, maxvalue)
 				If result = 1 Then GoTo ErrorHandler
 				If graph_double(2) <> -9.99999999E+99 Then
 					ydiv = graph_double(2)
@@ -476,37 +476,37 @@ ErrorHandler:
 		Dim slast_value() As Double
 		Dim sdiv_value() As Double
 		Dim snd_value() As Integer
-		Dim setmin_value() As Double
+		Dim setmax_value() As Double
 		Dim cross_defx() As Double
 		
-		' For each of the two columns, minx ends as the largest value and maxx as the smallest.
-		' minv then takes the larger of the two largest values and maxv the smaller of the two
+		' For each of the two columns, maxx ends as the largest value and minx as the smallest.
+		' maxv then takes the larger of the two largest values and minv the smaller of the two
 		' smallest.
 		For item = 0 To 1
-			minx(item) = g_resgraphdata(1, item + 1)
 			maxx(item) = g_resgraphdata(1, item + 1)
+			minx(item) = g_resgraphdata(1, item + 1)
 			For i = 2 To g_resgraphrow
-				If minx(item) < g_resgraphdata(i, item + 1) Then
-					minx(item) = g_resgraphdata(i, item + 1)
-				End If
-				If maxx(item) > g_resgraphdata(i, item + 1) Then
+				If maxx(item) < g_resgraphdata(i, item + 1) Then
 					maxx(item) = g_resgraphdata(i, item + 1)
+				End If
+				If minx(item) > g_resgraphdata(i, item + 1) Then
+					minx(item) = g_resgraphdata(i, item + 1)
 				End If
 			Next 
 		Next 
-		If minx(0) <= minx(1) Then
-			minv = minx(1)
-		Else
-			minv = minx(0)
-		End If
 		If maxx(0) <= maxx(1) Then
-			maxv = maxx(0)
-		Else
 			maxv = maxx(1)
+		Else
+			maxv = maxx(0)
+		End If
+		If minx(0) <= minx(1) Then
+			minv = minx(0)
+		Else
+			minv = minx(1)
 		End If
 		
 		' Both axes get the same scale from stat_scale, so equal values line up on the diagonal.
-		result = stat_scale(maxv, minv)
+		result = stat_scale(minv, maxv)
 		If result = 1 Then
 			GoTo ErrorHandler
 		Else
@@ -514,18 +514,18 @@ ErrorHandler:
 			ReDim slast_value(1)
 			ReDim sdiv_value(1)
 			ReDim snd_value(1)
-			ReDim setmin_value(1)
+			ReDim setmax_value(1)
 			ReDim cross_defy(1)
 			
 			For item = 0 To 1
 				sinit_value(item) = gs_init
 				sdiv_value(item) = gs_div
-				setmin_value(item) = minv
+				setmax_value(item) = maxv
 				snd_value(item) = 0
 				pointx = sinit_value(item)
-				' The loop counts steps from gs_init until it passes minv, less g_err0 tolerance.
-				' For example, a start of 0, step 2 and minv 7 give 4 steps ending at 8.
-				Do While setmin_value(item) - pointx + g_err0 > 0
+				' The loop counts steps from gs_init until it passes maxv, less g_err0 tolerance.
+				' For example, a start of 0, step 2 and maxv 7 give 4 steps ending at 8.
+				Do While setmax_value(item) - pointx + g_err0 > 0
 					pointx = pointx + sdiv_value(item)
 					snd_value(item) = snd_value(item) + 1
 				Loop 

@@ -46,11 +46,11 @@ Partial Friend Class frmResultGraph
 			gmax(rend) = CDbl(Main.g_resgraphdata(1, rend + 1))
 			For countp = 0 To Main.g_resgraphcol \ 2 - 1
 				For countg = 0 To gnum(countp) - 1
-					If gmin(rend) < Main.g_resgraphdata(countg + 1, 2 * countp + rend + 1) Then
-                        gmin(rend) = CDbl(Main.g_resgraphdata(countg + 1, 2 * countp + rend + 1))
-					End If
-					If gmax(rend) > Main.g_resgraphdata(countg + 1, 2 * countp + rend + 1) Then
+					If gmax(rend) < Main.g_resgraphdata(countg + 1, 2 * countp + rend + 1) Then
                         gmax(rend) = CDbl(Main.g_resgraphdata(countg + 1, 2 * countp + rend + 1))
+					End If
+					If gmin(rend) > Main.g_resgraphdata(countg + 1, 2 * countp + rend + 1) Then
+                        gmin(rend) = CDbl(Main.g_resgraphdata(countg + 1, 2 * countp + rend + 1))
 					End If
 				Next countg
 			Next countp
@@ -61,13 +61,13 @@ Partial Friend Class frmResultGraph
 		For rend = 0 To 1
 			' A result of 1 from stat_scale means no scale and ends drawing before anything is
 			' painted.
-			res = Stat.stat_scale(gmax(rend), gmin(rend))
+			res = Stat.stat_scale(gmin(rend), gmax(rend))
 			If res = 1 Then
 				GoTo ErrorExit
 			End If
 			gfirst(rend) = Stat.gs_init
 			gwidth(rend) = Stat.gs_div
-            gs_last2(rend) = gmin(rend)
+            gs_last2(rend) = gmax(rend)
 			If Stat.gs_axismode = 1 Then
 				' -9.99999999E+99 marks a setting that is left to the automatic scale.
 				If Stat.gs_first(rend) <> -9.99999999E+99 Then

@@ -436,12 +436,12 @@ ErrorHandler:
             xof(sun(loop1)) = ymin + (xstep * loop1)
         Next
         '
-        Dim dgmin As Double = g_resgraphdata(1, 3)
-        ' Despite its name, dgmin collects the largest merge height. dgymin starts at 0 and only
+        Dim dgmax As Double = g_resgraphdata(1, 3)
+        ' dgmax collects the largest merge height. dgymin starts at 0 and only
         ' drops below 0 for a negative height.
         For loop1 = 2 To num2 - 1
-            If dgmin < g_resgraphdata(loop1, 3) Then
-                dgmin = g_resgraphdata(loop1, 3)
+            If dgmax < g_resgraphdata(loop1, 3) Then
+                dgmax = g_resgraphdata(loop1, 3)
             End If
             If dgymin > g_resgraphdata(loop1, 3) Then
                 dgymin = g_resgraphdata(loop1, 3)
@@ -452,7 +452,7 @@ ErrorHandler:
             dgymin = dendroymin
         End If
         '
-        ic = Stat.stat_scale(dgymin, dgmin)
+        ic = Stat.stat_scale(dgymin, dgmax)
         If ic = 1 Then GoTo ErrorHandler
         '
         vmedian = Stat.gs_div
@@ -460,10 +460,10 @@ ErrorHandler:
         '
         ix = 0
         y = vmedianmin
-        ' Steps from gs_init by gs_div until a tick reaches dgmin + g_err0; ix is the tick count
-        ' and y the axis top. Example: gs_init 0, gs_div 0.5, dgmin 1.2 and g_err0 below 0.3 give
+        ' Steps from gs_init by gs_div until a tick reaches dgmax + g_err0; ix is the tick count
+        ' and y the axis top. Example: gs_init 0, gs_div 0.5, dgmax 1.2 and g_err0 below 0.3 give
         ' ticks 0.5, 1.0 and 1.5, so ix is 3 and dgymax is 1.5.
-        Do While (dgmin - y + Mutil.g_err0) > 0
+        Do While (dgmax - y + Mutil.g_err0) > 0
             y = y + vmedian
             ix = ix + 1
         Loop
