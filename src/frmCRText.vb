@@ -1198,7 +1198,7 @@ ErrorHandler:
         Dim i, j, k As Integer
 
         Dim cat As Integer
-        Dim fmax As Double
+        Dim fmin As Double
         Dim zeronum() As Integer
         Dim fcrm(,) As Double
         Dim fcr01(,) As Double
@@ -1254,11 +1254,11 @@ ErrorHandler:
         ' and keeps the first of equal values.
         ReDim zeronum(gs_varnumber - 1)
         For i = 0 To gs_varnumber - 1
-            fmax = g_resgriddata(i + 1, 1)
+            fmin = g_resgriddata(i + 1, 1)
             zeronum(i) = 0
             For j = 0 To gs_varnumber - 1
-                If fmax > g_resgriddata(i + 1, j + 1) Then
-                    fmax = g_resgriddata(i + 1, j + 1)
+                If fmin > g_resgriddata(i + 1, j + 1) Then
+                    fmin = g_resgriddata(i + 1, j + 1)
                     zeronum(i) = j
                 End If
             Next j

@@ -575,7 +575,7 @@ erret:
     ''' coordinates in ox and oy. Returns 0, or 1 with g_message set on a runtime error.
     ''' </summary>
     Private Function set_xyorder(ByVal mode As Integer, ByVal a(,) As String, ByVal n As Integer, ByRef ox() As Integer, ByRef oy() As Integer) As Integer
-        Dim maxnindo As Double
+        Dim minnindo As Double
         On Error GoTo error1
         '階層配置の要素毎の位置を決める
         Dim i, j, k, r, c, s, t As Integer
@@ -691,9 +691,9 @@ erret:
             '最小のものを選ぶ
             If (k = 0) Then
                 ' The first trial is always kept. Later ones replace it only when strictly
-                ' cheaper, so ties keep the earlier layout, and maxnindo holds the smallest cost
+                ' cheaper, so ties keep the earlier layout, and minnindo holds the smallest cost
                 ' so far.
-                maxnindo = temp
+                minnindo = temp
                 For r = 0 To s - 1
                     For c = 0 To n - 1
                         o(r, c) = u(r, c)
@@ -704,8 +704,8 @@ erret:
                     uy(i) = y(i)
                 Next
             End If
-            If (temp < maxnindo) Then
-                maxnindo = temp
+            If (temp < minnindo) Then
+                minnindo = temp
                 For r = 0 To s - 1
                     For c = 0 To n - 1
                         o(r, c) = u(r, c)

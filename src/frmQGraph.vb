@@ -138,22 +138,21 @@ Public Class frmQGraph
         For a1 = 0 To w - 1
             wk1 = gs_data(a1, 0)
             wk2 = gs_data(a1, 0) ^ 2
-            ' wkmax ends up holding the row minimum and wkmin the row maximum, so wkmin - wkmax is
-            ' the range and is never negative.
+            ' wkmax - wkmin is the range and is never negative.
             wkmax = wk1
             wkmin = wk1
             For a2 = 1 To n - 1
-                If wkmax > gs_data(a1, a2) Then
-                    wkmax = gs_data(a1, a2)
-                End If
-                If wkmin < gs_data(a1, a2) Then
+                If wkmin > gs_data(a1, a2) Then
                     wkmin = gs_data(a1, a2)
+                End If
+                If wkmax < gs_data(a1, a2) Then
+                    wkmax = gs_data(a1, a2)
                 End If
                 wk1 = wk1 + gs_data(a1, a2)
                 wk2 = wk2 + gs_data(a1, a2) ^ 2
             Next
             aver(a1) = wk1 / n
-            raiz(a1) = wkmin - wkmax
+            raiz(a1) = wkmax - wkmin
             If Not n < 2 Then
                 ' Population variance of the row, dividing by n rather than n - 1.
                 bunsan(a1) = wk2 / n - aver(a1) ^ 2
@@ -408,15 +407,15 @@ L1:
             wkmax = wk1
             wkmin = wk1
             For a2 = 1 To n - 1
-                If wkmax > gs_data(a1, a2) Then
-                    wkmax = gs_data(a1, a2)
-                End If
-                If wkmin < gs_data(a1, a2) Then
+                If wkmin > gs_data(a1, a2) Then
                     wkmin = gs_data(a1, a2)
                 End If
+                If wkmax < gs_data(a1, a2) Then
+                    wkmax = gs_data(a1, a2)
+                End If
             Next
-            ' aver holds ranges here, not means; the maximum is in wkmin and the minimum in wkmax.
-            aver(a1) = wkmin - wkmax
+            ' aver holds ranges here, not means.
+            aver(a1) = wkmax - wkmin
         Next
 
         allRaiz = 0
@@ -872,17 +871,17 @@ L1:
             wkmax = wk1
             wkmin = wk1
             For a2 = 1 To n - 1
-                If wkmax > gs_data(a1, a2) Then
-                    wkmax = gs_data(a1, a2)
-                End If
-                If wkmin < gs_data(a1, a2) Then
+                If wkmin > gs_data(a1, a2) Then
                     wkmin = gs_data(a1, a2)
+                End If
+                If wkmax < gs_data(a1, a2) Then
+                    wkmax = gs_data(a1, a2)
                 End If
                 wk1 = wk1 + gs_data(a1, a2)
                 wk2 = wk2 + gs_data(a1, a2) ^ 2
             Next
             aver(a1) = wk1 / n
-            raiz(a1) = wkmin - wkmax
+            raiz(a1) = wkmax - wkmin
             If Not n < 2 Then
                 bunsan(a1) = wk2 / n - aver(a1) ^ 2
             End If

@@ -563,7 +563,7 @@ L2:
 
         Dim v_length As Integer, max_length As Integer
         Dim n As Integer, i As Integer, j As Integer, k As Integer, lp As Integer
-        Dim maxval As Double
+        Dim minval As Double
         Dim irc As Integer, ito As Integer
 
         If d_mode < 20 Then irc = 0 Else irc = 1
@@ -597,14 +597,14 @@ L2:
 
         '計算
         For n = 0 To v_length - 2
-            ' Despite its name, maxval holds the smallest distance among the nmax active clusters.
+            ' minval holds the smallest distance among the nmax active clusters.
             ' On ties the strict comparison keeps the first pair found in scan order. Because lp
             ' always exceeds k, i is always less than j.
-            i = 0 : j = 1 : maxval = dist(ob(0), ob(1))
+            i = 0 : j = 1 : minval = dist(ob(0), ob(1))
             For k = 0 To nmax - 1
                 For lp = k + 1 To nmax - 1
-                    If maxval > dist(ob(k), ob(lp)) Then
-                        maxval = dist(ob(k), ob(lp))
+                    If minval > dist(ob(k), ob(lp)) Then
+                        minval = dist(ob(k), ob(lp))
                         i = k : j = lp
                     End If
                 Next lp
@@ -614,7 +614,7 @@ L2:
             ' this layout.
             cluster(n, 0) = ob(i) : cluster(n, 1) = ob(j)
             If optCluster6.Checked = True Then
-                tward = maxval
+                tward = minval
                 ' Modes 0 to 3 give squared distances, so merge heights are shown as square roots
                 ' when chkSquare is checked. Other modes are reported as they are.
                 If (d_mode >= 0) And (d_mode <= 3) And chkSquare.Checked Then
@@ -624,9 +624,9 @@ L2:
                 End If
             Else
                 If (d_mode >= 0) And (d_mode <= 3) And chkSquare.Checked Then
-                    cdist(n) = maxval ^ 0.5
+                    cdist(n) = minval ^ 0.5
                 Else
-                    cdist(n) = maxval
+                    cdist(n) = minval
                 End If
             End If
             '行列の再設定
