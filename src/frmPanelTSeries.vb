@@ -819,7 +819,7 @@ FuncError:
     Private Sub cmdPanelCorrel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPanelCorrel.Click
         Dim rec, var, line As Integer
         Dim sum1, sum2, sum As Double
-        Dim mean(), stdev() As Double
+        Dim mean(), svar() As Double
         Dim ret As Integer
         On Error GoTo FuncError
 
@@ -854,7 +854,7 @@ FuncError:
             ret = set_paneldata(ovar) : If ret = 1 Then GoTo FuncError
             ReDim pcorrel(pvarnumber - 1, pvarnumber - 1)
             ReDim mean(pvarnumber - 1)
-            ReDim stdev(pvarnumber - 1)
+            ReDim svar(pvarnumber - 1)
             For var = 0 To pvarnumber - 1
                 sum1 = 0
                 sum2 = 0
@@ -863,9 +863,9 @@ FuncError:
                     sum2 = sum2 + panel(rec, var) ^ 2
                 Next rec
                 mean(var) = sum1 / (precnumber - ptstart)
-                ' stdev holds the sample variance, not its root. The root is taken when the
-                ' correlation is formed below.
-                stdev(var) = sum2 / (precnumber - ptstart - 1) - mean(var) ^ 2 * (precnumber - ptstart) / (precnumber - ptstart - 1)
+                ' svar holds the sample variance. The root is taken when the correlation is
+                ' formed below.
+                svar(var) = sum2 / (precnumber - ptstart - 1) - mean(var) ^ 2 * (precnumber - ptstart) / (precnumber - ptstart - 1)
             Next var
             For line = 0 To pvarnumber - 1
                 For var = 0 To pvarnumber - 1
@@ -874,7 +874,7 @@ FuncError:
                         sum = sum + panel(rec, line) * panel(rec, var)
                     Next rec
                     sum = sum / (precnumber - ptstart - 1) - mean(line) * mean(var) * (precnumber - ptstart) / (precnumber - ptstart - 1)
-                    pcorrel(line, var) = sum / (stdev(line) ^ 0.5) / (stdev(var) ^ 0.5)
+                    pcorrel(line, var) = sum / (svar(line) ^ 0.5) / (svar(var) ^ 0.5)
                 Next var
             Next line
             Main.g_resgridrow = pvarnumber

@@ -162,8 +162,7 @@ catcherr: '2008/12/30
         Dim ai(,) As Double
 
         ' Columns come in blocks of pVari per category: column i*pVari is the dependent variable
-        ' and the next pVari-1 are predictors. Integer division drops any leftover columns. The
-        ' array named sum holds means, not totals.
+        ' and the next pVari-1 are predictors. Integer division drops any leftover columns.
         Dim pVari As Integer = gs_varnumber \ category
 
         Dim recn(category - 1) As Integer
@@ -177,7 +176,7 @@ catcherr: '2008/12/30
             If recn(i) > maxrecn Then maxrecn = recn(i)
         Next i
 
-        Dim sum(category - 1, pVari - 1) As Double
+        Dim mean(category - 1, pVari - 1) As Double
 
         '各カテゴリーの平均値の計算
         For i = 0 To category - 1
@@ -186,7 +185,7 @@ catcherr: '2008/12/30
                 For k = 0 To recn(i) - 1
                     av = av + gs_data(k, i * pVari + j)
                 Next k
-                sum(i, j) = av / recn(i)
+                mean(i, j) = av / recn(i)
             Next j
         Next i
 
@@ -202,7 +201,7 @@ catcherr: '2008/12/30
                     Next l
                     ' Same unbiased formula as set_covar, applied per category with that group's
                     ' own count.
-                    vars(i, j, k) = dev1 / (recn(i) - 1) - sum(i, j) * sum(i, k) * recn(i) / (recn(i) - 1)
+                    vars(i, j, k) = dev1 / (recn(i) - 1) - mean(i, j) * mean(i, k) * recn(i) / (recn(i) - 1)
                 Next k
             Next j
         Next i
@@ -245,9 +244,9 @@ catcherr: '2008/12/30
             Next j
 
             ' Intercept = mean y - sum of slope*mean x. It is built only after all slopes exist.
-            vw = sum(i, 0)
+            vw = mean(i, 0)
             For j = 1 To pVari - 1
-                vw = vw - beta(i, j) * sum(i, j)
+                vw = vw - beta(i, j) * mean(i, j)
             Next j
             beta(i, 0) = vw
         Next i
@@ -296,7 +295,7 @@ catcherr: '2008/12/30
                 clev(i, j) = 0
                 For k = 0 To pVari - 2
                     For l = 0 To pVari - 2
-                        clev(i, j) = clev(i, j) + (gs_data(j, pVari * i + k + 1) - sum(i, k + 1)) * (gs_data(j, pVari * i + l + 1) - sum(i, l + 1)) * varinv(i, k, l)
+                        clev(i, j) = clev(i, j) + (gs_data(j, pVari * i + k + 1) - mean(i, k + 1)) * (gs_data(j, pVari * i + l + 1) - mean(i, l + 1)) * varinv(i, k, l)
                     Next l
                 Next k
                 ' Leverage is 1/n + d'inv(S)d/(n-1), where d is the centred predictor row. S times
@@ -335,7 +334,7 @@ catcherr: '2008/12/30
             e = 1 / recn(i)
             For j = 1 To pVari - 1
                 For k = 1 To pVari - 1
-                    e = e + sum(i, j) * sum(i, k) * varinv(i, j - 1, k - 1) / (recn(i) - 1)
+                    e = e + mean(i, j) * mean(i, k) * varinv(i, j - 1, k - 1) / (recn(i) - 1)
                 Next k
             Next j
 
