@@ -870,7 +870,7 @@ L0:
 			ReDim order(l - 1)
 			For j = 0 To l - 1
 				For r = 0 To Main.g_colnumber(m) - 1
-					If CStr(capo(j)) = g_grid(m, r + 1, 0) Then
+					If capo(j) = g_grid(m, r + 1, 0) Then
 						order(j) = r
 						Exit For
 					End If

@@ -510,7 +510,7 @@ ErrorHandler:
             sdkc(i) = 1 / Math.Sqrt(sdc(i))
         Next i
         For j = 0 To ccat - 1
-            sdkr(j) = 1 / CDbl(sdr(j))
+            sdkr(j) = 1 / sdr(j)
         Next j
         ReDim sdfcr(rcat - 1, ccat - 1)
         For i = 0 To rcat - 1

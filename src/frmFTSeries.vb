@@ -956,8 +956,8 @@ LbErr:
     Private Sub cmdCalc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCalc.Click
         Dim hsq As Double
         Dim vsq As Double
-        hsq = CDbl(Val(txtWH.Text))
-        vsq = CDbl(Val(txtWRH.Text))
+        hsq = Val(txtWH.Text)
+        vsq = Val(txtWRH.Text)
         ' Recovers w and h from a = w*h and b = w*sqrt(1-h^2): w = sqrt(a^2+b^2) and h = a/w.
         ' Example: 0.6 and 0.8 give w 1 and h 0.6. Val turns non-numeric text into 0, and two
         ' zeros give 0/0, which shows NaN.

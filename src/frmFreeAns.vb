@@ -466,7 +466,7 @@ cmdSearc_err:       '//////////////////////// エラー //////////////////////
 
             For i = 0 To pointer - 1
                 For j = 1 To gs_varnumber - 1
-                    g_resgriddata(0, i * (gs_varnumber - 1) + j) = gs_varname(0) & ":" & CStr(split_array(i)) & ">" & gs_varname(j)
+                    g_resgriddata(0, i * (gs_varnumber - 1) + j) = gs_varname(0) & ":" & split_array(i) & ">" & gs_varname(j)
                 Next
             Next
             g_resgriddata(0, g_resgridcol) = "合計"

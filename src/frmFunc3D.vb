@@ -58,7 +58,7 @@ Public Class frmFunc3D
         ' non-positive value.
         If txtDiv.Text = "" Then
             txtDiv.Text = "30"
-            nd = CInt(30)
+            nd = 30
         Else
             If Val(txtDiv.Text) > 0 Then
                 nd = CInt(Val(txtDiv.Text))

@@ -378,7 +378,7 @@ ErrorHandler:
 		'表のheaderの設定
 		'set_orgと同じ処理をVariantとコンソール上で操作しているため以下の処理
 		
-		grdData.TopLeftHeaderCell.Value = CStr(g_copydata(0, 0))
+		grdData.TopLeftHeaderCell.Value = g_copydata(0, 0)
 		' The size passed to set_copydata included the header. So g_copydata(0, 0) is the sheet
 		' name, row 0 holds the column headers and column 0 the row headers.
 		For j = 0 To jctemp - 1

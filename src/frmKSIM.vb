@@ -163,7 +163,7 @@ L0:
 				' This clamps values of 1 or more in tempdata itself, so the graph rows built
 				' later show the clamped values too.
 				If tempdata(x1, y1) >= 1 Then
-					tempdata(x1, y1) = CDbl(CStr(0.999999))
+					tempdata(x1, y1) = 0.999999
 				End If
 				g_resgriddata(x1 + 1, y1 + 1) = Format(tempdata(x1, y1), "0.0000")
 			Next y1

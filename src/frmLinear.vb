@@ -497,7 +497,7 @@ OnError:
                             f = 1
 
                         Else
-                            c2 = CStr(textrow) & "*" & c3
+                            c2 = textrow & "*" & c3
                             f = 1
                         End If
                     End If
@@ -512,9 +512,9 @@ OnError:
                         ElseIf textrow = "-1" Then
                             c2 = "-" & c3
                         ElseIf Val(textrow) > 0 Then
-                            c2 = "+" & CStr(textrow) & "*" & c3
+                            c2 = "+" & textrow & "*" & c3
                         ElseIf Val(textrow) < 0 Then
-                            c2 = CStr(textrow) & "*" & c3
+                            c2 = textrow & "*" & c3
                         End If
                     End If
 

@@ -34,7 +34,7 @@ Sub set_page()
 	grdData.Columns(1).HeaderText = "列数"
 	
 	For i = 0 To pagenumber - 1
-        grdData.Rows(i).HeaderCell.Value = CStr(Format(i + 1, ""))
+        grdData.Rows(i).HeaderCell.Value = Format(i + 1, "")
 	Next 
 End Sub
 

@@ -1478,7 +1478,7 @@ FuncError:
         For i = 0 To ts_recnumber + emax - 1
             sdata = i + 1
             sdata1 = (sdata - ts_mean(1)) / (ts_covar(1, 1) ^ 0.5)
-            pband = CDbl(Val(txtPBand.Text))
+            pband = Val(txtPBand.Text)
             fdev = 0
             std = 0
             For rec = 0 To ts_recnumber - 1

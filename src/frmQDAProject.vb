@@ -516,7 +516,7 @@ L0:
                 If j = rtfno - 1 Then
                     PrintLine(1, Format(rtftree(i, j), ""))
                 Else
-                    Print(1, CInt(rtftree(i, j)) & ",")
+                    Print(1, rtftree(i, j) & ",")
                 End If
             Next j
         Next i
@@ -533,7 +533,7 @@ L0:
                 If j = codeno - 1 Then
                     PrintLine(1, Format(codetree(i, j), ""))
                 Else
-                    Print(1, CInt(codetree(i, j)) & ",")
+                    Print(1, codetree(i, j) & ",")
                 End If
             Next j
         Next i
@@ -605,7 +605,7 @@ L0:
                 If j = rtfno - 1 Then
                     PrintLine(1, Format(rtftree(i, j), ""))
                 Else
-                    Print(1, CInt(rtftree(i, j)) & ",")
+                    Print(1, rtftree(i, j) & ",")
                 End If
             Next j
         Next i
@@ -622,7 +622,7 @@ L0:
                 If j = codeno - 1 Then
                     PrintLine(1, Format(codetree(i, j), ""))
                 Else
-                    Print(1, CInt(codetree(i, j)) & ",")
+                    Print(1, codetree(i, j) & ",")
                 End If
             Next j
         Next i

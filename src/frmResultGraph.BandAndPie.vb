@@ -350,9 +350,9 @@ Err_Renamed:
         ' 0.3 give 0.1 and 0.35.
         For j = 0 To g_resgraphrow - 1
             If j = 0 Then
-                midpercent(j) = CDbl(percentdata(j)) / 2
+                midpercent(j) = percentdata(j) / 2
             Else
-                midpercent(j) = CDbl(midpercent(j - 1)) + (CDbl(percentdata(j - 1)) / 2) + CDbl(percentdata(j) / 2)
+                midpercent(j) = midpercent(j - 1) + (percentdata(j - 1) / 2) + percentdata(j) / 2
             End If
         Next j
 

@@ -186,10 +186,10 @@ Partial Friend Class frmResultGraph
                         gxrs(1) = yyy - ((yvalue2 - lxmin(1)) / (xsp(1) - lxmin(1))) * (yyy - 100)
                     End If
                     '描画
-                    mygx1 = CType(gxr(0), Double) * xratio
-                    mygy1 = CType(gxrs(0), Double) * yratio
-                    mygx2 = CType(gxr(1), Double) * xratio
-                    mygy2 = CType(gxrs(1), Double) * yratio
+                    mygx1 = gxr(0) * xratio
+                    mygy1 = gxrs(0) * yratio
+                    mygx2 = gxr(1) * xratio
+                    mygy2 = gxrs(1) * yratio
                     gimage.DrawLine(mypen, mygx1, mygy1, mygx2, mygy2)
 
                     If graph_point = 1 Then
@@ -216,8 +216,8 @@ Partial Friend Class frmResultGraph
                     '描画
                     mygx1 = pntx * xratio
                     mygy1 = pnty * yratio
-                    mygx2 = CType(gxr(1), Double) * xratio
-                    mygy2 = CType(gxrs(1), Double) * yratio
+                    mygx2 = gxr(1) * xratio
+                    mygy2 = gxrs(1) * yratio
                     gimage.DrawLine(mypen, mygx1, mygy1, mygx2, mygy2)
                     If graph_point = 1 Then
                         Call plotpoint(ia, gxr(1) * xratio, gxrs(1) * yratio)

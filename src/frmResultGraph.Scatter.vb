@@ -302,7 +302,7 @@ Partial Friend Class frmResultGraph
 			Dim sstr_new As String
 			ax_step = (gs_last(0) - gs_first(0)) / 50
 			
-			ax_pre = CDbl(gs_first(0))
+			ax_pre = gs_first(0)
 			sstr_new = set_valstring(fstr1, fstr2, ax_pre)
 			ay_pre = valexp(0, sstr_new)
 			

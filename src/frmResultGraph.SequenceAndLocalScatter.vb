@@ -193,7 +193,7 @@ Partial Friend Class frmResultGraph
 		
 		mypen.Color = g_color(0)
 		
-		For j = 0 To CInt(cols) - 1
+		For j = 0 To cols - 1
 			mypen.Color = g_color(0)
 			mybrush.Color = g_color(0)
 			For i = 0 To rows - 1

@@ -218,7 +218,7 @@ Partial Friend Class frmResultGraph
             mybrush.Color = g_color(SLATECOLOR.cLetter) '塗りつぶす色を文字用に設定
             mygx = xof(cc) * xratio
             mygy = yof(cc) * yratio
-            gimage.DrawString(CStr(xname(cc)), myfont, mybrush, mygx, mygy)
+            gimage.DrawString(xname(cc), myfont, mybrush, mygx, mygy)
         Next cc
         '
         Exit Function

@@ -165,8 +165,8 @@ Partial Friend Class frmSt_Correl
                                 For m = 0 To n - 1
                                     xave = xave + rank1(m)
                                     yave = yave + rank2(m)
-                                    xave2 = xave2 + CDbl(rank1(m)) ^ 2
-                                    yave2 = yave2 + CDbl(rank2(m)) ^ 2
+                                    xave2 = xave2 + rank1(m) ^ 2
+                                    yave2 = yave2 + rank2(m) ^ 2
                                     xyave = xyave + rank1(m) * rank2(m)
                                 Next m
 
@@ -249,8 +249,8 @@ Partial Friend Class frmSt_Correl
                                 For m = 0 To n - 1
                                     xave = xave + rank1(m)
                                     yave = yave + rank2(m)
-                                    xave2 = xave2 + CDbl(rank1(m)) ^ 2
-                                    yave2 = yave2 + CDbl(rank2(m)) ^ 2
+                                    xave2 = xave2 + rank1(m) ^ 2
+                                    yave2 = yave2 + rank2(m) ^ 2
                                     xyave = xyave + rank1(m) * rank2(m)
                                 Next m
 
@@ -572,8 +572,8 @@ Partial Friend Class frmSt_Correl
                             For m = 0 To k - 1
                                 xave = xave + rank1(m)
                                 yave = yave + rank2(m)
-                                xave2 = xave2 + CDbl(rank1(m)) ^ 2
-                                yave2 = yave2 + CDbl(rank2(m)) ^ 2
+                                xave2 = xave2 + rank1(m) ^ 2
+                                yave2 = yave2 + rank2(m) ^ 2
                                 xyave = xyave + rank1(m) * rank2(m)
                             Next m
 

@@ -269,8 +269,8 @@ Err1:
             If code = 1 Then
                 GoTo Err1
             End If
-            gs_cat(0) = CType(gs_recnumber(0), Integer)
-            gs_cat(1) = CType(gs_varnumber, Integer)
+            gs_cat(0) = gs_recnumber(0)
+            gs_cat(1) = gs_varnumber
             ReDim gs_catdata(gs_cat(0) - 1, gs_cat(1) - 1)
             Dim m1 As Integer
             For m1 = 0 To gs_cat(0) - 1
@@ -428,7 +428,7 @@ Err1:
                 g_message = "変数を2つ選んで下さい。"
                 GoTo Err1
             End If
-            gno = CType(gs_recnumber(0), Integer)
+            gno = gs_recnumber(0)
             ' The columns are swapped so that gdata column 0 is the response (the value column)
             ' and column 1 is the explanatory first column.
             ReDim gdata(gno - 1, 1)

@@ -40,7 +40,7 @@ Partial Friend Class frmStm_Anova
         For brow = 0 To ivarnumber - 1
             For bcol = 0 To ivarnumber - 1
                 ' The value before the "/" is read with Val, so "12.5/3" gives 12.5.
-                adata(brow, bcol) = CDbl(Val(SLeft(CStr(gs_data(brow, bcol)), InStr(1, CStr(gs_data(brow, bcol)), "/") - 1)))
+                adata(brow, bcol) = Val(SLeft(CStr(gs_data(brow, bcol)), InStr(1, CStr(gs_data(brow, bcol)), "/") - 1))
                 vstr = SRight(CStr(gs_data(brow, bcol)), Len(gs_data(brow, bcol)) - InStr(1, CStr(gs_data(brow, bcol)), "/"))
                 ' A cell whose label is not in the first row keeps the default index 0 and adds to
                 ' treatment 0's sum.

@@ -45,14 +45,10 @@ Public Class frmVolley
 
         ' These -3..3 bounds are the square that set_center divides into grids.
         With g_axisdata
-            Dim xmn As Double = CDbl(-3)
-            Dim xmx As Double = CDbl(3)
-            Dim ymn As Double = CDbl(-3)
-            Dim ymx As Double = CDbl(3)
-            .xmin = xmn
-            .xmax = xmx
-            .ymin = ymn
-            .ymax = ymx
+            .xmin = -3
+            .xmax = 3
+            .ymin = -3
+            .ymax = 3
         End With
 
         Return 0
