@@ -90,7 +90,7 @@ Public Class frmMagnet
         txtProg.Select(0, 0)
         graphdisp = 0
         ' Vacuum permeability 4π×10⁻⁷ H/m; only calc_motion applies it.
-        myu = 0.000001256637061435916  '真空の透磁率(H/m）
+        myu = G_MYU  '真空の透磁率(H/m）
         graphdisp = 0
         '
     End Sub

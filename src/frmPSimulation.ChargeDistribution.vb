@@ -342,7 +342,7 @@ errlabel:
                         If (r1 = 0) Then GoTo errlabel
                         ' Coulomb constant in SI units: potential k·q/r of each point charge at
                         ' the patch centre.
-                        condata(k).v(i, j) = condata(k).v(i, j) + 8.98755194068E+9 * valexp(0, particle(l).charge) / r1
+                        condata(k).v(i, j) = condata(k).v(i, j) + G_PEPS * valexp(0, particle(l).charge) / r1
                     Next l
                     m = setm(k, i, j)
                     ' sumqj holds the external potential at patch m.
@@ -359,7 +359,7 @@ errlabel:
                                 If (r1 >= rmin) Then
 
                                     snm = setm(n, i2, j2)
-                                    smat1(m, snm) = 8.98755194068E+9 / r1
+                                    smat1(m, snm) = G_PEPS / r1
                                 Else
 
                                     suu1 = 0.0#
@@ -383,7 +383,7 @@ errlabel:
                                     snm = setm(n, i2, j2)
                                     ' Dividing by the patch area keeps the entry as potential per
                                     ' unit charge on that patch.
-                                    smat1(m, snm) = 8.98755194068E+9 * suu1 / condata(n).cs(i2, j2)
+                                    smat1(m, snm) = G_PEPS * suu1 / condata(n).cs(i2, j2)
                                 End If
                             Next j2
                         Next i2
@@ -586,7 +586,7 @@ errlabel:
                               (condata(k).x(i, j, 1) - valexp(0, particle(l).x(1))) ^ 2 + _
                               (condata(k).x(i, j, 2) - valexp(0, particle(l).x(2))) ^ 2) ^ 0.5
                         If (r1 = 0) Then GoTo errlabel
-                        condata(k).v(i, j) = condata(k).v(i, j) + 8.98755194068E+9 * valexp(0, particle(l).charge) / r1
+                        condata(k).v(i, j) = condata(k).v(i, j) + G_PEPS * valexp(0, particle(l).charge) / r1
                     Next l
                     For n = 0 To nconductor - 1
                         For i2 = 0 To div1(n) - 1

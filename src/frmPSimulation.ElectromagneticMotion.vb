@@ -95,7 +95,7 @@ Partial Public Class frmPSimulation
                                 ' / d^2 along the unit vector, already divided by the mass to give
                                 ' an acceleration.
                                 r = vp(0) ^ 2 + vp(1) ^ 2 + vp(2) ^ 2
-                                force = 8.98755194068E+9 * pcharge(i) * pcharge(j) / r / pmass(i)
+                                force = G_PEPS * pcharge(i) * pcharge(j) / r / pmass(i)
                                 k2(0, i, k) = k2(0, i, k) + force * vp(k) / r ^ 0.5
                                 ' A negative force means attraction; once its size passes gmax the
                                 ' pair counts as collided and the loops are left at once, so x and
@@ -126,7 +126,7 @@ Partial Public Class frmPSimulation
                                     GoTo L0
                                 End If
                                 For kc = 0 To 2
-                                    force = 8.98755194068E+9 * pcharge(i) * condata(j).ch(k, jk) / r / pmass(i)
+                                    force = G_PEPS * pcharge(i) * condata(j).ch(k, jk) / r / pmass(i)
                                     k2(0, i, kc) = k2(0, i, kc) + force * vp(kc) / r ^ 0.5
                                 Next
                             Next
@@ -194,7 +194,7 @@ Partial Public Class frmPSimulation
                                 Next
                                 For k = 0 To 2
                                     r = vp(0) ^ 2 + vp(1) ^ 2 + vp(2) ^ 2
-                                    force = 8.98755194068E+9 * pcharge(i) * pcharge(j) / r / pmass(i)
+                                    force = G_PEPS * pcharge(i) * pcharge(j) / r / pmass(i)
                                     k2(ik, i, k) = k2(ik, i, k) + force * vp(k) / r ^ 0.5
                                     If -force > gmax Then
                                         elec = 1
@@ -218,7 +218,7 @@ Partial Public Class frmPSimulation
                                         GoTo L0
                                     End If
                                     For kc = 0 To 2
-                                        force = 8.98755194068E+9 * pcharge(i) * condata(j).ch(k, jk) / r / pmass(i)
+                                        force = G_PEPS * pcharge(i) * condata(j).ch(k, jk) / r / pmass(i)
                                         k2(ik, i, kc) = k2(ik, i, kc) + force * vp(kc) / r ^ 0.5
                                     Next
                                 Next
@@ -279,7 +279,7 @@ Partial Public Class frmPSimulation
                             Next
                             For k = 0 To 2
                                 r = vp(0) ^ 2 + vp(1) ^ 2 + vp(2) ^ 2
-                                force = 8.98755194068E+9 * pcharge(i) * pcharge(j) / r / pmass(i)
+                                force = G_PEPS * pcharge(i) * pcharge(j) / r / pmass(i)
                                 k2(3, i, k) = k2(3, i, k) + force * vp(k) / r ^ 0.5
                                 If -force > gmax Then
                                     elec = 1
@@ -303,7 +303,7 @@ Partial Public Class frmPSimulation
                                     GoTo L0
                                 End If
                                 For kc = 0 To 2
-                                    force = 8.98755194068E+9 * pcharge(i) * condata(j).ch(k, jk) / r / pmass(i)
+                                    force = G_PEPS * pcharge(i) * condata(j).ch(k, jk) / r / pmass(i)
                                     k2(3, i, kc) = k2(3, i, kc) + force * vp(kc) / r ^ 0.5
                                 Next
                             Next

@@ -638,7 +638,7 @@ L1:
                     For m = 0 To 2
                         ' Field sum by Coulomb's law: the constant times q times the offset,
                         ' divided by the distance cubed.
-                        dv1(m) = dv1(m) + 8987551940.68 * charge1 * (px1(m) - po2(m)) / po3 ^ 3
+                        dv1(m) = dv1(m) + G_PEPS * charge1 * (px1(m) - po2(m)) / po3 ^ 3
                     Next
                 Next ii
                 'i２についてのループ
@@ -665,7 +665,7 @@ L1:
                                 Exit For
                             End If
                             For m = 0 To 2
-                                dv1(m) = dv1(m) + 8987551940.68 * charge1 * (px1(m) - po2(m)) / po3 ^ 3
+                                dv1(m) = dv1(m) + G_PEPS * charge1 * (px1(m) - po2(m)) / po3 ^ 3
                             Next
                         Next i32
                     Next i31
@@ -713,7 +713,7 @@ L1:
                         Exit For
                     End If
                     For m = 0 To 2
-                        dv1(m) = dv1(m) + 8987551940.68 * charge1 * (px1(m) - po2(m)) / po3 ^ 3
+                        dv1(m) = dv1(m) + G_PEPS * charge1 * (px1(m) - po2(m)) / po3 ^ 3
                     Next
                 Next ii
 
@@ -733,7 +733,7 @@ L1:
                                 Exit For
                             End If
                             For m = 0 To 2
-                                dv1(m) = dv1(m) + 8987551940.68 * charge1 * (px1(m) - po2(m)) / po3 ^ 3
+                                dv1(m) = dv1(m) + G_PEPS * charge1 * (px1(m) - po2(m)) / po3 ^ 3
                             Next
                         Next i32
                     Next i31

@@ -189,9 +189,9 @@ Partial Public Class frmPSimulation
                         ' A particle exactly on an element centre ends the function with result 1
                         ' instead of dividing by zero.
                         If dbe = 0 Then GoTo err11
-                        ' 8.98755194068E+9 is the Coulomb constant 1/(4*pi*eps0) in SI units, so
+                        ' G_PEPS is the Coulomb constant 1/(4*pi*eps0) in SI units, so
                         ' this adds each particle's potential at the element centre.
-                        condata(tk).v(ti, tm) = condata(tk).v(ti, tm) + 8.98755194068E+9 * valexp(0, particle(k).charge) / dbe
+                        condata(tk).v(ti, tm) = condata(tk).v(ti, tm) + G_PEPS * valexp(0, particle(k).charge) / dbe
                     Next k
 
                     ' setm must give every element a distinct index below nd, since that index
@@ -211,7 +211,7 @@ Partial Public Class frmPSimulation
                                     l = setm(k, i, m)
                                     ' Vx(mnu, l) is the potential at element mnu per unit charge
                                     ' on element l.
-                                    Vx(mnu, l) = 8.98755194068E+9 / dbe
+                                    Vx(mnu, l) = G_PEPS / dbe
                                 Else
                                     dbsum = 0
                                     For ig = f_ndiv * i To f_ndiv * (i + 1) - 1
@@ -228,7 +228,7 @@ Partial Public Class frmPSimulation
                                         Next jg
                                     Next ig
                                     l = setm(k, i, m)
-                                    Vx(mnu, l) = 8.98755194068E+9 * dbsum / condata(k).cs(i, m)
+                                    Vx(mnu, l) = G_PEPS * dbsum / condata(k).cs(i, m)
                                 End If
                             Next m
                         Next i
@@ -426,7 +426,7 @@ Partial Public Class frmPSimulation
                     For k = 0 To nparticle - 1
                         dbe = ((condata(tk).x(ti, tm, 0) - valexp(0, particle(k).x(0))) ^ 2 + (condata(tk).x(ti, tm, 1) - valexp(0, particle(k).x(1))) ^ 2 + (condata(tk).x(ti, tm, 2) - valexp(0, particle(k).x(2))) ^ 2) ^ 0.5
                         If dbe = 0 Then GoTo err11
-                        condata(tk).v(ti, tm) = condata(tk).v(ti, tm) + 8.98755194068E+9 * valexp(0, particle(k).charge) / dbe
+                        condata(tk).v(ti, tm) = condata(tk).v(ti, tm) + G_PEPS * valexp(0, particle(k).charge) / dbe
                     Next k
 
                     For k = 0 To nconductor - 1
