@@ -546,14 +546,14 @@ ErrorHandler:
 
         Dim av1(gs_varnumber - 1) As Double
         Dim av2(gs_varnumber - 1) As Double
-        Dim a291 As Double = 0
+        Dim avall As Double = 0
         For i = 0 To gs_varnumber - 1
             av1(i) = 0
             av2(i) = 0
             For j = 0 To gs_varnumber - 1
                 av1(i) = av1(i) + (zz(j, i)) ^ 2.0#
                 av2(i) = av2(i) + (zz(i, j)) ^ 2.0#
-                a291 = a291 + (zz(i, j)) ^ 2.0#
+                avall = avall + (zz(i, j)) ^ 2.0#
             Next j
         Next i
 
@@ -565,7 +565,7 @@ ErrorHandler:
         For i = 0 To gs_varnumber - 1
             For j = 0 To gs_varnumber - 1
                 zz3(i, j) = (av1(j) / gs_varnumber + av2(i) / gs_varnumber _
-                - a291 / gs_varnumber ^ 2.0# - (zz(i, j)) ^ 2.0#) / 2.0#
+                - avall / gs_varnumber ^ 2.0# - (zz(i, j)) ^ 2.0#) / 2.0#
             Next j
         Next i
 

@@ -338,25 +338,25 @@ L1:
 		On Error GoTo L1
 		Dim rtn, ii, rflag As Integer
 		Dim i, j, k, dim0 As Double
-		Dim sedkljc(), rsedkljc() As Double
+		Dim edata(), erank() As Double
 		Dim num As Integer
 		Dim eee(,), qsc(), vl() As Double
 		' Counts ordered off-diagonal pairs, so each pair appears twice; 4 variables give 12.
 		num = gs_varnumber * (gs_varnumber - 1)
-		ReDim sedkljc(num - 1)
-		ReDim rsedkljc(num - 1)
+		ReDim edata(num - 1)
+		ReDim erank(num - 1)
 		ii = 0
 		For i = 0 To gs_varnumber - 1
 			For j = 0 To gs_varnumber - 1
 				If i <> j Then
-					sedkljc(ii) = e(i, j)
+					edata(ii) = e(i, j)
 					ii += 1
 				End If
 			Next j
 		Next i
 
 		'  順位変換
-		rtn = stat_rank(num, sedkljc, rsedkljc, rflag)
+		rtn = stat_rank(num, edata, erank, rflag)
 		If rtn >= 1 Then GoTo L1
 
 		ReDim eee(gs_varnumber - 1, gs_varnumber - 1)
@@ -400,11 +400,11 @@ L1:
 			q2 = 0
 			qp = 0
 			For j = 0 To num - 1
-				pbar = pbar + rsedkljc(j)
+				pbar = pbar + erank(j)
 				qbar = qbar + vl(j)
-				p2 = p2 + rsedkljc(j) ^ 2
+				p2 = p2 + erank(j) ^ 2
 				q2 = q2 + vl(j) ^ 2
-				qp = qp + rsedkljc(j) * vl(j)
+				qp = qp + erank(j) * vl(j)
 			Next j
 
 			pbar = pbar / num
