@@ -249,8 +249,8 @@ Partial Friend Class frmResultGraph
                             mygy1 = CType(ydmin * yratio, Single)
                             mygx2 = CType(xdmax * xratio, Single)
                             mygy2 = CType(ydmax * yratio, Single)
-                            Dim mygy11 As Double = CType(ydmin5 * yratio, Double)
-                            mygy22 = CType(ydmax5 * yratio, Double)
+                            Dim mygy11 As Double = ydmin5 * yratio
+                            mygy22 = ydmax5 * yratio
                             Dim points(3) As Point
                             points(0) = New Point(CType(mygx1, Integer), CType(mygy1, Integer))
                             points(1) = New Point(CType(mygx2, Integer), CType(mygy2, Integer))
@@ -299,8 +299,8 @@ Partial Friend Class frmResultGraph
                             mygy1 = CType(ydmin * yratio, Single)
                             mygx2 = CType(xdmax * xratio, Single)
                             mygy2 = CType(ydmax * yratio, Single)
-                            Dim mygy11 As Double = CType(ydmin5 * yratio, Double)
-                            mygy22 = CType(ydmax5 * yratio, Double)
+                            Dim mygy11 As Double = ydmin5 * yratio
+                            mygy22 = ydmax5 * yratio
                             Dim points(3) As Point
                             points(0) = New Point(CType(mygx1, Integer), CType(mygy1, Integer))
                             points(1) = New Point(CType(mygx2, Integer), CType(mygy2, Integer))
