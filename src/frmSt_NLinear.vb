@@ -191,13 +191,13 @@ Public Class frmSt_NLinear
             ReDim org_varname(gs_varnumber - 1)
 
             Dim maxx, maxy, minx, sumy As Double
-            maxx = 0.0#
+            maxy = 0.0#
             minx = 10 ^ 10 : sumy = 0.0#
             For i = 0 To gs_recnumber(0) - 1
-                ' maxx is the largest target (column 0) and becomes the start for a. maxy and minx
-                ' are the largest and smallest x (column 1); maxy starts at 0.
-                If maxx < gs_data(i, 0) Then maxx = gs_data(i, 0)
-                If maxy < gs_data(i, 1) Then maxy = gs_data(i, 1)
+                ' maxy is the largest target (column 0) and becomes the start for a. maxx and minx
+                ' are the largest and smallest x (column 1); maxx starts at 0.
+                If maxy < gs_data(i, 0) Then maxy = gs_data(i, 0)
+                If maxx < gs_data(i, 1) Then maxx = gs_data(i, 1)
                 If minx > gs_data(i, 1) Then minx = gs_data(i, 1)
                 sumy = sumy + gs_data(i, 1)
             Next i
@@ -211,7 +211,7 @@ Public Class frmSt_NLinear
             spar(0) = "A" : spar(1) = "B" : spar(2) = "C"
             ' b starts at 4 over the x range, so exp(-b*range) is about e^-4 = 0.018 and the curve
             ' reaches about 98% of a across the data. c starts at 0.9 times the smallest x.
-            breg(0) = maxx : breg(1) = 4 / (maxy - minx) : breg(2) = 0.9 * minx
+            breg(0) = maxy : breg(1) = 4 / (maxx - minx) : breg(2) = 0.9 * minx
             ' This model skips the random search; set_solver starts directly from these values.
             ret = set_solver(seq, 3, spar, breg)
             If ret = 1 Then GoTo err_Renamed
