@@ -400,37 +400,32 @@ errhandle:
                             color = valexp(0, ans)
                             g_3Dgraphdata(ndisp + 1, 2) = color
                         Else
-                            ' Image and palette colours are written only on the frame with tim =
-                            ' 0. Later frames leave column 2 as that row already holds, which
-                            ' stays right only while the rows ahead of this surface keep their
-                            ' count.
-                            If tim = 0 Then
-                                sxmode = funcz(i).imode
-                                ' An index beyond the loaded images falls back to a palette colour
-                                ' instead of a pixel.
-                                If Math.Abs(sxmode) > g_maximage Then
-                                    color = color_to_int(g_color(Math.Abs(sxmode + 8) Mod 16))
-                                Else
-                                    If sxmode > 0 Then
-                                        nx = g_image(sxmode - 1).Width
-                                        ny = g_image(sxmode - 1).Height
-                                        ' A positive imode maps grid column j to image x and row k
-                                        ' to image y counted from the bottom. Example: div 10 with
-                                        ' a 100 pixel high image gives pixel row 90 for k = 0.
-                                        n = Int(j / div * nx)
-                                        n2 = Int((div - k - 1) / div * ny)
-                                    ElseIf sxmode < 0 Then
-                                        nx = g_image(Math.Abs(sxmode) - 1).Width
-                                        ny = g_image(Math.Abs(sxmode) - 1).Height
-                                        ' A negative imode swaps the roles of j and k, turning the
-                                        ' image a quarter turn over the grid.
-                                        n = Int(k / div * nx)
-                                        n2 = Int((div - j - 1) / div * ny)
-                                    End If
-                                    color = color_to_int(g_image(Math.Abs(sxmode) - 1).GetPixel(n, n2))
+                            ' Image and palette colours are written on every frame.
+                            sxmode = funcz(i).imode
+                            ' An index beyond the loaded images falls back to a palette colour
+                            ' instead of a pixel.
+                            If Math.Abs(sxmode) > g_maximage Then
+                                color = color_to_int(g_color(Math.Abs(sxmode + 8) Mod 16))
+                            Else
+                                If sxmode > 0 Then
+                                    nx = g_image(sxmode - 1).Width
+                                    ny = g_image(sxmode - 1).Height
+                                    ' A positive imode maps grid column j to image x and row k
+                                    ' to image y counted from the bottom. Example: div 10 with
+                                    ' a 100 pixel high image gives pixel row 90 for k = 0.
+                                    n = Int(j / div * nx)
+                                    n2 = Int((div - k - 1) / div * ny)
+                                ElseIf sxmode < 0 Then
+                                    nx = g_image(Math.Abs(sxmode) - 1).Width
+                                    ny = g_image(Math.Abs(sxmode) - 1).Height
+                                    ' A negative imode swaps the roles of j and k, turning the
+                                    ' image a quarter turn over the grid.
+                                    n = Int(k / div * nx)
+                                    n2 = Int((div - j - 1) / div * ny)
                                 End If
-                                g_3Dgraphdata(ndisp + 1, 2) = color
+                                color = color_to_int(g_image(Math.Abs(sxmode) - 1).GetPixel(n, n2))
                             End If
+                            g_3Dgraphdata(ndisp + 1, 2) = color
                         End If
 
                         xyz(0) = p1

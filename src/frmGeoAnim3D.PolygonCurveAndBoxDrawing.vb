@@ -433,36 +433,33 @@ evrr:
                             colptr = CInt(valexp(0, buf))
                             g_3Dgraphdata(ndisp + 1, 2) = colptr
                         Else
-                            ' Image colours are sampled only when tim is exactly 0. At other times
-                            ' this function does not write column 2 of the row.
-                            If tim = 0 Then
-                                iimage = param2(i).imode
-                                ' An index beyond g_maximage uses the palette entry Abs(imode + 8)
-                                ' Mod 16. Example: imode = 20 gives 28 Mod 16 = 12.
-                                If Abs(iimage) > g_maximage Then
-                                    colptr = color_to_int(g_color(Abs(iimage + 8) Mod 16))
-                                Else
-                                    ' A positive imode reads image imode-1 with U across the width
-                                    ' and V down the height. A negative imode reads image
-                                    ' |imode|-1 with the axes swapped.
-                                    If iimage > 0 Then
-                                        pixbmp = g_image(iimage - 1).Width
-                                        l = g_image(iimage - 1).Height
-                                        ' Example: width 200, div1 = 10 and j = 3 give x = 60.
-                                        ' Since j < div1, x always stays below the width.
-                                        x = Int(j / div1 * pixbmp)
-                                        y = Int(k / div2 * l)
-                                    ElseIf iimage < 0 Then
-                                        pixbmp = g_image(Abs(iimage) - 1).Width
-                                        l = g_image(Abs(iimage) - 1).Height
-                                        x = Int(k / div2 * pixbmp)
-                                        y = Int(j / div1 * l)
-                                    End If
-                                    colptr = color_to_int(g_image(Abs(iimage) - 1).GetPixel(x, y))
+                            ' Image colours are sampled on every frame.
+                            iimage = param2(i).imode
+                            ' An index beyond g_maximage uses the palette entry Abs(imode + 8)
+                            ' Mod 16. Example: imode = 20 gives 28 Mod 16 = 12.
+                            If Abs(iimage) > g_maximage Then
+                                colptr = color_to_int(g_color(Abs(iimage + 8) Mod 16))
+                            Else
+                                ' A positive imode reads image imode-1 with U across the width
+                                ' and V down the height. A negative imode reads image
+                                ' |imode|-1 with the axes swapped.
+                                If iimage > 0 Then
+                                    pixbmp = g_image(iimage - 1).Width
+                                    l = g_image(iimage - 1).Height
+                                    ' Example: width 200, div1 = 10 and j = 3 give x = 60.
+                                    ' Since j < div1, x always stays below the width.
+                                    x = Int(j / div1 * pixbmp)
+                                    y = Int(k / div2 * l)
+                                ElseIf iimage < 0 Then
+                                    pixbmp = g_image(Abs(iimage) - 1).Width
+                                    l = g_image(Abs(iimage) - 1).Height
+                                    x = Int(k / div2 * pixbmp)
+                                    y = Int(j / div1 * l)
                                 End If
-
-                                g_3Dgraphdata(ndisp + 1, 2) = colptr
+                                colptr = color_to_int(g_image(Abs(iimage) - 1).GetPixel(x, y))
                             End If
+
+                            g_3Dgraphdata(ndisp + 1, 2) = colptr
                         End If
                         g_3Dgraphdata(ndisp + 1, 1) = 4
                         g_3Dgraphdata(ndisp + 1, 3) = v00(0)

@@ -458,36 +458,33 @@ ErrorExit:
                             sx1 = set_param(sx1, 1, st5, rtmp2)
                             g_3Dgraphdata(ndisp + 1, 2) = CInt(valexp(0, sx1))
                         Else
-                            ' Image colours are looked up only when tim is 0. On every other
-                            ' frame, column 2 of this row is not written here.
-                            If tim = 0 Then
-                                imd = spher(k).imode
-                                ' An image number beyond g_maximage picks a colour from g_color by
-                                ' (imode+8) Mod 16.
-                                If Abs(imd) > g_maximage Then
-                                    icol = color_to_int(g_color(Abs(imd + 8) Mod 16))
+                            ' Image colours are looked up on every frame.
+                            imd = spher(k).imode
+                            ' An image number beyond g_maximage picks a colour from g_color by
+                            ' (imode+8) Mod 16.
+                            If Abs(imd) > g_maximage Then
+                                icol = color_to_int(g_color(Abs(imd + 8) Mod 16))
+                            Else
+                                If imd > 0 Then
+                                    iw = g_image(Abs(imd) - 1).Width
+                                    ih = g_image(Abs(imd) - 1).Height
+                                    ' A positive imode maps the azimuth to the image x and the
+                                    ' polar angle to y. A negative imode swaps them. i/tdiv
+                                    ' and j/pdiv stay below 1, so pixels stay inside the
+                                    ' image. For example, pdiv 8, width 64 and j 3 give ix 24.
+                                    ix = CInt(Int(j / pdiv * iw))
+                                    iy = CInt(Int(i / tdiv * ih))
                                 Else
-                                    If imd > 0 Then
+                                    If imd < 0 Then
                                         iw = g_image(Abs(imd) - 1).Width
                                         ih = g_image(Abs(imd) - 1).Height
-                                        ' A positive imode maps the azimuth to the image x and the
-                                        ' polar angle to y. A negative imode swaps them. i/tdiv
-                                        ' and j/pdiv stay below 1, so pixels stay inside the
-                                        ' image. For example, pdiv 8, width 64 and j 3 give ix 24.
-                                        ix = CInt(Int(j / pdiv * iw))
-                                        iy = CInt(Int(i / tdiv * ih))
-                                    Else
-                                        If imd < 0 Then
-                                            iw = g_image(Abs(imd) - 1).Width
-                                            ih = g_image(Abs(imd) - 1).Height
-                                            ix = CInt(Int(i / tdiv * iw))
-                                            iy = CInt(Int(j / pdiv * ih))
-                                        End If
+                                        ix = CInt(Int(i / tdiv * iw))
+                                        iy = CInt(Int(j / pdiv * ih))
                                     End If
-                                    icol = color_to_int(g_image(Abs(imd) - 1).GetPixel(ix, iy))
                                 End If
-                                g_3Dgraphdata(ndisp + 1, 2) = icol
+                                icol = color_to_int(g_image(Abs(imd) - 1).GetPixel(ix, iy))
                             End If
+                            g_3Dgraphdata(ndisp + 1, 2) = icol
                         End If
                         ' The four corners go (th1,fai), (th1+dth,fai), (th1+dth,fai+dfai),
                         ' (th1,fai+dfai). Quads touching a pole have two equal corners.

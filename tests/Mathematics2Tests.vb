@@ -253,6 +253,18 @@ Public Class Mathematics2Tests
                     d = g_3Dgraphdata
                     Assert.Equal({-1.0, 255, 0, 0.2, 2.0}, {CDbl(d(1, 1)), CDbl(d(1, 2)), CDbl(d(1, 5)), Math.Round(CDbl(d(1, 6)), 4), Math.Round(Math.Sqrt(CDbl(d(1, 3)) ^ 2 + CDbl(d(1, 4)) ^ 2), 4)})
                     g_frmGeoAnim3D.cmdStop.PerformClick()
+                    ' a sphere, function and surface of one quad each, coloured image20 (no such image: palette
+                    ' colour (20 + 8) Mod 16 = 12, red = &HFF0000), that start at time 0.5 get their colour once
+                    ' they show
+                    g_frmGeoAnim3D.txtProg.Text = String.Join(vbCrLf, "ball(0,0,0),0.2,&Hff", "starttime 0.5", "spher(0,0,0),1,image20,0,0,0,1,1", "func z=0,image20,-1,-1,1,1,1", "param2(u,v,0),image20,1,1")
+                    g_frmGeoAnim3D.cmdRep.PerformClick()
+                    For i = 1 To 40
+                        Application.DoEvents()
+                        Threading.Thread.Sleep(50)
+                    Next
+                    d = g_3Dgraphdata
+                    Assert.Equal({4.0, 16711680, 4, 16711680, 4, 16711680}, {CDbl(d(2, 1)), CDbl(d(2, 2)), CDbl(d(3, 1)), CDbl(d(3, 2)), CDbl(d(4, 1)), CDbl(d(4, 2))})
+                    g_frmGeoAnim3D.cmdStop.PerformClick()
                 End Sub)
         Assert.Empty(App.Messages)
         ' The image chosen for the animation stays after a reset that is not confirmed.
