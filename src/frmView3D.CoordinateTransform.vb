@@ -499,9 +499,9 @@ ErrorHandler:
                 mp(k).c = model(i).mp(j).c
                 mp(k).trans = 1
 
-                ' gp holds exactly l points, from 0 to l-1.
-                ReDim mp(k).gp(l - 1)
-                For x = 0 To l - 1
+                ' gp holds setno(l) points, as set_multimodel3D read them: one for a sphere.
+                ReDim mp(k).gp(setno(l) - 1)
+                For x = 0 To setno(l) - 1
                     mp(k).gp(x).x1 = point(i).x1 + (model(i).mp(j).gp(x).x1 - multimed(i, 0)) / multirmax(i) * model(i).size
                     mp(k).gp(x).x2 = point(i).x2 + (model(i).mp(j).gp(x).x2 - multimed(i, 1)) / multirmax(i) * model(i).size
                     mp(k).gp(x).x3 = point(i).x3 + (model(i).mp(j).gp(x).x3 - multimed(i, 2)) / multirmax(i) * model(i).size

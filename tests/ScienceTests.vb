@@ -75,6 +75,15 @@ Public Class ScienceTests
                     ' Face 2 is 1-2-4: three corners, the last at point 4 = (0, 0, 2).
                     Assert.Equal({2, 3, 0, 0, 2}, {g_3Dgraphrow, Cell3D(2, 1), Cell3D(2, 9), Cell3D(2, 10), Cell3D(2, 11)})
                     Assert.True(g_frmView3D.Visible)
+                    ' 複数モデル: one model of size 2 holding a sphere (type -1, one point) and a line (type 2)
+                    ' from (0, 0, 0) to (1, 1, 1); the line is drawn
+                    App.TypeSheet(New String(,) {{"", "type", "color", "x1", "y1", "z1", "x2", "y2", "z2"}, {"1", "-1", "255", "0", "0", "0", "", "", ""}, {"2", "2", "255", "0", "0", "0", "1", "1", "1"}})
+                    g_frmModel3D.chkMulti.Checked = True
+                    g_frmModel3D.txtData.Text = CStr(g_grid(g_currentpage, 0, 0)) & ",2,0" & vbCrLf
+                    g_frmModel3D.cmdDisp.PerformClick()
+                    g_frmView3D.M_E_Copy.PerformClick()
+                    Dim shown = DirectCast(g_frmView3D.pctGraph.Image, Drawing.Bitmap), back = shown.GetPixel(0, 0)
+                    Assert.Contains(Enumerable.Range(0, shown.Width * shown.Height), Function(p) shown.GetPixel(p Mod shown.Width, p \ shown.Width) <> back)
                 End Sub)
     End Sub
 
