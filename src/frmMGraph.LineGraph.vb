@@ -88,6 +88,12 @@ Partial Public Class frmMGraph
         For i = 0 To v_stop - 1
             c_gyminp(i) = zymin(i)
             c_gymaxp(i) = zymax(i)
+            ' A scale with no span, such as that of a constant series, is opened by 1 each way, so
+            ' the values run through the middle of the band.
+            If c_gymaxp(i) = c_gyminp(i) Then
+                c_gyminp(i) = c_gyminp(i) - 1
+                c_gymaxp(i) = c_gymaxp(i) + 1
+            End If
             zymin2(i) = c_gyminp(i) - (c_gymaxp(i) - c_gyminp(i)) * 0.1
             zymax2(i) = c_gymaxp(i) + (c_gymaxp(i) - c_gyminp(i)) * 0.1
         Next i
@@ -170,8 +176,7 @@ Partial Public Class frmMGraph
                         ' A value is mapped into the middle 80% of its band, leaving a 10% margin
                         ' above and below. Screen y grows downward, so the scale minimum sits
                         ' lowest. Example: band 100 to 200 with a scale of 0 to 10 puts 5 at 200 -
-                        ' 10 - 0.5 * 80 = 150. The divisor is zero when a variable's max equals
-                        ' its min.
+                        ' 10 - 0.5 * 80 = 150.
                         y = gymaxp(i) - (gymaxp(i) - gyminp(i)) * 0.1 - (v1 - c_gyminp(i)) / (c_gymaxp(i) - c_gyminp(i)) * (gymaxp(i) - gyminp(i)) * 0.8
                         yy2 = gymaxp(i) - (gymaxp(i) - gyminp(i)) * 0.1 - (v2 - c_gyminp(i)) / (c_gymaxp(i) - c_gyminp(i)) * (gymaxp(i) - gyminp(i)) * 0.8
                         mygx1 = x * xratio : mygy1 = y * yratio

@@ -368,6 +368,19 @@ Public Class ScienceTests
                     ' mean 40/21 = 1.9048, population sd sqrt(120/21 - (40/21)^2) = 1.4444.
                     Assert.Equal({"5", "15", "10.0000", "21", "0", "4", "1.9048", "1.4444"}, Enumerable.Range(0, 8).Select(Function(r) App.ResultCell(r, 0)).ToArray())
                 End Sub)
+        Dim marked As New List(Of Double)
+        App.Run(Sub()
+                    draw(40, Function(r) 3)
+                    g_frmMGraph.M_E_Copy.PerformClick()
+                    Dim picture = DirectCast(g_frmMGraph.pctGraph.Image, Drawing.Bitmap)
+                    ' the column at x = 700 of 1000, from just below the frame's top (50) to just above its bottom (920)
+                    For y = CInt(picture.Height * 0.06) To CInt(picture.Height * 0.91)
+                        If picture.GetPixel(CInt(picture.Width * 0.7), y).ToArgb() <> Drawing.Color.White.ToArgb() Then marked.Add(1000 * y / picture.Height)
+                    Next
+                End Sub)
+        ' a constant series is a flat line through the middle of its band, at y = (50 + 920) / 2 = 485
+        Assert.NotEmpty(marked)
+        Assert.All(marked, Sub(y) Assert.InRange(y, 480, 490))
         Dim shown = ""
         App.Run(Sub()
                     draw(10, Function(r) r Mod 3)
