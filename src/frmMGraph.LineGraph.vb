@@ -278,9 +278,9 @@ Partial Public Class frmMGraph
                     x = gxminp(i) + kk * (gxmaxp(i) - gxminp(i)) / 10
                     mygx1 = x * xratio : mygy1 = y * yratio
                     mygx2 = x * xratio : mygy2 = (y + 10 * kx) * yratio
-                    ' kk indexes xdata directly from 0 to 10, so xdata needs at least eleven
-                    ' entries.
-                    If (xdata(kk) <> -9.99999999E+99) Then
+                    ' kk indexes xdata directly from 0 to 10. With fewer than eleven records the
+                    ' ticks past the last one are drawn without the check.
+                    If (kk > UBound(xdata) OrElse xdata(kk) <> -9.99999999E+99) Then
                         gimage.DrawLine(mypen, mygx1, mygy1, mygx2, mygy2)
                     End If
                 Next kk
@@ -319,7 +319,7 @@ Partial Public Class frmMGraph
         mypen.Color = Color.Black
         mysbrush.Color = Color.Black
         For kk = 0 To 10 Step 5
-            If (xdata(kk) <> -9.99999999E+99) Then
+            If (kk > UBound(xdata) OrElse xdata(kk) <> -9.99999999E+99) Then
                 ' Labels are placed at 0%, 50% and 100% of the range, interpolated linearly
                 ' between tdata(startno) and tdata(stopno). Example: 2.0 to 12.0 gives 7.000 at kk
                 ' = 5.

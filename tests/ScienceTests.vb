@@ -382,13 +382,19 @@ Public Class ScienceTests
         Assert.NotEmpty(marked)
         Assert.All(marked, Sub(y) Assert.InRange(y, 480, 490))
         Dim shown = ""
+        Dim named = False
         App.Run(Sub()
                     draw(10, Function(r) r Mod 3)
                     shown = g_frmMGraph.txtDispNo.Text
+                    g_frmMGraph.M_E_Copy.PerformClick()
+                    Dim picture = DirectCast(g_frmMGraph.pctGraph.Image, Drawing.Bitmap)
+                    ' the series' name, drawn last, right of the frame (x = 900 of 1000) at 0.4 of the band's height
+                    named = Enumerable.Range(CInt(picture.Width * 0.91), picture.Width - CInt(picture.Width * 0.91)).Any(Function(x) picture.GetPixel(x, CInt(picture.Height * 0.398)).ToArgb() <> Drawing.Color.White.ToArgb())
                 End Sub)
-        ' ten samples, fewer than the 21 that the time-axis check reads, are drawn all the same
+        ' ten samples, fewer than the 21 that the time-axis check reads, are drawn all the same, and to the end
         Assert.All(App.Messages, Sub(m) Assert.Equal("編集中のグリッドデータを保存しますか？", m))
         Assert.Equal("10", shown)
+        Assert.True(named)
     End Sub
     <Fact>
     Public Sub InterpolationQuadraticSplinePassesThroughEveryDataPoint()
