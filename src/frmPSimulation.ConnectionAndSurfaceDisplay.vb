@@ -394,37 +394,33 @@ errexit:
                             nj = CInt(valexp(0, r))
                             g_3Dgraphdata(ndisp + 1, 2) = nj
                         Else
-                            ' Image colours are only written when TIME is exactly 0. On later
-                            ' steps column 2 keeps whatever that row already holds, so these
-                            ' colours rely on the surface filling the same rows as in that frame.
-                            If tim = 0.0# Then
-                                m = funcz(na).imode
-                                ' An imode whose size is above g_maximage takes a colour from
-                                ' g_color instead, at index (|imode + 8|) mod 16.
-                                If Abs(m) > g_maximage Then
-                                    nj = color_to_int(g_color((Abs(m + 8)) Mod 16I))
-                                Else
-                                    ' A positive imode samples image imode - 1, with i running
-                                    ' across and j running up from the bottom. A negative one uses
-                                    ' image |imode| - 1 with the axes swapped. The / is floating
-                                    ' division, so i 3 of 10 on a 200-pixel-wide image gives
-                                    ' column 60. Indices stay below the width and height because i
-                                    ' and j stop at div - 1.
-                                    If m > 0 Then
-                                        ra = g_image(m - 1I).Width
-                                        sa = g_image(m - 1I).Height
-                                        ga = Int(i / ni * ra)
-                                        gb = Int((ni - j - 1I) / ni * sa)
-                                    ElseIf m < 0 Then
-                                        ra = g_image(Abs(m) - 1I).Width
-                                        sa = g_image(Abs(m) - 1I).Height
-                                        ga = Int(j / ni * ra)
-                                        gb = Int((ni - i - 1I) / ni * sa)
-                                    End If
-                                    nj = color_to_int(g_image(Abs(m) - 1I).GetPixel(ga, gb))
+                            ' Image colours are written on every frame.
+                            m = funcz(na).imode
+                            ' An imode whose size is above g_maximage takes a colour from
+                            ' g_color instead, at index (|imode + 8|) mod 16.
+                            If Abs(m) > g_maximage Then
+                                nj = color_to_int(g_color((Abs(m + 8)) Mod 16I))
+                            Else
+                                ' A positive imode samples image imode - 1, with i running
+                                ' across and j running up from the bottom. A negative one uses
+                                ' image |imode| - 1 with the axes swapped. The / is floating
+                                ' division, so i 3 of 10 on a 200-pixel-wide image gives
+                                ' column 60. Indices stay below the width and height because i
+                                ' and j stop at div - 1.
+                                If m > 0 Then
+                                    ra = g_image(m - 1I).Width
+                                    sa = g_image(m - 1I).Height
+                                    ga = Int(i / ni * ra)
+                                    gb = Int((ni - j - 1I) / ni * sa)
+                                ElseIf m < 0 Then
+                                    ra = g_image(Abs(m) - 1I).Width
+                                    sa = g_image(Abs(m) - 1I).Height
+                                    ga = Int(j / ni * ra)
+                                    gb = Int((ni - i - 1I) / ni * sa)
                                 End If
-                                g_3Dgraphdata(ndisp + 1, 2) = nj
+                                nj = color_to_int(g_image(Abs(m) - 1I).GetPixel(ga, gb))
                             End If
+                            g_3Dgraphdata(ndisp + 1, 2) = nj
                         End If
                         ' Corners go (t0,t1), (t2_0,t1), (t2_0,t2_1), (t0,t2_1). This walks round
                         ' the cell, so the quad does not cross itself.

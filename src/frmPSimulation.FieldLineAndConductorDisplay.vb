@@ -93,42 +93,39 @@ Partial Public Class frmPSimulation
                             icol = CInt(Mutil.valexp(0, ss2))
                             g_3Dgraphdata(ndisp + 1, 2) = icol
                         Else
-                            ' Image colours are sampled only when tim is 0; at other steps this
-                            ' branch leaves column 2 as it was.
-                            If tim = 0 Then
-                                Dim n, m As Integer
-                                n = param2(c).imode
+                            ' Image colours are sampled on every frame.
+                            Dim n, m As Integer
+                            n = param2(c).imode
 
-                                If Abs(n) > Main.g_maximage Then
-                                    ' An index beyond the image count falls back to one of 16
-                                    ' palette colours: n = 20 gives Abs(28) Mod 16 = 12, and n =
-                                    ' -20 gives Abs(-12) Mod 16 = 12.
-                                    icol = Main.color_to_int(Main.g_color(Abs(n + 8) Mod 16))
-                                    g_3Dgraphdata(ndisp + 1, 2) = icol
-                                Else
+                            If Abs(n) > Main.g_maximage Then
+                                ' An index beyond the image count falls back to one of 16
+                                ' palette colours: n = 20 gives Abs(28) Mod 16 = 12, and n =
+                                ' -20 gives Abs(-12) Mod 16 = 12.
+                                icol = Main.color_to_int(Main.g_color(Abs(n + 8) Mod 16))
+                                g_3Dgraphdata(ndisp + 1, 2) = icol
+                            Else
 
-                                    Dim w, h0 As Integer
-                                    If n > 0 Then
-                                        w = g_image(n - 1).Width
-                                        h0 = g_image(n - 1).Height
-                                        ' A positive n maps U across the image width and V down
-                                        ' its height. Because f < id2, the pixel stays in range: f
-                                        ' = 3, id2 = 10 and w = 200 give x = 60.
-                                        xx = Int(f / id2 * w)
-                                        m = Int(h / id3 * h0)
-                                    ElseIf n < 0 Then
-                                        ' A negative n uses image Abs(n) - 1 transposed, with V
-                                        ' running across the width and U down the height.
-                                        w = g_image(Abs(n) - 1).Width
-                                        h0 = g_image(Abs(n) - 1).Height
-                                        xx = Int(h / id3 * w)
-                                        m = Int(f / id2 * h0)
-                                    End If
-                                    icol = Main.color_to_int(g_image(Abs(n) - 1).GetPixel(xx, m))
-
-                                    g_3Dgraphdata(ndisp + 1, 2) = icol
-
+                                Dim w, h0 As Integer
+                                If n > 0 Then
+                                    w = g_image(n - 1).Width
+                                    h0 = g_image(n - 1).Height
+                                    ' A positive n maps U across the image width and V down
+                                    ' its height. Because f < id2, the pixel stays in range: f
+                                    ' = 3, id2 = 10 and w = 200 give x = 60.
+                                    xx = Int(f / id2 * w)
+                                    m = Int(h / id3 * h0)
+                                ElseIf n < 0 Then
+                                    ' A negative n uses image Abs(n) - 1 transposed, with V
+                                    ' running across the width and U down the height.
+                                    w = g_image(Abs(n) - 1).Width
+                                    h0 = g_image(Abs(n) - 1).Height
+                                    xx = Int(h / id3 * w)
+                                    m = Int(f / id2 * h0)
                                 End If
+                                icol = Main.color_to_int(g_image(Abs(n) - 1).GetPixel(xx, m))
+
+                                g_3Dgraphdata(ndisp + 1, 2) = icol
+
                             End If
                         End If
 

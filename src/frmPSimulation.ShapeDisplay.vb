@@ -97,39 +97,36 @@ Partial Public Class frmPSimulation
                             st = set_param(st, 1, csn, csv)
                             g_3Dgraphdata(ndisp + 1, 2) = CType(valexp(0, st), Integer)
                         Else
-                            ' Texture colour is written only when tim is exactly 0. At any other
-                            ' time this branch leaves column 2 of the row as it was.
-                            If tim = 0 Then
-                                Dim zxi, zyi, zxs, zys, zc As Integer
-                                zc = spher(i).imode
-                                If Abs(zc) > g_maximage Then
-                                    ' An imode whose magnitude exceeds g_maximage selects a solid
-                                    ' colour from g_color instead of an image. The Mod 16 keeps
-                                    ' that index in 0 to 15 for either sign.
-                                    zc = color_to_int(g_color(Abs(zc + 8) Mod 16))
-                                Else
-                                    ' Positive imode maps image imode-1 with azimuth step k along
-                                    ' its width and polar step j along its height. Negative imode
-                                    ' uses image -imode-1 with the two axes swapped. Because k <
-                                    ' pdiv and j < tdiv, the pixel index stays below the image
-                                    ' size: k = 9, pdiv = 36 and width 200 give column 50.
-                                    If zc > 0 Then
-                                        zxs = g_image(zc - 1).Width
-                                        zys = g_image(zc - 1).Height
-                                        zxi = Int(k / pdiv * zxs)
-                                        zyi = Int(j / tdiv * zys)
-                                    ElseIf zc < 0 Then
-                                        zxs = g_image(Abs(zc) - 1).Width
-                                        zys = g_image(Abs(zc) - 1).Height
+                            ' Texture colour is written on every frame.
+                            Dim zxi, zyi, zxs, zys, zc As Integer
+                            zc = spher(i).imode
+                            If Abs(zc) > g_maximage Then
+                                ' An imode whose magnitude exceeds g_maximage selects a solid
+                                ' colour from g_color instead of an image. The Mod 16 keeps
+                                ' that index in 0 to 15 for either sign.
+                                zc = color_to_int(g_color(Abs(zc + 8) Mod 16))
+                            Else
+                                ' Positive imode maps image imode-1 with azimuth step k along
+                                ' its width and polar step j along its height. Negative imode
+                                ' uses image -imode-1 with the two axes swapped. Because k <
+                                ' pdiv and j < tdiv, the pixel index stays below the image
+                                ' size: k = 9, pdiv = 36 and width 200 give column 50.
+                                If zc > 0 Then
+                                    zxs = g_image(zc - 1).Width
+                                    zys = g_image(zc - 1).Height
+                                    zxi = Int(k / pdiv * zxs)
+                                    zyi = Int(j / tdiv * zys)
+                                ElseIf zc < 0 Then
+                                    zxs = g_image(Abs(zc) - 1).Width
+                                    zys = g_image(Abs(zc) - 1).Height
 
-                                        zxi = Int(j / tdiv * zxs)
-                                        zyi = Int(k / pdiv * zys)
-                                    End If
-
-                                    zc = color_to_int(g_image(Abs(zc) - 1).GetPixel(zxi, zyi))
+                                    zxi = Int(j / tdiv * zxs)
+                                    zyi = Int(k / pdiv * zys)
                                 End If
-                                g_3Dgraphdata(ndisp + 1, 2) = zc
+
+                                zc = color_to_int(g_image(Abs(zc) - 1).GetPixel(zxi, zyi))
                             End If
+                            g_3Dgraphdata(ndisp + 1, 2) = zc
                         End If
 
                         ' Each cell becomes one quad with corners (theta, phi), (theta+dt, phi),

@@ -337,6 +337,14 @@ Public Class ScienceTests
                     ' Each tick moves the ball to where the particle is at the new time.
                     Assert.Equal(CDbl(App.Member(p, "tim")), Cell3D(1, 3), 6)
                 End Sub)
+        App.Run(Sub()
+                    ' A sphere, function and surface of one quad each, coloured image20 (no such image: palette
+                    ' colour (20 + 8) Mod 16 = 12, red = &HFF0000), that start at time 0.1 get their colour once
+                    ' they show.
+                    Dim p = play(String.Join(vbCrLf, "ball (0,0,0), 0.2, 255", "starttime 0.1", "spher (0,0,0),1,image20,0,0,0,1,1", "funcz=0,image20,-1,-1,1,1,1", "param2 (u,v,0),image20,1,1"), Function(sim) CDbl(App.Member(sim, "tim")) < 0.25)
+                    p.cmdStop.PerformClick()
+                    Assert.Equal({4, 16711680, 4, 16711680, 4, 16711680}, {Cell3D(2, 1), Cell3D(2, 2), Cell3D(3, 1), Cell3D(3, 2), Cell3D(4, 1), Cell3D(4, 2)})
+                End Sub)
     End Sub
 
     <Fact>
