@@ -932,7 +932,7 @@ L2:
 					distvar = -9.99999999E+99
 				Else
 					distmean = skew0 / (skew0 - 2)
-					distvar = 2 * skew0 ^ 2 * (kurt0 + skew0 - 2) / (kurt0 + (skew0 - 2) ^ 2 * (skew0 - 4))
+					distvar = 2 * skew0 ^ 2 * (kurt0 + skew0 - 2) / (kurt0 * (skew0 - 2) ^ 2 * (skew0 - 4))
 				End If
 				If skew0 <= 2 Then
 					minx = 0

@@ -694,8 +694,15 @@ Public Class GridEditorTests
                     g_frmDataOutput.txtDStart.Text = "1"
                     g_frmDataOutput.txtDx.Text = "2"
                     g_frmDataOutput.cmdOutput.PerformClick()
-                    g_frmDataOutput.Close()
                     Assert.Equal(" / a:1 / b:3 / c:5 / d:7 / e:9", ResultGrid())
+                    ' F(10, 10): mean 10/8 = 1.25, variance 2*100*18/(10*8^2*6) = 0.9375.
+                    g_frmDataOutput.rdbDist1.Checked = True
+                    g_frmDataOutput.cmbSample.Text = "Ｆ分布"
+                    g_frmDataOutput.txtParam1.Text = "10"
+                    g_frmDataOutput.txtParam2.Text = "10"
+                    g_frmDataOutput.cmdStat.PerformClick()
+                    g_frmDataOutput.Close()
+                    Assert.Equal("理論値 / 平均:1.250 / 分散:0.938 / 標準偏差:0.968", ResultGrid())
                 End Sub)
     End Sub
 
