@@ -920,8 +920,10 @@ L2:
 				disc = 0
 				ggg = change_string(ggg, "n1", "(" & txtParam1.Text & ")")
 				ggg = change_string(ggg, "n2", "(" & txtParam2.Text & ")")
-				skew0 = Val(txtParam1.Text)
-				kurt0 = Val(txtParam2.Text)
+				' skew0 holds n2, on which the mean, the variance and the plot range rest; kurt0
+				' holds n1.
+				skew0 = Val(txtParam2.Text)
+				kurt0 = Val(txtParam1.Text)
 				If skew0 <= 2 Or kurt0 <= 0 Then
 					' When the variance is undefined, fixed upper bounds (5, or 3 × mean) replace
 					' the mean + 3 sd rule.

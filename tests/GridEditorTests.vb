@@ -701,8 +701,13 @@ Public Class GridEditorTests
                     g_frmDataOutput.txtParam1.Text = "10"
                     g_frmDataOutput.txtParam2.Text = "10"
                     g_frmDataOutput.cmdStat.PerformClick()
-                    g_frmDataOutput.Close()
                     Assert.Equal("理論値 / 平均:1.250 / 分散:0.938 / 標準偏差:0.968", ResultGrid())
+                    ' F(10, 20): the mean and variance rest on n2, 20/18 = 1.111 and
+                    ' 2*400*28/(10*18^2*16) = 0.432.
+                    g_frmDataOutput.txtParam2.Text = "20"
+                    g_frmDataOutput.cmdStat.PerformClick()
+                    g_frmDataOutput.Close()
+                    Assert.Equal("理論値 / 平均:1.111 / 分散:0.432 / 標準偏差:0.657", ResultGrid())
                 End Sub)
     End Sub
 
