@@ -241,6 +241,7 @@ ErrorHandler:
         On Error GoTo ErrorHandler
 
         Dim fname As String
+        Dim nbmp As Bitmap
 
         OpenFileDialog1.Filter = "JPEGファイル(*.jpg)|*.jpg|すべてのファイル(*.*)|*.*"
         If OpenFileDialog1.ShowDialog() = DialogResult.OK Then
@@ -251,12 +252,14 @@ ErrorHandler:
 
         If fname = "" Then Exit Sub
 
+        ' Bitmap.FromFile keeps the file open while sbmp1 lives. The picture box gets a separate
+        ' copy, so each can be disposed on its own. The old images are disposed only once the file
+        ' has loaded, so a file that is no picture leaves them as they were.
+        nbmp = Bitmap.FromFile(fname)
         sbmp1.Dispose()
         pctFile1.Image.Dispose()
 
-        ' Bitmap.FromFile keeps the file open while sbmp1 lives. The picture box gets a separate
-        ' copy, so each can be disposed on its own.
-        sbmp1 = Bitmap.FromFile(fname)
+        sbmp1 = nbmp
         pctFile1.Image = New Bitmap(sbmp1)
 
         Exit Sub

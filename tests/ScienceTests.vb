@@ -171,6 +171,19 @@ Public Class ScienceTests
                     Assert.Equal(Drawing.Color.White.ToArgb(), g_bmp.GetPixel(0, 0).ToArgb())
                 End Sub)
         Assert.Equal({"画像の貼り付けに問題があります。"}, App.Messages)
+        ' A text file chosen under すべてのファイル for the left picture is refused, and the left picture stays.
+        Dim folder = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "photo3d-" & Guid.NewGuid().ToString("N"))).FullName
+        Dim text = IO.Path.Combine(folder, "a.txt")
+        IO.File.WriteAllText(text, "文字")
+        App.Run(Sub()
+                    Dim p = g_frmPhoto3D, size = p.pctFile1.Image.Size
+                    App.PickFile(p.OpenFileDialog1, text)
+                    p.cmdLoad1.PerformClick()
+                    p.pctFile1.Refresh()
+                    Assert.Equal(size, p.pctFile1.Image.Size)
+                    p.cmdRun.PerformClick()
+                End Sub)
+        Assert.Equal({text & "から読み込めません"}, App.Messages)
     End Sub
 
     <Fact>
