@@ -276,6 +276,7 @@ ErrorHandler:
         On Error GoTo ErrorHandler
 
         Dim fname As String
+        Dim nbmp As Bitmap
 
         OpenFileDialog1.Filter = "JPEGファイル(*.jpg)|*.jpg|すべてのファイル(*.*)|*.*"
         If OpenFileDialog1.ShowDialog() = DialogResult.OK Then
@@ -286,10 +287,11 @@ ErrorHandler:
 
         If fname = "" Then Exit Sub
 
+        nbmp = Bitmap.FromFile(fname)
         sbmp2.Dispose()
         pctFile2.Image.Dispose()
 
-        sbmp2 = Bitmap.FromFile(fname)
+        sbmp2 = nbmp
         pctFile2.Image = New Bitmap(sbmp2)
         Exit Sub
 ErrorHandler:

@@ -182,8 +182,15 @@ Public Class ScienceTests
                     p.pctFile1.Refresh()
                     Assert.Equal(size, p.pctFile1.Image.Size)
                     p.cmdRun.PerformClick()
+                    ' The same for the right picture.
+                    size = p.pctFile2.Image.Size
+                    App.PickFile(p.OpenFileDialog1, text)
+                    p.cmdLoad2.PerformClick()
+                    p.pctFile2.Refresh()
+                    Assert.Equal(size, p.pctFile2.Image.Size)
+                    p.cmdRun.PerformClick()
                 End Sub)
-        Assert.Equal({text & "から読み込めません"}, App.Messages)
+        Assert.Equal({text & "から読み込めません", text & "から読み込めません"}, App.Messages)
     End Sub
 
     <Fact>
