@@ -1426,6 +1426,8 @@ L0:
                 For j = 0 To gr_colnumber
                     Input(1, bstr)
 
+                    ' Commas inside cells are stored as "<\c>" and are restored here.
+                    bstr = change_string(bstr, "<\c>", ",")
                     gr_data(i, j) = bstr
                 Next
             Next
@@ -1480,13 +1482,14 @@ L1:
 
             FileOpen(1, gr_selfilename, OpenMode.Output)
             ' File layout: "1,rows,cols", then "rows,cols", then rows + 1 lines of cols + 1
-            ' comma-separated cells, then gr_buttonmode and an empty line. M_F_Open reads it back
-            ' in this order.
+            ' comma-separated cells with commas in them written as "<\c>", then gr_buttonmode and
+            ' an empty line. M_F_Open reads it back in this order.
             PrintLine(1, Format(1, "") & "," & Format(gr_rownumber, "") & "," & Format(gr_colnumber, ""))
             PrintLine(1, Format(gr_rownumber, "") & "," & Format(gr_colnumber, ""))
             For i = 0 To gr_rownumber
                 For j = 0 To gr_colnumber
                     wstr = gr_data(i, j)
+                    wstr = change_string(wstr, ",", "<\c>")
                     If j = gr_colnumber Then
                         PrintLine(1, wstr)
                     Else
@@ -1525,6 +1528,7 @@ L0:
             For i = 0 To gr_rownumber
                 For j = 0 To gr_colnumber
                     wstr = gr_data(i, j)
+                    wstr = change_string(wstr, ",", "<\c>")
                     If j = gr_colnumber Then
                         PrintLine(1, wstr)
                     Else
