@@ -263,7 +263,7 @@ L0:
         gf_ncol = 1 + (unitlength - 1) * unitC  '項目少ない
         ReDim gf_name(gf_ncol - 1)
 
-        ReDim srdata(varnumber - 1, unitlength - 1)
+        ReDim srdata(varnumber + 2 * prepro - 1, unitlength - 1)
         ReDim fmdata(tndata - 1, unitlength - 1)
         If rdbEditor.Checked Then
             For j = 1 To unitlength - 1
@@ -272,7 +272,7 @@ L0:
                 Next i
             Next j
             For j = 0 To unitlength - 1
-                For i = 0 To varnumber - 1
+                For i = 0 To varnumber + 2 * prepro - 1
                     srdata(i, j) = gs_data(i, j)
                 Next i
             Next j
@@ -283,7 +283,7 @@ L0:
                 Next i
             Next j
             For j = 1 To unitlength - 1
-                For i = 0 To varnumber - 1
+                For i = 0 To varnumber + 2 * prepro - 1
                     srdata(i, j) = ge_data(i, j)
                 Next i
             Next j

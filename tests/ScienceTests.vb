@@ -49,6 +49,27 @@ Public Class ScienceTests
 
     <Fact>
     Public Sub FrequencyAnalysisGivesThePhaseOfEachFrequency()
+        ' A sheet with t = 0, 1, 2, ... in column 1 and the given series in the columns after it.
+        Dim sheet = Function(columns As Double()()) As String(,)
+                        Dim s(columns(0).Length, columns.Length + 1) As String
+                        s(0, 1) = "t"
+                        For c = 0 To columns.Length - 1
+                            s(0, c + 2) = "y" & c
+                        Next
+                        For r = 1 To columns(0).Length
+                            s(r, 0) = CStr(r) : s(r, 1) = CStr(r - 1)
+                            For c = 0 To columns.Length - 1
+                                s(r, c + 2) = CStr(columns(c)(r - 1))
+                            Next
+                        Next
+                        Return s
+                    End Function
+        Dim open = Sub(s As String(,), columns As Integer())
+                       App.TypeSheet(s)
+                       g_frmMDIAnalysis.MA_FFT.PerformClick()
+                       App.ChooseVariables(columns)
+                       g_frmFFT.cmdSet.PerformClick()
+                   End Sub
         App.Run(Sub()
                     App.TypeSheet(New String(,) {{"", "t", "y"}, {"1", "0", "2"}, {"2", "1", "1"}, {"3", "2", "0"}, {"4", "3", "0"}, {"5", "4", "0"}, {"6", "5", "0"}, {"7", "6", "0"}, {"8", "7", "0"}})
                     g_frmMDIAnalysis.MA_FFT.PerformClick()
@@ -60,6 +81,17 @@ Public Class ScienceTests
                     ' X(k) = 2 + exp(-2πik/8): phases atan(-0.7071/2.7071) = -14.639, atan(-1/2) = -26.565 and
                     ' atan(-0.7071/1.2929) = -28.675 degrees for k = 1, 2, 3.
                     Assert.Equal({"0.000", "-14.639", "-26.565", "-28.675"}, {App.ResultCell(0, 1), App.ResultCell(1, 1), App.ResultCell(2, 1), App.ResultCell(3, 1)})
+                End Sub)
+        ' A moving average over ±1 leaves 10 - 2 = 8 rows; the impulse 3 at t = 2 becomes -1, 2, -1 about
+        ' sample 1, so X(k) = 2(1 - cos 45k°)·exp(-i·45k°): -45 and (atan) +45 degrees for k = 1 and 3.
+        App.Run(Sub()
+                    open(sheet({New Double() {0, 0, 3, 0, 0, 0, 0, 0, 0, 0}}), {1, 2})
+                    g_frmFFT.cmbPrepro.Text = "移動平均"
+                    g_frmFFT.txtPrepro.Text = "1"
+                    g_frmFFT.chkPower.Checked = False
+                    g_frmFFT.chkPhase1.Checked = True
+                    g_frmFFT.cmdPSpectrum.PerformClick()
+                    Assert.Equal({"-45.000", "45.000"}, {App.ResultCell(1, 1), App.ResultCell(3, 1)})
                 End Sub)
     End Sub
 
