@@ -474,11 +474,11 @@ L1:
         If rdbEditor.Checked Then
             n = makedata() '" データの読み込み
             If n = 1 Then GoTo L1
-            varnumber = gs_recnumber(0) - prepro
+            varnumber = gs_recnumber(0) - 2 * prepro
             unitlength = gs_varnumber
-            gf_speriod = (gs_data(gs_recnumber(0) - 1, 0) - gs_data(0, 0)) / (varnumber - 1)
+            gf_speriod = (gs_data(gs_recnumber(0) - 1, 0) - gs_data(0, 0)) / (gs_recnumber(0) - 1)
         Else
-            varnumber = ge_nrow - prepro
+            varnumber = ge_nrow - 2 * prepro
             unitlength = ge_ncol
         End If
 
@@ -511,7 +511,7 @@ L1:
         ' unitC 2 give 1+2·2 = 5.
         gf_ncol = 1 + unitC * (unitlength - 2)
         ReDim gf_name(gf_ncol - 1)
-        ReDim srdata(varnumber - 1, unitlength - 1)
+        ReDim srdata(varnumber + 2 * prepro - 1, unitlength - 1)
         ReDim fmdata(tndata - 1, unitlength - 1)
         If rdbEditor.Checked Then
             For j = 2 To unitlength - 1
@@ -520,7 +520,7 @@ L1:
                 Next i
             Next j
             For j = 0 To unitlength - 1
-                For i = 0 To varnumber - 1
+                For i = 0 To varnumber + 2 * prepro - 1
                     srdata(i, j) = gs_data(i, j)
                 Next i
             Next j
@@ -531,7 +531,7 @@ L1:
                 Next i
             Next j
             For j = 0 To unitlength - 1
-                For i = 0 To varnumber - 1
+                For i = 0 To varnumber + 2 * prepro - 1
                     srdata(i, j) = ge_data(i, j)
                 Next i
             Next j

@@ -93,6 +93,15 @@ Public Class ScienceTests
                     g_frmFFT.cmdPSpectrum.PerformClick()
                     Assert.Equal({"-45.000", "45.000"}, {App.ResultCell(1, 1), App.ResultCell(3, 1)})
                 End Sub)
+        ' The response analysis with the same moving average: 8 rows of step 1, so bins k = 1 and 3 lie at
+        ' k/8 = 0.125 and 0.375.
+        App.Run(Sub()
+                    open(sheet({New Double() {0, 0, 3, 0, 0, 0, 0, 0, 0, 0}, New Double() {0, 0, 0, 3, 0, 0, 0, 0, 0, 0}}), {1, 2, 3})
+                    g_frmFFT.cmbPrepro.Text = "移動平均"
+                    g_frmFFT.txtPrepro.Text = "1"
+                    g_frmFFT.cmdResponse.PerformClick()
+                    Assert.Equal({"0.125", "0.375"}, {App.ResultCell(1, 0), App.ResultCell(3, 0)})
+                End Sub)
     End Sub
 
     <Fact>
