@@ -573,8 +573,10 @@ L1:
             gf_data(i, 0) = i / gf_nrow / gf_speriod
         Next i
 
+        ' bamp + i·bphase is the reference that the phase of H is taken against: 1 + 0i, so the
+        ' phase is that of H itself.
         For i = 0 To ndata - 1
-            bamp(i) = 0
+            bamp(i) = 1
             bphase(i) = 0
         Next i
         ' The input spectrum (column 1) is computed once per segment and stored. Every output

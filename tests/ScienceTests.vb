@@ -102,6 +102,14 @@ Public Class ScienceTests
                     g_frmFFT.cmdResponse.PerformClick()
                     Assert.Equal({"0.125", "0.375"}, {App.ResultCell(1, 0), App.ResultCell(3, 0)})
                 End Sub)
+        ' y is x one sample later, so H(k) = exp(-i·45k°): 0, -45 and (atan) +45 degrees for k = 0, 1 and 3.
+        App.Run(Sub()
+                    open(sheet({New Double() {2, 1, 0, 0, 0, 0, 0, 0}, New Double() {0, 2, 1, 0, 0, 0, 0, 0}}), {1, 2, 3})
+                    g_frmFFT.chkAmp2.Checked = False
+                    g_frmFFT.chkPhase2.Checked = True
+                    g_frmFFT.cmdResponse.PerformClick()
+                    Assert.Equal({"0.000", "-45.000", "45.000"}, {App.ResultCell(0, 1), App.ResultCell(1, 1), App.ResultCell(3, 1)})
+                End Sub)
     End Sub
 
     <Fact>
