@@ -240,9 +240,11 @@ L0:
         ' gives ndata 128 and nrepeat 7, and segment k starts at k·64, so the last one ends at
         ' sample 511.
         textplus = Val(cmbDiv.Text)
-        ' log2 of the divisor, for example 4 → 2. deg−defplus is then the FFT order of one
-        ' segment.
-        defplus = Log10(textplus) / Log10(2) + 0.00001
+        ' The divisor's log to the base dno, for example 4 → 2 for radix 2 and 1 for radix 4.
+        ' deg−defplus is then the FFT order of one segment. A divisor that is no power of dno is
+        ' rounded up to the next one (radix 4: 2 → 4).
+        defplus = Log10(textplus) / Log10(dno) + 0.00001
+        textplus = dno ^ defplus
         ndata = tndata \ textplus
         nrepeat = 2 * textplus - 1
         txtDeg.Text = Format(deg - defplus, "")
@@ -489,7 +491,8 @@ L1:
         Dim textplus As Integer
         Dim defplus As Integer
         textplus = Val(cmbDiv.Text)
-        defplus = Log10(textplus) / Log10(2) + 0.00001
+        defplus = Log10(textplus) / Log10(dno) + 0.00001
+        textplus = dno ^ defplus
         ndata = tndata / textplus
         nrepeat = 2 * textplus - 1
         txtDeg.Text = Format(deg - defplus, "")

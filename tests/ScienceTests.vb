@@ -110,6 +110,17 @@ Public Class ScienceTests
                     g_frmFFT.cmdResponse.PerformClick()
                     Assert.Equal({"0.000", "-45.000", "45.000"}, {App.ResultCell(0, 1), App.ResultCell(1, 1), App.ResultCell(3, 1)})
                 End Sub)
+        ' Radix 4 with the ramp y = t over 64 rows split by 4: half-overlapping segments of 16 that differ only
+        ' by a constant, so bins k ≥ 1 are those of 0..15, -8 + 8i·cot(11.25k°): 11.25k - 90 degrees.
+        App.Run(Sub()
+                    open(sheet({Enumerable.Range(0, 64).Select(Function(v) CDbl(v)).ToArray()}), {1, 2})
+                    g_frmFFT.cmbDNo.Text = "4"
+                    g_frmFFT.cmbDiv.Text = "4"
+                    g_frmFFT.chkPower.Checked = False
+                    g_frmFFT.chkPhase1.Checked = True
+                    g_frmFFT.cmdPSpectrum.PerformClick()
+                    Assert.Equal({"-78.750", "-67.500", "-56.250"}, {App.ResultCell(1, 1), App.ResultCell(2, 1), App.ResultCell(3, 1)})
+                End Sub)
     End Sub
 
     <Fact>
