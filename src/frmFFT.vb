@@ -221,7 +221,7 @@ L0:
             If n = 1 Then GoTo L1
             varnumber = gs_recnumber(0) - 2 * prepro
             unitlength = gs_varnumber
-            gf_speriod = (gs_data(gs_recnumber(0) - 1, 0) - gs_data(0, 0)) / (varnumber - 1)
+            gf_speriod = (gs_data(gs_recnumber(0) - 1, 0) - gs_data(0, 0)) / (gs_recnumber(0) - 1)
         Else
             varnumber = ge_nrow - 2 * prepro
             unitlength = ge_ncol

@@ -92,6 +92,8 @@ Public Class ScienceTests
                     g_frmFFT.chkPhase1.Checked = True
                     g_frmFFT.cmdPSpectrum.PerformClick()
                     Assert.Equal({"-45.000", "45.000"}, {App.ResultCell(1, 1), App.ResultCell(3, 1)})
+                    ' t runs 0..9 in steps of 1.
+                    Assert.StartsWith("8× 1.0000 ", g_frmFFT.lblSPeriod.Text)
                 End Sub)
         ' The response analysis with the same moving average: 8 rows of step 1, so bins k = 1 and 3 lie at
         ' k/8 = 0.125 and 0.375.
