@@ -385,7 +385,7 @@ L0:
                 Next i
                 b = (fmin + fmax) / 2
                 For i = 0 To gf_nrow - 1
-                    gf_data(i, unitC * (j - 1) + 1 + n) = 20 * (Log10(fdata(i) ^ 2 + fidata(i) ^ 2) - b)
+                    gf_data(i, unitC * (j - 1) + 1 + n) = 10 * (Log10(fdata(i) ^ 2 + fidata(i) ^ 2) - b)
                 Next i
                 n += 1
             End If

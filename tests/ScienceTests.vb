@@ -81,6 +81,12 @@ Public Class ScienceTests
                     ' X(k) = 2 + exp(-2πik/8): phases atan(-0.7071/2.7071) = -14.639, atan(-1/2) = -26.565 and
                     ' atan(-0.7071/1.2929) = -28.675 degrees for k = 1, 2, 3.
                     Assert.Equal({"0.000", "-14.639", "-26.565", "-28.675"}, {App.ResultCell(0, 1), App.ResultCell(1, 1), App.ResultCell(2, 1), App.ResultCell(3, 1)})
+                    g_frmFFT.chkPhase1.Checked = False
+                    g_frmFFT.chkPower.Checked = True
+                    g_frmFFT.cmdPSpectrum.PerformClick()
+                    ' |X(k)|² = 5 + 4cos 45k° runs from 9 (k = 0) down to 2.1716 (k = 3); in dB about the midpoint of
+                    ' the two, ±10·log10(9/2.1716)/2 = ±3.087.
+                    Assert.Equal({"3.087", "-3.087"}, {App.ResultCell(0, 1), App.ResultCell(3, 1)})
                 End Sub)
         ' A moving average over ±1 leaves 10 - 2 = 8 rows; the impulse 3 at t = 2 becomes -1, 2, -1 about
         ' sample 1, so X(k) = 2(1 - cos 45k°)·exp(-i·45k°): -45 and (atan) +45 degrees for k = 1 and 3.
